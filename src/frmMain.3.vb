@@ -1,0 +1,73 @@
+Option Explicit On
+Imports MessagingToolkit.QRCode.Codec
+Imports MessagingToolkit.QRCode.Codec.Data
+Imports MessagingToolkit.QRCode.Codec.Util
+Imports System.Drawing.Printing
+Imports System.Drawing.Imaging
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents PDB As System.Windows.Forms.ToolStripButton
+
+    Private Sub PDB_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PDB.Click
+
+        ' An error on any line below skips that line and runs the next.
+        On Error Resume Next
+        Me.Cursor = Cursors.WaitCursor
+        pdiRapor.Document = pdRapor
+        Me.Cursor = Cursors.Default
+        ' The dialog's printer choice is stored in pdRapor's settings, so the document must be
+        ' assigned before the dialog is shown.
+        Dim sonuc As DialogResult = pdiRapor.ShowDialog(Me)
+
+        ' A value of 1 is DialogResult.OK, so Cancel closes the dialog without printing.
+        If sonuc = 1 Then
+            pdRapor.Print()
+        End If
+    End Sub
+
+    Public Sub sbAlanCiz()
+        ' Parenting to picIzgara places the overlay at 0,0 of the grid rather than of the form
+        ' window.
+        picAlan.Parent = picIzgara
+        picAlan.Left = 0
+        picAlan.Top = 0
+        ' The overlay is sized to picForm's image, not picIzgara, so the field rectangles line up
+        ' with the form image's pixels.
+        Dim tmpOnPlan As New Bitmap(picForm.Image.Width, picForm.Image.Height)
+        tmpOnPlan.MakeTransparent(Color.White)
+        Dim grAlan As Graphics = Graphics.FromImage(tmpOnPlan)
+        ' Only selected rows are drawn. With no selection, the overlay is a blank bitmap that
+        ' replaces the previous marks.
+        For Each ndgvr As DataGridViewRow In dgvAlanlar.SelectedRows
+            Dim ktmp As Rectangle
+            ktmp = New Rectangle
+            ' SonKareX and SonKareY are read right after this call, so it must stay ahead of them.
+            sbKareBul(ndgvr.Cells("IlkSatir").Value, ndgvr.Cells("IlkSutun").Value)
+            ktmp.X = SonKareX
+            ktmp.Y = SonKareY
+            ' Each row is 0.4233 cm tall, scaled to pixels. For example, 10 rows at 40 px/cm give
+            ' 169.32, stored as 169 because Rectangle sizes are integers.
+            ktmp.Height = (0.4233 * ndgvr.Cells("SatirSayisi").Value) * (MyPixelPerCmY)
+            ktmp.Width = ((0.4233) * ndgvr.Cells("SutunSayisi").Value) * (MyPixelPerCmX)
+
+            Dim SeciliBrs As SolidBrush
+            If ndgvr Is dgvAlanlar.CurrentRow Then
+                ' Alpha 100 of 255 keeps the grid visible under the mark. The yellow mark appears
+                ' only when the current row is also selected.
+                SeciliBrs = New SolidBrush(Color.FromArgb(100, System.Drawing.Color.Yellow))
+            Else
+                SeciliBrs = New SolidBrush(Color.FromArgb(100, System.Drawing.Color.Green))
+            End If
+            grAlan.FillRectangle(SeciliBrs, ktmp)
+        Next
+
+        picAlan.Image = tmpOnPlan
+        picAlan.Width = tmpOnPlan.Width
+        picAlan.Height = tmpOnPlan.Height
+        picAlan.Left = 0
+        picAlan.Top = 0
+    End Sub
+
+End Class
