@@ -179,6 +179,27 @@ Partial Public Class frmMain
         lblDurum.Text = "Toplam Alan Sayısı : " & dgvAlanlar.Rows.Count & " Seçilen Alan Sayısı:" & (dgvAlanlar.SelectedRows.Count)
     End Sub
 
+    Public Sub sbNavGoster()
+        ' Taşıma düğmeleri geçerli alanın dört kenarının hemen dışında durur; alan yoksa gizlenir.
+        Dim Gorunur As Boolean = dgvAlanlar.CurrentRow IsNot Nothing
+        cmdYukariTasi2.Visible = Gorunur
+        cmdAsagiTasi2.Visible = Gorunur
+        cmdSolaTasi2.Visible = Gorunur
+        cmdSagaTasi2.Visible = Gorunur
+        If Not Gorunur Then Exit Sub
+        sbKareBul(dgvAlanlar.CurrentRow.Cells("IlkSatir").Value, dgvAlanlar.CurrentRow.Cells("IlkSutun").Value)
+        Dim AlanW As Integer = (0.4233 * dgvAlanlar.CurrentRow.Cells("SutunSayisi").Value) * MyPixelPerCmX
+        Dim AlanH As Integer = (0.4233 * dgvAlanlar.CurrentRow.Cells("SatirSayisi").Value) * MyPixelPerCmY
+        cmdYukariTasi2.Left = SonKareX + (AlanW - cmdYukariTasi2.Width) / 2
+        cmdYukariTasi2.Top = SonKareY - cmdYukariTasi2.Height
+        cmdAsagiTasi2.Left = SonKareX + (AlanW - cmdAsagiTasi2.Width) / 2
+        cmdAsagiTasi2.Top = SonKareY + AlanH
+        cmdSolaTasi2.Left = SonKareX - cmdSolaTasi2.Width
+        cmdSolaTasi2.Top = SonKareY + (AlanH - cmdSolaTasi2.Height) / 2
+        cmdSagaTasi2.Left = SonKareX + AlanW
+        cmdSagaTasi2.Top = SonKareY + (AlanH - cmdSagaTasi2.Height) / 2
+    End Sub
+
     Private Sub cmdKayit_Click(sender As System.Object, e As System.EventArgs) Handles cmdKayit.Click
         ' Show is modeless and returns at once, so the main form stays disabled until something
         ' enables it again.

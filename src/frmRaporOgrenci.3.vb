@@ -235,13 +235,4 @@ Partial Public Class frmRaporOgrenci
             End If
         End If
     End Sub
-    Private Sub sbKareBulPdf(ByVal sSatir As Integer, ByVal sSutun As Integer)
-        ' The grid origin is fixed, and each step is 4.233 mm converted to points. For example,
-        ' column 3 gives 26.88 + 2 × 11.999 ≈ 50.88, which is stored as 51. The results go into
-        ' shared fields that the caller reads right after this call.
-        SonKareX = CInt(26.88098595 + (sSutun - 1) * 4.233 * 2.83465)
-        SonKareY = CInt(31.6063475 + (sSatir - 1) * 4.233 * 2.83465)
-        SonKareSatir = sSatir
-        SonKareSutun = sSutun
-    End Sub
 End Class

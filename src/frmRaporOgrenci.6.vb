@@ -13,6 +13,7 @@ Partial Public Class frmRaporOgrenci
     Inherits System.Windows.Forms.Form
 
     Dim SonSatir As Long
+    Dim SonSinav As Integer
     Dim MyFormSayisi As Integer
 
     Private Sub pdKodlama_PrintPage(ByVal sender As Object, _

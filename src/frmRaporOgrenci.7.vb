@@ -190,6 +190,27 @@ Partial Public Class frmRaporOgrenci
 
     End Sub
 
+    Private Sub sbSorgula()
+        ' İşaretli sınıfların öğrencileri, okul adlarıyla birlikte.
+        Dim MyListValues As String = ""
+        Dim MyListParams As New List(Of String)
+        For Each li As ListViewItem In lstSiniflar.CheckedItems
+            MyListValues = MyListValues & IIf(MyListValues.Length > 0, ",", "") & "@p" & MyListParams.Count
+            MyListParams.Add(li.Text & "//" & li.SubItems(1).Text & "//" & li.SubItems(2).Text)
+        Next
+        If MyListValues.Length = 0 Then MyListValues = "''"
+        Sorgu = "Select Ogrenciler.*, Okullar.okul_adi from Ogrenciler left join Okullar on Ogrenciler.okul_kodu=Okullar.okul_kodu " & _
+                "where (Ogrenciler.okul_kodu + '//' + Ogrenciler.sinif + '//' + Ogrenciler.sube) in(" & MyListValues & ") " & _
+                "order by Ogrenciler.okul_kodu, Ogrenciler.sinif, Ogrenciler.sube, Ogrenciler.no"
+        Dim Data As New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
+        For p As Integer = 0 To MyListParams.Count - 1
+            Data.SelectCommand.Parameters.AddWithValue("@p" & p, MyListParams(p))
+        Next
+        Dim Tablo As New DataTable
+        Data.Fill(Tablo)
+        dgvRapor.DataSource = Tablo
+    End Sub
+
     Private Sub cmdRapor_Click(sender As System.Object, e As System.EventArgs) Handles cmdRapor.Click
         On Error GoTo HataVar
         Cursor = Cursors.WaitCursor

@@ -1,0 +1,87 @@
+Imports System.Data.SqlClient
+Imports System.Security.Cryptography
+
+Module Module1
+
+    'Veri Tabanı Bağlantısı
+    Public Baglanti As New SqlConnection(My.Settings.FormMatikBaglanti)
+    Public Sorgu As String
+    Public dsGenel As DataSet
+    Public sdaGenel As SqlDataAdapter
+    Public scGenel As SqlCommand
+
+    'Izgara
+    Public MyPixelPerCmX As Double
+    Public MyPixelPerCmY As Double
+    Public SonKareX As Single
+    Public SonKareY As Single
+    Public SonKareSatir As Integer
+    Public SonKareSutun As Integer
+    Public SecimSatir As Integer
+    Public SecimSutun As Integer
+    Public MyKareTable As DataTable
+    Public MyKareSatirSayisi As Integer
+    Public MyKareSutunSayisi As Integer
+    Public MyBarkodSayisi As Integer
+
+    'Lisans
+    Public MySrn As String = ""
+    Public MyLicSayac As Integer
+
+    'Yazdırma
+    Public myPrintableAreaWidth As Single
+    Public myPrintableAreaHeight As Single
+    Public MyRenk As Color = Color.Magenta
+    Public MyKalem As Pen = Pens.Magenta
+    Public MyFirca As Brush = Brushes.Magenta
+    Public MyXRenk As PdfSharp.Drawing.XColor = PdfSharp.Drawing.XColors.Magenta
+    Public MyXKalem As PdfSharp.Drawing.XPen = PdfSharp.Drawing.XPens.Magenta
+    Public MyXFirca As PdfSharp.Drawing.XBrush = PdfSharp.Drawing.XBrushes.Magenta
+    Public MyYazilacakDeger As String = ""
+
+    'Okul
+    Public MyOkulKodu As String
+    Public MyOkulAdi As String
+
+    Public Sub sbKareBul(ByVal sSatir As Integer, ByVal sSutun As Integer)
+        ' sbKareCiz'in çizdiği karenin sol üst köşesi (piksel).
+        SonKareX = (0.9483 * MyPixelPerCmX) + (((sSutun - 1) * 0.4233) * MyPixelPerCmX)
+        SonKareY = (1.115 * MyPixelPerCmY) + (((sSatir - 1) * 0.4233) * MyPixelPerCmY)
+        SonKareSatir = sSatir
+        SonKareSutun = sSutun
+    End Sub
+
+    Public Sub sbKareBulPdf(ByVal sSatir As Integer, ByVal sSutun As Integer)
+        ' The grid origin is fixed, and each step is 4.233 mm converted to points. For example,
+        ' column 3 gives 26.88 + 2 × 11.999 ≈ 50.88, which is stored as 51. The results go into
+        ' shared fields that the caller reads right after this call.
+        SonKareX = CInt(26.88098595 + (sSutun - 1) * 4.233 * 2.83465)
+        SonKareY = CInt(31.6063475 + (sSatir - 1) * 4.233 * 2.83465)
+        SonKareSatir = sSatir
+        SonKareSutun = sSutun
+    End Sub
+
+    Public Sub GetResolution()
+        ' Form resimleri inç başına 100 piksel çizilir (A4 = 827 x 1169).
+        MyPixelPerCmX = 827 / 21
+        MyPixelPerCmY = 1169 / 29.7
+    End Sub
+
+    Public Sub fncSrn()
+        ' Bilgisayarın seri numarası: makine adından türetilir, her açılışta aynıdır.
+        Dim Ozet() As Byte = MD5.Create().ComputeHash(System.Text.Encoding.UTF8.GetBytes(Environment.MachineName.ToUpperInvariant))
+        MySrn = BitConverter.ToString(Ozet, 0, 6).Replace("-", "")
+    End Sub
+
+    Public Function fncOnizlemeAraclari(ByVal ppd As PrintPreviewDialog) As ToolStrip
+        ' Windows'ta önizleme penceresinin araç çubuğu Controls(1)'dir; Mono'da ToolStrip yoktur, eklenir.
+        For Each Kontrol As Control In ppd.Controls
+            If TypeOf Kontrol Is ToolStrip Then Return Kontrol
+        Next
+        Dim Araclar As New ToolStrip
+        Araclar.Dock = DockStyle.Top
+        ppd.Controls.Add(Araclar)
+        Return Araclar
+    End Function
+
+End Module
