@@ -84,4 +84,27 @@ Module Module1
         Return Araclar
     End Function
 
+    Public Sub sbResimSutunu(ByVal dgv As DataGridView, ByVal Tablo As DataTable)
+        ' Mono makes no grid column for image bytes; the resim column is put where Windows puts it.
+        If Not Tablo.Columns.Contains("resim") Then Exit Sub
+        If dgv.Columns.Contains("resim") AndAlso dgv.Columns("resim").Index = Tablo.Columns("resim").Ordinal Then Exit Sub
+        If dgv.Columns.Contains("resim") Then dgv.Columns.Remove("resim")
+        Dim Sutun As New DataGridViewImageColumn
+        Sutun.CellTemplate = New ResimHucresi
+        Sutun.Name = "resim"
+        Sutun.DataPropertyName = "resim"
+        Sutun.HeaderText = "resim"
+        Sutun.ImageLayout = DataGridViewImageCellLayout.Zoom
+        dgv.Columns.Insert(Tablo.Columns("resim").Ordinal, Sutun)
+    End Sub
+
+    Private Class ResimHucresi
+        Inherits DataGridViewImageCell
+        ' An empty picture shows as no image (Mono would convert DBNull to an image and fail).
+        Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As System.ComponentModel.TypeConverter, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
+            If value Is Nothing OrElse IsDBNull(value) Then Return Nothing
+            Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+        End Function
+    End Class
+
 End Module

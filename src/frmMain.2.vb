@@ -6,6 +6,13 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region "Default Declerations of the Form for Windows' sake"
+    Public Sub New()
+        InitializeComponent()
+        dsOgrenci = New DataSet
+        'Önizleme penceresine eklenen yazdır düğmesi ve renk seçimi
+        PDB = New ToolStripButton("Yazdır")
+        PDC = New ToolStripComboBox
+    End Sub
 
 #End Region
 

@@ -90,41 +90,7 @@ Partial Public Class frmMain
         ' other unknown name leaves the colour fields unchanged.
         If MyColor.ToString.Length = 0 Then MyColor = "Majenta"
 
-        If MyColor = "Majenta" Then
-            MyRenk = Color.Magenta
-            MyXRenk = PdfSharp.Drawing.XColors.Magenta
-            MyKalem = System.Drawing.Pens.Magenta
-            MyXKalem = PdfSharp.Drawing.XPens.Magenta
-            MyFirca = System.Drawing.Brushes.Magenta
-            MyXFirca = PdfSharp.Drawing.XBrushes.Magenta
-        End If
-
-        If MyColor = "Yeşil" Then
-            MyRenk = Color.Green
-            MyKalem = System.Drawing.Pens.Green
-            MyFirca = System.Drawing.Brushes.Green
-            MyXKalem = PdfSharp.Drawing.XPens.Green
-            MyFirca = System.Drawing.Brushes.Green
-            MyXFirca = PdfSharp.Drawing.XBrushes.Green
-        End If
-
-        If MyColor = "Turuncu" Then
-            MyRenk = Color.Orange
-            MyKalem = System.Drawing.Pens.Orange
-            MyFirca = System.Drawing.Brushes.Orange
-            MyXKalem = PdfSharp.Drawing.XPens.Orange
-            MyFirca = System.Drawing.Brushes.Orange
-            MyXFirca = PdfSharp.Drawing.XBrushes.Orange
-        End If
-
-        If MyColor = "Mavi" Then
-            MyRenk = Color.DodgerBlue
-            MyKalem = System.Drawing.Pens.DodgerBlue
-            MyFirca = System.Drawing.Brushes.DodgerBlue
-            MyXKalem = PdfSharp.Drawing.XPens.DodgerBlue
-            MyFirca = System.Drawing.Brushes.DodgerBlue
-            MyXFirca = PdfSharp.Drawing.XBrushes.DodgerBlue
-        End If
+        Call sbRenkAyarla(MyColor)
 
         FormAcildi = False
 
@@ -397,10 +363,39 @@ Partial Public Class frmMain
         ' when saving.
         scbOgrenci = New SqlCommandBuilder(sdaOgrenci)
         sdaOgrenci.Fill(dsOgrenci, "Ogrenciler")
+        ' Auto-sizing is off while the columns are made (Mono sizes cells that are not made yet).
+        dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgvOgrenci.DataSource = dsOgrenci.Tables("Ogrenciler").DefaultView
+        Call sbResimSutunu(dgvOgrenci, dsOgrenci.Tables("Ogrenciler"))
+        dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         lblDurum.Text = "Listelenen Öğrenci Sayısı: " & dgvOgrenci.Rows.Count & " Seçilen Kayıt Sayısı: " & dgvOgrenci.SelectedRows.Count
 
+        Call sbSutunBasliklari()
+
+        Call sbSinifYenile(True)
+        ' The preview window's ToolStrip: Controls(1) on Windows, added where there is none.
+        fncOnizlemeAraclari(ppdRapor).Items.Add(PDB)
+        fncOnizlemeAraclari(ppdRapor).Items.Add(PDC)
+
+
+        PDC.Items.Add("Renkli")
+        PDC.Items.Add("Gri Tonlamalı")
+
+        PDC.SelectedIndex = 0
+        PDC.DropDownStyle = ComboBoxStyle.DropDownList
+        GetResolution()
+
+        mnuFormAdi.Checked = My.Settings.FormBasligiYaz
+        Call sbFormListesi()
+
+        Me.Cursor = Cursors.Default
+
+    End Sub
+
+
+    Private Sub sbSutunBasliklari()
+        ' Every new binding makes the columns again, so the headers are set after each one.
         ' Columns are addressed by position, so these headers depend on the column order that
         ' Select * returns.
         dgvOgrenci.Columns(0).Visible = False
@@ -413,26 +408,45 @@ Partial Public Class frmMain
         dgvOgrenci.Columns(6).HeaderText = "Kimlik No"
         dgvOgrenci.Columns(7).HeaderText = "Tel. No"
         dgvOgrenci.Columns(8).Visible = False
-
-        Call sbSinifYenile(True)
-        ' Controls(1) is cast to ToolStrip. The cast throws if that control is not a ToolStrip.
-        DirectCast(ppdRapor.Controls(1), ToolStrip).Items.Add(PDB)
-        DirectCast(ppdRapor.Controls(1), ToolStrip).Items.Add(PDC)
-
-
-        PDC.Items.Add("Renkli")
-        PDC.Items.Add("Gri Tonlamalı")
-
-        PDC.SelectedIndex = 0
-        PDC.DropDownStyle = ComboBoxStyle.DropDownList
-        GetResolution()
-
-        mnuFormAdi.Checked = My.Settings.FormBasligiYaz
-
-        Me.Cursor = Cursors.Default
-
     End Sub
 
+    Private Sub sbRenkAyarla(ByVal MyColor As String)
+        If MyColor = "Majenta" Then
+            MyRenk = Color.Magenta
+            MyXRenk = PdfSharp.Drawing.XColors.Magenta
+            MyKalem = System.Drawing.Pens.Magenta
+            MyXKalem = PdfSharp.Drawing.XPens.Magenta
+            MyFirca = System.Drawing.Brushes.Magenta
+            MyXFirca = PdfSharp.Drawing.XBrushes.Magenta
+        End If
+
+        If MyColor = "Yeşil" Then
+            MyRenk = Color.Green
+            MyKalem = System.Drawing.Pens.Green
+            MyFirca = System.Drawing.Brushes.Green
+            MyXKalem = PdfSharp.Drawing.XPens.Green
+            MyXRenk = PdfSharp.Drawing.XColors.Green
+            MyXFirca = PdfSharp.Drawing.XBrushes.Green
+        End If
+
+        If MyColor = "Turuncu" Then
+            MyRenk = Color.Orange
+            MyKalem = System.Drawing.Pens.Orange
+            MyFirca = System.Drawing.Brushes.Orange
+            MyXKalem = PdfSharp.Drawing.XPens.Orange
+            MyXRenk = PdfSharp.Drawing.XColors.Orange
+            MyXFirca = PdfSharp.Drawing.XBrushes.Orange
+        End If
+
+        If MyColor = "Mavi" Then
+            MyRenk = Color.DodgerBlue
+            MyKalem = System.Drawing.Pens.DodgerBlue
+            MyFirca = System.Drawing.Brushes.DodgerBlue
+            MyXKalem = PdfSharp.Drawing.XPens.DodgerBlue
+            MyXRenk = PdfSharp.Drawing.XColors.DodgerBlue
+            MyXFirca = PdfSharp.Drawing.XBrushes.DodgerBlue
+        End If
+    End Sub
 
     Private Sub Ekle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ekle.Click
         Call sbOgrenciKaydet()
@@ -501,7 +515,12 @@ Partial Public Class frmMain
         sdaOgrenci.SelectCommand.Parameters.AddWithValue("@ara", ToolStripTextBox1.Text)
         scbOgrenci = New SqlCommandBuilder(sdaOgrenci)
         sdaOgrenci.Fill(dsOgrenci, "Ogrenciler")
+        ' Auto-sizing is off while the columns are made (Mono sizes cells that are not made yet).
+        dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgvOgrenci.DataSource = dsOgrenci.Tables("Ogrenciler").DefaultView
+        Call sbResimSutunu(dgvOgrenci, dsOgrenci.Tables("Ogrenciler"))
+        Call sbSutunBasliklari()
+        dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         lblDurum.Text = "Listelenen Öğrenci Sayısı: " & dgvOgrenci.Rows.Count & " Seçilen Kayıt Sayısı: " & dgvOgrenci.SelectedRows.Count
 
@@ -588,8 +607,92 @@ L0:
         YeniOrnek = New Bitmap(CInt(Oran * Ornek.Width), CInt(Oran * Ornek.Height))
         Grafik = Graphics.FromImage(YeniOrnek)
         Grafik.DrawImage(Ornek, 0, 0, (Oran * Ornek.Width), (Oran * Ornek.Height))
-        ' The cell is found by the "Resim" column name, not by position.
-        dgvOgrenci.Rows(sSatirNo).Cells("Resim").Value = YeniOrnek
+        ' The cell is found by the "Resim" column name, not by position; the column holds image bytes.
+        Dim Akis As New System.IO.MemoryStream
+        YeniOrnek.Save(Akis, ImageFormat.Png)
+        dgvOgrenci.Rows(sSatirNo).Cells("Resim").Value = Akis.ToArray
+    End Sub
+
+    Private Sub cmbOkul_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOkul.SelectedIndexChanged
+        ' The list is being filled; the code sets the school itself.
+        If cmbOkul.Tag = "Bekle" Or cmbOkul.SelectedIndex = -1 Then Exit Sub
+        Dim OkulParca() As String = Split(cmbOkul.SelectedItem.ToString, "//", 2)
+        MyOkulKodu = OkulParca(0)
+        MyOkulAdi = OkulParca(1)
+        SaveSetting("FormMatik", "Settings", "SonOkulKodu", MyOkulKodu)
+        Call sbSinifYenile(True)
+        Call sbSinifGoster("Tümü", "Tümü")
+    End Sub
+
+    Private Sub TsOgrenci_Sinif_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TsOgrenci_Sinif.SelectedIndexChanged, ToolStripTextBox1.TextChanged
+        ' "sinif//sube", or "Tümü"; the search box applies with the chosen class.
+        Dim SinifSube() As String = Split(TsOgrenci_Sinif.ComboBox.SelectedItem & "//", "//")
+        If SinifSube(0) = "" Then SinifSube(0) = "Tümü"
+        Call sbSinifGoster(SinifSube(0), SinifSube(1))
+    End Sub
+
+    Private Sub Sil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Sil.Click
+        If dgvOgrenci.SelectedRows.Count = 0 Then Exit Sub
+        If MsgBox("Seçili " & dgvOgrenci.SelectedRows.Count & " öğrenciyi silmek istediğinize emin misiniz?", MsgBoxStyle.YesNo, "Uyarı") <> MsgBoxResult.Yes Then Exit Sub
+        For Each Satir As DataGridViewRow In dgvOgrenci.SelectedRows
+            If Not Satir.IsNewRow Then dgvOgrenci.Rows.Remove(Satir)
+        Next
+        Call sbOgrenciKaydet()
+        Call sbSinifYenile(True)
+    End Sub
+
+    Private Sub SecimYap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TümünüSeçToolStripMenuItem.Click, SeçimiTemizleToolStripMenuItem.Click, SeçimiTersineÇevirToolStripMenuItem.Click
+        For Each Satir As DataGridViewRow In dgvOgrenci.Rows
+            If Satir.IsNewRow Then Continue For
+            If sender Is TümünüSeçToolStripMenuItem Then Satir.Selected = True
+            If sender Is SeçimiTemizleToolStripMenuItem Then Satir.Selected = False
+            If sender Is SeçimiTersineÇevirToolStripMenuItem Then Satir.Selected = Not Satir.Selected
+        Next
+        lblDurum.Text = "Listelenen Öğrenci Sayısı: " & dgvOgrenci.Rows.Count & " Seçilen Kayıt Sayısı: " & dgvOgrenci.SelectedRows.Count
+    End Sub
+
+    Private Sub dgvOgrenci_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvOgrenci.CellContentClick
+        ' Only the Resim cell of a student: the picked image goes in and is saved.
+        If e.RowIndex < 0 OrElse e.ColumnIndex <> dgvOgrenci.Columns("Resim").Index Then Exit Sub
+        If ofdOgrenci.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        Call sbResimEkle(ofdOgrenci.FileName, e.RowIndex)
+        Call sbOgrenciKaydet()
+    End Sub
+
+    Private Sub TopluResimEkleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopluResimEkleToolStripMenuItem.Click
+        ' Each listed student gets the file in the folder named after his number.
+        If fbdOgrenci.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        Me.Cursor = Cursors.WaitCursor
+        For Each Satir As DataGridViewRow In dgvOgrenci.Rows
+            If Satir.IsNewRow OrElse IsDBNull(Satir.Cells("no").Value) Then Continue For
+            For Each Dosya As String In System.IO.Directory.GetFiles(fbdOgrenci.SelectedPath, Satir.Cells("no").Value & ".*")
+                Call sbResimEkle(Dosya, Satir.Index)
+            Next
+        Next
+        Call sbOgrenciKaydet()
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub ResimSil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TümünüToolStripMenuItem.Click, SeçiliResmiToolStripMenuItem.Click
+        For Each Satir As DataGridViewRow In dgvOgrenci.Rows
+            If Satir.IsNewRow Then Continue For
+            If sender Is TümünüToolStripMenuItem Or Satir.Selected Then Satir.Cells("Resim").Value = DBNull.Value
+        Next
+        Call sbOgrenciKaydet()
+    End Sub
+
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+        frmOkullar.ShowDialog(Me)
+    End Sub
+
+    Private Sub ExceldenAl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExceldenAl.Click
+        Me.Enabled = False
+        frmExcel.Show(Me)
+    End Sub
+
+    Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton10.Click
+        Me.Enabled = False
+        frmRaporOgrenci.Show(Me)
     End Sub
 
 End Class

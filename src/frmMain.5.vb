@@ -214,4 +214,256 @@ Partial Public Class frmMain
     Private Sub Panel1_SizeChanged(sender As System.Object, e As System.EventArgs) Handles Panel1.SizeChanged
 
     End Sub
+
+    'Seçimin bittiği kare
+    Dim SecimSonSatir As Integer
+    Dim SecimSonSutun As Integer
+
+    Sub sbFormListesi()
+        ' cmbFormAdi holds the names and FormIdDizi the Ids at the same index.
+        Sorgu = "Select Id, form_adi from Formlar order by form_adi"
+        sdaGenel = New SqlDataAdapter(Sorgu, Baglanti)
+        dsGenel = New DataSet
+        sdaGenel.Fill(dsGenel)
+        cmbFormAdi.Items.Clear()
+        ReDim FormIdDizi(dsGenel.Tables(0).Rows.Count)
+        For i = 1 To dsGenel.Tables(0).Rows.Count
+            cmbFormAdi.Items.Add("" & dsGenel.Tables(0).Rows(i - 1).Item("form_adi"))
+            FormIdDizi(i - 1) = dsGenel.Tables(0).Rows(i - 1).Item("Id")
+        Next
+    End Sub
+
+    Private Sub sbFormAc(ByVal sFormId As Long)
+        Call sbFormListesi()
+        cmbFormAdi.SelectedIndex = Array.IndexOf(FormIdDizi, sFormId)
+    End Sub
+
+    Private Sub cmbFormAdi_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFormAdi.SelectedIndexChanged
+        ' "Bekle": the form stays as it is drawn (Farklı Kaydet).
+        If cmbFormAdi.SelectedIndex = -1 Or cmbFormAdi.Tag = "Bekle" Then Exit Sub
+        Me.Cursor = Cursors.WaitCursor
+        Call sbFormYukle()
+        Call sbKareCiz()
+        Call sbAlanCiz()
+        SecimSatir = 0
+        SecimSutun = 0
+        Button1.Visible = False
+        Call sbSecimCiz(0, 0, 0, 0)
+        Call sbNavGoster()
+        FormAcildi = True
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub picForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picForm.Click, picIzgara.Click, picAlan.Click, picSecim.Click
+        ' The four pictures lie on each other at 0,0, so the mouse point is the same in each.
+        If MyKareTable Is Nothing Or Not TypeOf e Is MouseEventArgs Then Exit Sub
+        Dim Nokta As Point = CType(e, MouseEventArgs).Location
+        Dim Kare As DataRow = Nothing
+        For Each Satir As DataRow In MyKareTable.Rows
+            If Nokta.X >= Satir("X") And Nokta.X < Satir("X") + 0.4233 * MyPixelPerCmX And Nokta.Y >= Satir("Y") And Nokta.Y < Satir("Y") + 0.4233 * MyPixelPerCmY Then Kare = Satir
+        Next
+        If Kare Is Nothing Then Exit Sub
+        Dim Bitti As Boolean = False
+        If SecimSatir = 0 Or Button1.Visible Then
+            ' First click: the selection starts here.
+            SecimSatir = Kare("SatirNo")
+            SecimSutun = Kare("SutunNo")
+            SecimSonSatir = SecimSatir
+            SecimSonSutun = SecimSutun
+            Button1.Visible = False
+        Else
+            ' Second click: the selection ends here.
+            SecimSonSatir = Math.Max(SecimSatir, CInt(Kare("SatirNo")))
+            SecimSonSutun = Math.Max(SecimSutun, CInt(Kare("SutunNo")))
+            SecimSatir = Math.Min(SecimSatir, CInt(Kare("SatirNo")))
+            SecimSutun = Math.Min(SecimSutun, CInt(Kare("SutunNo")))
+            Bitti = True
+        End If
+        sbKareBul(SecimSatir, SecimSutun)
+        Dim Alan As New Rectangle(SonKareX, SonKareY, (0.4233 * (SecimSonSutun - SecimSutun) + 0.3) * MyPixelPerCmX, (0.4233 * (SecimSonSatir - SecimSatir) + 0.3) * MyPixelPerCmY)
+        Call sbSecimCiz(Alan.X, Alan.Y, Alan.Width, Alan.Height)
+        If Bitti Then
+            ' Button1 lies over the finished selection; clicking it makes the field.
+            Button1.SetBounds(Alan.X, Alan.Y, Alan.Width, Alan.Height)
+            Button1.Visible = True
+            Button1.BringToFront()
+        End If
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A new field on the selected squares, with the defaults that the start-up migrations give.
+        Dim Yeni As Integer = dgvAlanlar.Rows.Add()
+        dgvAlanlar.Item("AlanNo", Yeni).Value = Yeni + 1
+        dgvAlanlar.Item("AlanTuru", Yeni).Value = 0
+        dgvAlanlar.Item("AlanAdi", Yeni).Value = ""
+        dgvAlanlar.Item("IlkSatir", Yeni).Value = SecimSatir
+        dgvAlanlar.Item("IlkSutun", Yeni).Value = SecimSutun
+        dgvAlanlar.Item("SatirSayisi", Yeni).Value = SecimSonSatir - SecimSatir + 1
+        dgvAlanlar.Item("SutunSayisi", Yeni).Value = SecimSonSutun - SecimSutun + 1
+        dgvAlanlar.Item("Degerler", Yeni).Value = ""
+        dgvAlanlar.Item("SatirdanOku", Yeni).Value = "Hayir"
+        dgvAlanlar.Item("Baslik", Yeni).Value = ""
+        dgvAlanlar.Item("FontName", Yeni).Value = "Arial"
+        dgvAlanlar.Item("FontSize", Yeni).Value = 10
+        dgvAlanlar.Item("FontBold", Yeni).Value = "Hayir"
+        dgvAlanlar.Item("Logo", Yeni).Value = ""
+        dgvAlanlar.Item("MetinAlan", Yeni).Value = ""
+        dgvAlanlar.Item("IlkNumara", Yeni).Value = 0
+        dgvAlanlar.Item("GolgeKaydir", Yeni).Value = 0
+        dgvAlanlar.Item("BaslikFontName", Yeni).Value = "Arial"
+        dgvAlanlar.Item("BaslikFontSize", Yeni).Value = 10
+        dgvAlanlar.Item("BaslikFontBold", Yeni).Value = "Hayir"
+        dgvAlanlar.ClearSelection()
+        dgvAlanlar.CurrentCell = dgvAlanlar.Item("AlanAdi", Yeni)
+        dgvAlanlar.Rows(Yeni).Selected = True
+        SecimSatir = 0
+        SecimSutun = 0
+        Button1.Visible = False
+        Call sbSecimCiz(0, 0, 0, 0)
+        Call sbAlanCiz()
+        Call sbNavGoster()
+    End Sub
+
+    Private Sub cmdAlanDuzenle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAlanDuzenle.Click
+        If dgvAlanlar.CurrentCell Is Nothing Then Exit Sub
+        dgvAlanlar.BeginEdit(True)
+    End Sub
+
+    Private Sub dgvAlanlar_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvAlanlar.CellContentClick
+        If e.RowIndex < 0 Then Exit Sub
+        dgvAlanlar.CurrentCell = dgvAlanlar.Item(e.ColumnIndex, e.RowIndex)
+        Call sbAlanCiz()
+        Call sbNavGoster()
+    End Sub
+
+    Private Sub cmdTasi2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdYukariTasi2.Click, cmdAsagiTasi2.Click, cmdSolaTasi2.Click, cmdSagaTasi2.Click
+        ' The current field moves one square, never off the grid.
+        If dgvAlanlar.CurrentRow Is Nothing Then Exit Sub
+        Dim Satir As Integer = dgvAlanlar.CurrentRow.Cells("IlkSatir").Value
+        Dim Sutun As Integer = dgvAlanlar.CurrentRow.Cells("IlkSutun").Value
+        If sender Is cmdYukariTasi2 Then Satir -= 1
+        If sender Is cmdAsagiTasi2 Then Satir += 1
+        If sender Is cmdSolaTasi2 Then Sutun -= 1
+        If sender Is cmdSagaTasi2 Then Sutun += 1
+        If Satir < 1 Or Sutun < 1 Or Satir + dgvAlanlar.CurrentRow.Cells("SatirSayisi").Value - 1 > MyKareSatirSayisi Or Sutun + dgvAlanlar.CurrentRow.Cells("SutunSayisi").Value - 1 > MyKareSutunSayisi Then Exit Sub
+        dgvAlanlar.CurrentRow.Cells("IlkSatir").Value = Satir
+        dgvAlanlar.CurrentRow.Cells("IlkSutun").Value = Sutun
+        Call sbAlanCiz()
+        Call sbNavGoster()
+    End Sub
+
+    Private Sub cmdAlanSil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAlanSil.Click
+        For Each Satir As DataGridViewRow In dgvAlanlar.SelectedRows
+            dgvAlanlar.Rows.Remove(Satir)
+        Next
+        For i = 1 To dgvAlanlar.Rows.Count
+            dgvAlanlar.Item("AlanNo", i - 1).Value = i
+        Next
+        Call sbAlanCiz()
+        Call sbNavGoster()
+    End Sub
+
+    Private Sub cmdFormKaydet_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFormKaydet.ButtonClick
+        If cmbFormAdi.SelectedIndex = -1 Then Exit Sub
+        Call sbFormKaydet()
+    End Sub
+
+    Private Sub mnuFormFarkliKaydet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFormFarkliKaydet.Click
+        If cmbFormAdi.SelectedIndex = -1 Then Exit Sub
+        Dim FormAdi As String = InputBox("Formun yeni adını yazınız.", "Farklı Kaydet", cmbFormAdi.Text)
+        If FormAdi.Length = 0 Then Exit Sub
+        Sorgu = "Insert into Formlar (form_adi, boyut, yatay, Genislik, Yukseklik) Select @form_adi, boyut, yatay, Genislik, Yukseklik from Formlar where Id=@Id"
+        Dim MyKmt As New SqlCommand(Sorgu, Baglanti)
+        MyKmt.Parameters.AddWithValue("@form_adi", FormAdi)
+        MyKmt.Parameters.AddWithValue("@Id", FormIdDizi(cmbFormAdi.SelectedIndex))
+        MyKmt.ExecuteNonQuery()
+        MyKmt = New SqlCommand("Select max(Id) from Formlar", Baglanti)
+        Dim YeniId As Long = MyKmt.ExecuteScalar()
+        ' The drawn fields stay and are saved under the new form.
+        cmbFormAdi.Tag = "Bekle"
+        Call sbFormAc(YeniId)
+        cmbFormAdi.Tag = ""
+        Call sbFormKaydet()
+    End Sub
+
+    Private Sub cmdFormEkle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFormEkle.Click
+        Dim FormAdi As String = InputBox("Eklemek istediğiniz formun adını yazınız.", "Form Ekleme")
+        If FormAdi.Length = 0 Then Exit Sub
+        Dim Boyut As String = Trim(InputBox("Formun boyutunu yazınız (A4, A5 veya Özel).", "Form Ekleme", "A4"))
+        Dim Yatay As String = "Hayir"
+        Dim Genislik As Integer = 0
+        Dim Yukseklik As Integer = 0
+        If Boyut = "A5" Then
+            If MsgBox("Form yatay olsun mu?", MsgBoxStyle.YesNo, "Form Ekleme") = MsgBoxResult.Yes Then Yatay = "Evet"
+        ElseIf Boyut = "Özel" Then
+            Genislik = Val(InputBox("Formun genişliğini mm olarak yazınız.", "Form Ekleme", "210"))
+            Yukseklik = Val(InputBox("Formun yüksekliğini mm olarak yazınız.", "Form Ekleme", "297"))
+            If Genislik <= 0 Or Yukseklik <= 0 Then Exit Sub
+        ElseIf Boyut <> "A4" Then
+            MsgBox("Boyut A4, A5 veya Özel olmalıdır.", MsgBoxStyle.OkOnly, "Uyarı")
+            Exit Sub
+        End If
+        Sorgu = "Insert into Formlar (form_adi, boyut, yatay, Genislik, Yukseklik) values (@form_adi, @boyut, @yatay, @Genislik, @Yukseklik)"
+        Dim MyKmt As New SqlCommand(Sorgu, Baglanti)
+        MyKmt.Parameters.AddWithValue("@form_adi", FormAdi)
+        MyKmt.Parameters.AddWithValue("@boyut", Boyut)
+        MyKmt.Parameters.AddWithValue("@yatay", Yatay)
+        MyKmt.Parameters.AddWithValue("@Genislik", Genislik)
+        MyKmt.Parameters.AddWithValue("@Yukseklik", Yukseklik)
+        MyKmt.ExecuteNonQuery()
+        MyKmt = New SqlCommand("Select max(Id) from Formlar", Baglanti)
+        Call sbFormAc(MyKmt.ExecuteScalar())
+    End Sub
+
+    Private Sub cmdFormSil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFormSil.Click
+        If cmbFormAdi.SelectedIndex = -1 Then Exit Sub
+        If MsgBox(cmbFormAdi.Text & " formunu silmek istediğinize emin misiniz?", MsgBoxStyle.YesNo, "Uyarı") <> MsgBoxResult.Yes Then Exit Sub
+        Dim MyKmt As New SqlCommand("Delete from Alanlar where form_id=@Id", Baglanti)
+        MyKmt.Parameters.AddWithValue("@Id", FormIdDizi(cmbFormAdi.SelectedIndex))
+        MyKmt.ExecuteNonQuery()
+        MyKmt = New SqlCommand("Delete from Formlar where Id=@Id", Baglanti)
+        MyKmt.Parameters.AddWithValue("@Id", FormIdDizi(cmbFormAdi.SelectedIndex))
+        MyKmt.ExecuteNonQuery()
+        FormAcildi = False
+        MyKareTable = Nothing
+        dgvAlanlar.Rows.Clear()
+        picForm.Image = Nothing
+        picIzgara.Image = Nothing
+        picAlan.Image = Nothing
+        picSecim.Image = Nothing
+        Button1.Visible = False
+        Call sbNavGoster()
+        Call sbFormListesi()
+    End Sub
+
+    Private Sub TabPage2_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabPage2.Leave
+        If FormAcildi = False Or cmbFormAdi.SelectedIndex = -1 Then Exit Sub
+        If MsgBox("Formda yaptığınız değişiklikler kaydedilsin mi?", MsgBoxStyle.YesNo, "Uyarı") = MsgBoxResult.Yes Then Call sbFormKaydet()
+    End Sub
+
+    Private Sub cmbFormRenk_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFormRenk.SelectedIndexChanged
+        If cmbFormRenk.SelectedIndex = -1 Then Exit Sub
+        SaveSetting("FormMatik", "Ayarlar", "Renk", cmbFormRenk.SelectedItem)
+        Call sbRenkAyarla(cmbFormRenk.SelectedItem)
+    End Sub
+
+    Private Sub mnuFormAdi_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFormAdi.CheckedChanged
+        My.Settings.FormBasligiYaz = mnuFormAdi.Checked
+        My.Settings.Save()
+    End Sub
+
+    Private Sub cmdFormYazdir_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFormYazdir.ButtonClick
+        ' The page is the form's size: its pixels are hundredths of an inch.
+        If cmbFormAdi.SelectedIndex = -1 Then Exit Sub
+        pdRapor.DefaultPageSettings.PaperSize = New PaperSize(cmbFormAdi.Text, picForm.Width, picForm.Height)
+        pdRapor.DefaultPageSettings.Margins = New Margins(5, 5, 5, 5)
+        pdRapor.DefaultPageSettings.Landscape = False
+        myPrintableAreaHeight = pdRapor.DefaultPageSettings.Bounds.Height
+        myPrintableAreaWidth = pdRapor.DefaultPageSettings.Bounds.Width
+        PDC.Visible = True
+        ppdRapor.Document = pdRapor
+        ppdRapor.WindowState = FormWindowState.Maximized
+        ppdRapor.ShowDialog(Me)
+    End Sub
+
 End Class

@@ -209,6 +209,7 @@ Partial Public Class frmRaporOgrenci
         Dim Tablo As New DataTable
         Data.Fill(Tablo)
         dgvRapor.DataSource = Tablo
+        sbResimSutunu(dgvRapor, Tablo)
     End Sub
 
     Private Sub cmdRapor_Click(sender As System.Object, e As System.EventArgs) Handles cmdRapor.Click
@@ -240,8 +241,8 @@ Partial Public Class frmRaporOgrenci
         pdRapor.DefaultPageSettings.Margins = New Margins(5, 5, 5, 5)
         pdRapor.DefaultPageSettings.Landscape = False
         ' PrintPage sizes the watermark grid and the page-break limit from these stored values.
-        myPrintableAreaHeight = pdRapor.DefaultPageSettings.PrintableArea.Height
-        myPrintableAreaWidth = pdRapor.DefaultPageSettings.PrintableArea.Width
+        myPrintableAreaHeight = pdRapor.DefaultPageSettings.Bounds.Height
+        myPrintableAreaWidth = pdRapor.DefaultPageSettings.Bounds.Width
         'Yazıcı Önizlemesi denetimine yenilenmiş belgeyi ata 
         ppdRapor.Document = Nothing
         ppdRapor.Refresh()

@@ -56,8 +56,8 @@ Partial Public Class frmRaporOgrenci
                 pdMevcut.DefaultPageSettings.Margins = New Margins(5, 5, 5, 5)
                 pdMevcut.DefaultPageSettings.Landscape = False
 
-                myPrintableAreaHeight = pdRapor.DefaultPageSettings.PrintableArea.Height
-                myPrintableAreaWidth = pdRapor.DefaultPageSettings.PrintableArea.Width
+                myPrintableAreaHeight = pdMevcut.DefaultPageSettings.Bounds.Height
+                myPrintableAreaWidth = pdMevcut.DefaultPageSettings.Bounds.Width
 
                 ppdRapor.Document = Nothing
 

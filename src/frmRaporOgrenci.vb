@@ -95,8 +95,103 @@ Partial Public Class frmRaporOgrenci
     End Sub
 
 
-    Private Sub frmRaporOgrenci_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub frmRaporOgrenci_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' Turns the main window back on when this screen closes.
         My.Forms.frmMain.Enabled = True
+    End Sub
+
+    Private Sub frmRaporOgrenci_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' One checkable row per school, class and section that has students.
+        Sorgu = "Select distinct okul_kodu, sinif, sube from Ogrenciler order by okul_kodu, sinif, sube"
+        sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
+        dsGenel = New DataSet
+        sdaGenel.Fill(dsGenel)
+        For Each Satir As DataRow In dsGenel.Tables(0).Rows
+            Dim li As ListViewItem = lstSiniflar.Items.Add("" & Satir("okul_kodu"))
+            li.SubItems.Add("" & Satir("sinif"))
+            li.SubItems.Add("" & Satir("sube"))
+        Next
+
+        Sorgu = "Select Id, form_adi from Formlar order by form_adi"
+        sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
+        dsGenel = New DataSet
+        sdaGenel.Fill(dsGenel)
+        cmbFormAdi.DisplayMember = "form_adi"
+        cmbFormAdi.ValueMember = "Id"
+        cmbFormAdi.DataSource = dsGenel.Tables(0)
+
+        trbYatay.Value = My.Settings.YatayKaydirma
+        trbDusey.Value = My.Settings.DuseyKaydirma
+        trbYatay_Scroll(trbYatay, EventArgs.Empty)
+        trbDusey_Scroll(trbDusey, EventArgs.Empty)
+
+        PDB = New ToolStripButton("Yazdır")
+        PDC = New ToolStripComboBox
+        PDC.Items.Add("Renkli")
+        PDC.Items.Add("Gri Tonlamalı")
+        PDC.SelectedIndex = 0
+        PDC.DropDownStyle = ComboBoxStyle.DropDownList
+        fncOnizlemeAraclari(ppdRapor).Items.Add(PDB)
+        fncOnizlemeAraclari(ppdRapor).Items.Add(PDC)
+    End Sub
+
+    Private Sub lstSiniflar_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSiniflar.SelectedIndexChanged
+        ' The students of the checked classes.
+        sbSorgula()
+        cmbFormAdi.Enabled = dgvRapor.Rows.Count > 0
+    End Sub
+
+    Private Sub SinifSecimi_Click(sender As Object, e As EventArgs) Handles TümünüSeçToolStripMenuItem.Click, SeçimiKaldırToolStripMenuItem.Click, TersineÇevirToolStripMenuItem.Click
+        For Each li As ListViewItem In lstSiniflar.Items
+            If sender Is TümünüSeçToolStripMenuItem Then li.Checked = True
+            If sender Is SeçimiKaldırToolStripMenuItem Then li.Checked = False
+            If sender Is TersineÇevirToolStripMenuItem Then li.Checked = Not li.Checked
+        Next
+        lstSiniflar_SelectedIndexChanged(sender, e)
+    End Sub
+
+    Private Sub cmdOptik_Click(sender As Object, e As EventArgs) Handles cmdOptik.Click
+        ' One form per selected student: the coding only, or the whole form.
+        If dgvRapor.SelectedRows.Count = 0 Then
+            MsgBox("Lütfen optik formu yazdırılacak öğrencileri seçiniz.", MsgBoxStyle.OkOnly, "Uyarı")
+            Exit Sub
+        End If
+        If chkPdf.Checked Then
+            If chkKodlama.Checked Then sbKodlamaPdf() Else sbOptikPdf()
+            Exit Sub
+        End If
+
+        Dim Belge As PrintDocument = If(chkKodlama.Checked, pdKodlama, pdOptik)
+        Dim Aralik As Double = If(chkKodlama.Checked, Convert.ToDouble(txtAralik.Value), 4.233)
+        Sorgu = "Select * from Formlar where Id=@Id"
+        sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
+        sdaGenel.SelectCommand.Parameters.AddWithValue("@Id", cmbFormAdi.SelectedValue)
+        dsGenel = New DataSet
+        sdaGenel.Fill(dsGenel)
+        Belge.DefaultPageSettings.Landscape = False
+        If dsGenel.Tables(0).Rows(0).Item("boyut").ToString = "A4" Then
+            Belge.DefaultPageSettings.PaperSize = New PaperSize("A4", 827, 1169)
+            MyBarkodSayisi = 65
+        ElseIf dsGenel.Tables(0).Rows(0).Item("boyut").ToString = "A5" Then
+            Belge.DefaultPageSettings.PaperSize = New PaperSize("A5", 583, 827)
+            Belge.DefaultPageSettings.Landscape = dsGenel.Tables(0).Rows(0).Item("yatay").ToString = "Evet"
+            MyBarkodSayisi = If(Belge.DefaultPageSettings.Landscape, 30, 45)
+        Else
+            ' Genislik and Yukseklik are millimetres; the paper counts hundredths of an inch.
+            Belge.DefaultPageSettings.PaperSize = New PaperSize("Özel", CInt(dsGenel.Tables(0).Rows(0).Item("Genislik") / 0.254), CInt(dsGenel.Tables(0).Rows(0).Item("Yukseklik") / 0.254))
+            MyBarkodSayisi = Math.Round((dsGenel.Tables(0).Rows(0).Item("Yukseklik") - 1.7) / Aralik, 0) - 1
+        End If
+        Belge.DefaultPageSettings.Margins = New Margins(5, 5, 5, 5)
+        myPrintableAreaHeight = Belge.DefaultPageSettings.Bounds.Height
+        myPrintableAreaWidth = Belge.DefaultPageSettings.Bounds.Width
+
+        SonSatir = 1
+        MyFormSayisi = 0
+        MySonRaporTuru = If(chkKodlama.Checked, "Kodlama", "Optik")
+        ppdRapor.Document = Nothing
+        PDC.Visible = True
+        ppdRapor.Document = Belge
+        ppdRapor.WindowState = FormWindowState.Maximized
+        ppdRapor.ShowDialog(Me)
     End Sub
 End Class

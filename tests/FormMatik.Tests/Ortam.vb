@@ -1,0 +1,138 @@
+' Testlerin ortamı: her test kendi veritabanıyla SQL Server yerine geçeni başlatır, formları
+' My.Application'ın yaptığı gibi tek bir arayüz iş parçacığında açar ve açılan iletileri yanıtlar.
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+
+Public Class Ortam
+    Implements IDisposable
+
+    Public Shared ReadOnly Kok As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../.."))
+    Private ReadOnly Sunucu As Process
+    Public ReadOnly Klasor As String = Path.Combine(Path.GetTempPath(), "formmatik-test-" & Guid.NewGuid.ToString("N"))
+    Public ReadOnly BaglantiCumlesi As String
+
+    Public Sub New()
+        Directory.CreateDirectory(Klasor)
+        Dim Dinleyici As New TcpListener(IPAddress.Loopback, 0)
+        Dinleyici.Start()
+        Dim Port As Integer = CType(Dinleyici.LocalEndpoint, IPEndPoint).Port
+        Dinleyici.Stop()
+        Dim Bilgi As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""", Path.Combine(Kok, "stubs/SqlServerStandIn/bin/Release/net10.0/SqlServerStandIn.dll"), Port, Path.Combine(Klasor, "FormMatik.db"), Path.Combine(Kok, "src/Veritabani.sql")))
+        Bilgi.UseShellExecute = False
+        Bilgi.RedirectStandardOutput = True
+        Sunucu = Process.Start(Bilgi)
+        Sunucu.StandardOutput.ReadLine()
+        BaglantiCumlesi = "Data Source=127.0.0.1," & Port & ";Initial Catalog=FormMatik;User ID=sa;Password=FormMatik;Encrypt=False;Pooling=False"
+        SaveSetting("FormMatik", "Settings", "SonOkulKodu", "")
+        SaveSetting("FormMatik", "Ayarlar", "Renk", "")
+    End Sub
+
+    ' Programın bağlantısı bu testin sunucusuna gider.
+    Public Sub Baglan()
+        If Module1.Baglanti.State <> ConnectionState.Closed Then Module1.Baglanti.Close()
+        Module1.Baglanti = New SqlConnection(BaglantiCumlesi)
+    End Sub
+
+    Public Function Sorgula(ByVal Sql As String) As DataTable
+        Using B As New SqlConnection(BaglantiCumlesi)
+            Dim Tablo As New DataTable
+            Dim Da As New SqlDataAdapter(Sql, B)
+            Da.Fill(Tablo)
+            Return Tablo
+        End Using
+    End Function
+
+    Public Sub Calistir(ByVal Sql As String, ParamArray Degerler() As Object)
+        Using B As New SqlConnection(BaglantiCumlesi)
+            B.Open()
+            Dim K As New SqlCommand(Sql, B)
+            For i As Integer = 0 To Degerler.Length - 1
+                K.Parameters.AddWithValue("@p" & i, Degerler(i))
+            Next
+            K.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ' İki okul; her birinde iki sınıfın öğrencileri.
+    Public Sub OrnekVeri()
+        Calistir("CREATE TABLE Okullar (Id INT NOT NULL IDENTITY, okul_kodu NVARCHAR (50)  NULL, okul_adi NVARCHAR (MAX) NULL, PRIMARY KEY CLUSTERED (Id ASC))")
+        Calistir("Alter table Ogrenciler add okul_kodu varchar(20) null")
+        Calistir("Insert into Okullar (okul_kodu, okul_adi) values ('100', 'Atatürk Lisesi')")
+        Calistir("Insert into Okullar (okul_kodu, okul_adi) values ('200', 'Cumhuriyet Ortaokulu')")
+        Dim Ogrenciler(,) As Object = {{"100", 1, "Ayşe Yılmaz", "9", "A"}, {"100", 2, "Mehmet Kaya", "9", "A"}, {"100", 3, "Zeynep Ak", "10", "B"},
+                                       {"200", 11, "Ali Demir", "5", "C"}, {"200", 12, "Ayten Er", "6", "D"}}
+        For i As Integer = 0 To Ogrenciler.GetLength(0) - 1
+            Calistir("Insert into Ogrenciler (okul_kodu, no, adisoyadi, sinif, sube) values (@p0, @p1, @p2, @p3, @p4)", Ogrenciler(i, 0), Ogrenciler(i, 1), Ogrenciler(i, 2), Ogrenciler(i, 3), Ogrenciler(i, 4))
+        Next
+    End Sub
+
+    ' Bir işi kendi arayüz iş parçacığında yapar; hatası testin hatası olur.
+    Public Shared Sub Arayuzde(ByVal Is_ As Action)
+        Dim Hata As Exception = Nothing
+        Dim T As New Thread(Sub()
+                                Try
+                                    Is_()
+                                Catch ex As Exception
+                                    Hata = ex
+                                Finally
+                                    For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                        F.Dispose()
+                                    Next
+                                End Try
+                            End Sub)
+        T.SetApartmentState(ApartmentState.STA)
+        T.Start()
+        If Not T.Join(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("Arayüz işi bitmedi.")
+        If Hata IsNot Nothing Then Throw New Exception(Hata.Message, Hata)
+    End Sub
+
+    ' Ana pencere, My.Application'ın yaptığı gibi: varsayılan örnek, gösterilir ve yüklenir.
+    Public Function AnaPencere() As frmMain
+        Baglan()
+        Dim F As frmMain = Global.FormMatik.My.MyProject.Forms.frmMain
+        F.Show()
+        Application.DoEvents()
+        Return F
+    End Function
+
+    ' Açılacak kalıcı pencereleri sırayla yanıtlar: yazılacak metin (yoksa Nothing) ve basılacak düğme.
+    Public Shared Sub Yanitla(ByVal ParamArray Yanitlar() As String)
+        Dim Sira As New Queue(Of String)(Yanitlar)
+        Dim Zamanlayici As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Zamanlayici.Tick, Sub()
+                                         If Sira.Count = 0 Then Zamanlayici.Stop() : Exit Sub
+                                         For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                             If Not F.Modal OrElse Not F.Visible Then Continue For
+                                             Dim Parca() As String = Sira.Dequeue().Split("|"c)
+                                             If Parca.Length > 1 Then
+                                                 Dim Kutu As Control = Kontroller(F).FirstOrDefault(Function(k) TypeOf k Is TextBox)
+                                                 Kutu.Text = Parca(0)
+                                             End If
+                                             Dim Dugme As Button = Kontroller(F).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Parca(Parca.Length - 1))
+                                             Dugme.PerformClick()
+                                             Exit Sub
+                                         Next
+                                     End Sub
+        Zamanlayici.Start()
+    End Sub
+
+    Public Shared Function Kontroller(ByVal Ust As Control) As IEnumerable(Of Control)
+        Dim Liste As New List(Of Control)
+        For Each K As Control In Ust.Controls
+            Liste.Add(K)
+            Liste.AddRange(Kontroller(K))
+        Next
+        Return Liste
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Module1.Baglanti.State <> ConnectionState.Closed Then Module1.Baglanti.Close()
+        Try
+            Sunucu.Kill()
+        Catch
+        End Try
+    End Sub
+End Class
