@@ -84,16 +84,17 @@ Module Module1
         Return Araclar
     End Function
 
-    Public Sub sbResimSutunu(ByVal dgv As DataGridView, ByVal Tablo As DataTable)
-        ' Mono makes no grid column for image bytes; the resim column is put where Windows puts it.
+    Public Sub sbResimSutunu(ByVal dgv As DataGridView, ByVal Tablo As DataTable, ByVal Ad As String)
+        ' Mono makes no grid column for image bytes; the resim column is put where Windows puts it,
+        ' under the name that the form's code reads (Mono compares column names case by case).
         If Not Tablo.Columns.Contains("resim") Then Exit Sub
-        If dgv.Columns.Contains("resim") AndAlso dgv.Columns("resim").Index = Tablo.Columns("resim").Ordinal Then Exit Sub
-        If dgv.Columns.Contains("resim") Then dgv.Columns.Remove("resim")
+        If dgv.Columns.Contains(Ad) AndAlso dgv.Columns(Ad).Index = Tablo.Columns("resim").Ordinal Then Exit Sub
+        If dgv.Columns.Contains(Ad) Then dgv.Columns.Remove(Ad)
         Dim Sutun As New DataGridViewImageColumn
         Sutun.CellTemplate = New ResimHucresi
-        Sutun.Name = "resim"
+        Sutun.Name = Ad
         Sutun.DataPropertyName = "resim"
-        Sutun.HeaderText = "resim"
+        Sutun.HeaderText = Ad
         Sutun.ImageLayout = DataGridViewImageCellLayout.Zoom
         dgv.Columns.Insert(Tablo.Columns("resim").Ordinal, Sutun)
     End Sub

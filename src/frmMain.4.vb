@@ -366,7 +366,7 @@ Partial Public Class frmMain
         ' Auto-sizing is off while the columns are made (Mono sizes cells that are not made yet).
         dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgvOgrenci.DataSource = dsOgrenci.Tables("Ogrenciler").DefaultView
-        Call sbResimSutunu(dgvOgrenci, dsOgrenci.Tables("Ogrenciler"))
+        Call sbResimSutunu(dgvOgrenci, dsOgrenci.Tables("Ogrenciler"), "Resim")
         dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
         lblDurum.Text = "Listelenen Öğrenci Sayısı: " & dgvOgrenci.Rows.Count & " Seçilen Kayıt Sayısı: " & dgvOgrenci.SelectedRows.Count
@@ -518,7 +518,7 @@ Partial Public Class frmMain
         ' Auto-sizing is off while the columns are made (Mono sizes cells that are not made yet).
         dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
         dgvOgrenci.DataSource = dsOgrenci.Tables("Ogrenciler").DefaultView
-        Call sbResimSutunu(dgvOgrenci, dsOgrenci.Tables("Ogrenciler"))
+        Call sbResimSutunu(dgvOgrenci, dsOgrenci.Tables("Ogrenciler"), "Resim")
         Call sbSutunBasliklari()
         dgvOgrenci.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
 
@@ -607,10 +607,10 @@ L0:
         YeniOrnek = New Bitmap(CInt(Oran * Ornek.Width), CInt(Oran * Ornek.Height))
         Grafik = Graphics.FromImage(YeniOrnek)
         Grafik.DrawImage(Ornek, 0, 0, (Oran * Ornek.Width), (Oran * Ornek.Height))
-        ' The cell is found by the "Resim" column name, not by position; the column holds image bytes.
+        ' The student's row gets the image bytes, which the reports decode.
         Dim Akis As New System.IO.MemoryStream
         YeniOrnek.Save(Akis, ImageFormat.Png)
-        dgvOgrenci.Rows(sSatirNo).Cells("Resim").Value = Akis.ToArray
+        CType(dgvOgrenci.Rows(sSatirNo).DataBoundItem, DataRowView).Row("resim") = Akis.ToArray
     End Sub
 
     Private Sub cmbOkul_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOkul.SelectedIndexChanged
@@ -635,7 +635,7 @@ L0:
         If dgvOgrenci.SelectedRows.Count = 0 Then Exit Sub
         If MsgBox("Seçili " & dgvOgrenci.SelectedRows.Count & " öğrenciyi silmek istediğinize emin misiniz?", MsgBoxStyle.YesNo, "Uyarı") <> MsgBoxResult.Yes Then Exit Sub
         For Each Satir As DataGridViewRow In dgvOgrenci.SelectedRows
-            If Not Satir.IsNewRow Then dgvOgrenci.Rows.Remove(Satir)
+            If Not Satir.IsNewRow Then CType(Satir.DataBoundItem, DataRowView).Row.Delete()
         Next
         Call sbOgrenciKaydet()
         Call sbSinifYenile(True)
@@ -676,7 +676,7 @@ L0:
     Private Sub ResimSil_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TümünüToolStripMenuItem.Click, SeçiliResmiToolStripMenuItem.Click
         For Each Satir As DataGridViewRow In dgvOgrenci.Rows
             If Satir.IsNewRow Then Continue For
-            If sender Is TümünüToolStripMenuItem Or Satir.Selected Then Satir.Cells("Resim").Value = DBNull.Value
+            If sender Is TümünüToolStripMenuItem Or Satir.Selected Then CType(Satir.DataBoundItem, DataRowView).Row("resim") = DBNull.Value
         Next
         Call sbOgrenciKaydet()
     End Sub

@@ -209,7 +209,7 @@ Partial Public Class frmRaporOgrenci
         Dim Tablo As New DataTable
         Data.Fill(Tablo)
         dgvRapor.DataSource = Tablo
-        sbResimSutunu(dgvRapor, Tablo)
+        sbResimSutunu(dgvRapor, Tablo, "resim")
     End Sub
 
     Private Sub cmdRapor_Click(sender As System.Object, e As System.EventArgs) Handles cmdRapor.Click

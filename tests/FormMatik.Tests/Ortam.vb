@@ -22,9 +22,21 @@ Public Class Ortam
         Dinleyici.Stop()
         Dim Bilgi As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""", Path.Combine(Kok, "stubs/SqlServerStandIn/bin/Release/net10.0/SqlServerStandIn.dll"), Port, Path.Combine(Klasor, "FormMatik.db"), Path.Combine(Kok, "src/Veritabani.sql")))
         Bilgi.UseShellExecute = False
-        Bilgi.RedirectStandardOutput = True
+        Bilgi.RedirectStandardOutput = Environment.GetEnvironmentVariable("SQL_IZLE") IsNot Nothing
         Sunucu = Process.Start(Bilgi)
-        Sunucu.StandardOutput.ReadLine()
+        If Bilgi.RedirectStandardOutput Then
+            AddHandler Sunucu.OutputDataReceived, Sub(s, e) Console.WriteLine("SQL " & e.Data)
+            Sunucu.BeginOutputReadLine()
+        End If
+        For i As Integer = 1 To 100
+            Try
+                Using Deneme As New TcpClient("127.0.0.1", Port)
+                End Using
+                Exit For
+            Catch ex As SocketException
+                Thread.Sleep(100)
+            End Try
+        Next
         BaglantiCumlesi = "Data Source=127.0.0.1," & Port & ";Initial Catalog=FormMatik;User ID=sa;Password=FormMatik;Encrypt=False;Pooling=False"
         SaveSetting("FormMatik", "Settings", "SonOkulKodu", "")
         SaveSetting("FormMatik", "Ayarlar", "Renk", "")
@@ -105,10 +117,10 @@ Public Class Ortam
         AddHandler Zamanlayici.Tick, Sub()
                                          If Sira.Count = 0 Then Zamanlayici.Stop() : Exit Sub
                                          For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
-                                             If Not F.Modal OrElse Not F.Visible Then Continue For
+                                             If Not F.Modal OrElse Not F.Visible OrElse F.GetType.Namespace = "FormMatik" Then Continue For
                                              Dim Parca() As String = Sira.Dequeue().Split("|"c)
                                              If Parca.Length > 1 Then
-                                                 Dim Kutu As Control = Kontroller(F).FirstOrDefault(Function(k) TypeOf k Is TextBox)
+                                                 Dim Kutu As Control = Kontroller(F).FirstOrDefault(Function(k) TypeOf k Is TextBox OrElse TypeOf k Is ComboBox AndAlso CType(k, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
                                                  Kutu.Text = Parca(0)
                                              End If
                                              Dim Dugme As Button = Kontroller(F).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Parca(Parca.Length - 1))
