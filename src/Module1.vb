@@ -96,7 +96,11 @@ Module Module1
         Sutun.DataPropertyName = "resim"
         Sutun.HeaderText = Ad
         Sutun.ImageLayout = DataGridViewImageCellLayout.Zoom
+        ' The new row is made again after the column, so that it has a cell for it too.
+        Dim YeniSatir As Boolean = dgv.AllowUserToAddRows
+        dgv.AllowUserToAddRows = False
         dgv.Columns.Insert(Tablo.Columns("resim").Ordinal, Sutun)
+        dgv.AllowUserToAddRows = YeniSatir
     End Sub
 
     Private Class ResimHucresi
