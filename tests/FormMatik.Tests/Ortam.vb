@@ -101,9 +101,10 @@ Public Class Ortam
         If Hata IsNot Nothing Then Throw New Exception(Hata.Message, Hata)
     End Sub
 
-    ' Ana pencere, My.Application'ın yaptığı gibi: varsayılan örnek, gösterilir ve yüklenir.
+    ' Ana pencere, My.Application'ın yaptığı gibi: font çözücü kurulur, varsayılan örnek gösterilir ve yüklenir.
     Public Function AnaPencere() As frmMain
         Baglan()
+        If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New SistemFontlari()
         Dim F As frmMain = Global.FormMatik.My.MyProject.Forms.frmMain
         F.Show()
         Application.DoEvents()
@@ -116,7 +117,7 @@ Public Class Ortam
         Dim Zamanlayici As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler Zamanlayici.Tick, Sub()
                                          If Sira.Count = 0 Then Zamanlayici.Stop() : Exit Sub
-                                         For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                         For Each F As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
                                              If Not F.Modal OrElse Not F.Visible OrElse F.GetType.Namespace = "FormMatik" Then Continue For
                                              Dim Parca() As String = Sira.Dequeue().Split("|"c)
                                              If Parca.Length > 1 Then
@@ -130,6 +131,32 @@ Public Class Ortam
                                      End Sub
         Zamanlayici.Start()
     End Sub
+
+    ' Bir pencere görününce bir kez çalışan iş.
+    Public Shared Sub Gorununce(ByVal Pencere As Func(Of Form), ByVal Is_ As Action(Of Form))
+        Dim Zamanlayici As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Zamanlayici.Tick, Sub()
+                                         Dim F As Form = Pencere()
+                                         If F Is Nothing OrElse Not F.Visible Then Exit Sub
+                                         Zamanlayici.Stop()
+                                         Is_(F)
+                                     End Sub
+        Zamanlayici.Start()
+    End Sub
+
+    ' Bir PDF'in metni (pdftotext).
+    Public Shared Function PdfMetni(ByVal Yol As String) As String
+        Dim Bilgi As New ProcessStartInfo("pdftotext", """" & Yol & """ -")
+        Bilgi.UseShellExecute = False
+        Bilgi.RedirectStandardOutput = True
+        Using P As Process = Process.Start(Bilgi)
+            Return P.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+    Public Shared Function PdfSayfaSayisi(ByVal Yol As String) As Integer
+        Return PdfSharp.Pdf.IO.PdfReader.Open(Yol, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import).PageCount
+    End Function
 
     Public Shared Function Kontroller(ByVal Ust As Control) As IEnumerable(Of Control)
         Dim Liste As New List(Of Control)
