@@ -106,7 +106,7 @@ Partial Public Class frmMain
 
         For aI = 1 To Me.dgvAlanlar.Rows.Count
             myfontname = Me.dgvAlanlar.Item("BaslikFontName", aI - 1).Value.ToString
-            myfontSize = Me.dgvAlanlar.Item("BaslikFontsize", aI - 1).Value
+            myfontSize = Me.dgvAlanlar.Item("BaslikFontSize", aI - 1).Value
             ' Only the exact text "Evet" makes the header bold.
             If Me.dgvAlanlar.Item("BaslikFontBold", aI - 1).Value = "Evet" Then
                 myfontstyle = FontStyle.Bold
@@ -288,7 +288,7 @@ Partial Public Class frmMain
                 End If
             End If
 
-            If Me.dgvAlanlar.Item("Alanturu", aI - 1).Value = 4 And Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value > 0 Then
+            If Me.dgvAlanlar.Item("AlanTuru", aI - 1).Value = 4 And Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value > 0 Then
                 ' Row numbers run from IlkNumara to IlkNumara + rows - 1 and are right-aligned
                 ' 0.01 cm left of the grid. With IlkNumara 21 and 5 rows, 23 is drawn two pitches
                 ' down.
@@ -366,7 +366,7 @@ Partial Public Class frmMain
                 ' Text fields use their own font columns, replacing the header font set at the
                 ' start of the loop.
                 myfontname = Me.dgvAlanlar.Item("FontName", aI - 1).Value.ToString
-                myfontSize = Me.dgvAlanlar.Item("Fontsize", aI - 1).Value
+                myfontSize = Me.dgvAlanlar.Item("FontSize", aI - 1).Value
                 If Me.dgvAlanlar.Item("FontBold", aI - 1).Value = "Evet" Then
                     myfontstyle = FontStyle.Bold
                 Else

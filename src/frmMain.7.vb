@@ -147,7 +147,7 @@ Partial Public Class frmMain
 
         For ForSayac = 1 To dgvAlanlar.Rows.Count
             Dim BaslikFontName As String = dgvAlanlar.Item("BaslikFontName", ForSayac - 1).Value.ToString
-            Dim BaslikFontsize As Single = dgvAlanlar.Item("BaslikFontsize", ForSayac - 1).Value
+            Dim BaslikFontsize As Single = dgvAlanlar.Item("BaslikFontSize", ForSayac - 1).Value
             Dim BaslikFontBoldc As PdfSharp.Drawing.XFontStyle
             If dgvAlanlar.Item("BaslikFontBold", ForSayac - 1).Value = "Evet" Then
                 BaslikFontBoldc = PdfSharp.Drawing.XFontStyle.Bold
@@ -305,7 +305,7 @@ Partial Public Class frmMain
                     End If
                 End If
             End If
-            If dgvAlanlar.Item("Alanturu", ForSayac - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value > 0 Then
+            If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value > 0 Then
                 ' The last number is IlkNumara + SatirSayisi - 1. For example, 21 with 10 rows
                 ' prints 21 to 30, one per grid row.
                 Dim SonNumara As Integer = (dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value + Val(dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value)) - 1
@@ -385,7 +385,7 @@ Partial Public Class frmMain
                 Dim strFormat As New PdfSharp.Drawing.XStringFormat
 
                 BaslikFontName = dgvAlanlar.Item("FontName", ForSayac - 1).Value.ToString
-                BaslikFontsize = dgvAlanlar.Item("Fontsize", ForSayac - 1).Value
+                BaslikFontsize = dgvAlanlar.Item("FontSize", ForSayac - 1).Value
 
                 If dgvAlanlar.Item("FontBold", ForSayac - 1).Value = "Evet" Then
                     BaslikFontBoldc = PdfSharp.Drawing.XFontStyle.Bold

@@ -75,9 +75,8 @@ Partial Public Class frmRaporOgrenci
             'Filigran oluştur
 
             Dim ClsReg As New COwnerRegistration
-            ' The Kyt setting must hold at least four dash-separated parts, or the indexing on the
-            ' next line throws. With the default empty setting, Split returns a single element.
-            Dim Kytnm = GetSetting("FormMatik", "Settings", "Kyt", "").ToString.Split("-")
+            ' Three more dashes give the key its four parts even when the setting is empty.
+            Dim Kytnm = (GetSetting("FormMatik", "Settings", "Kyt", "").ToString & "---").Split("-")
             Dim Kyt As String = Kytnm(0) & Kytnm(1) & Kytnm(2) & Kytnm(3)
             If ClsReg.IsKeyOK(Kyt, GetSetting("FormMatik", "Settings", "LicNo", ""), MySrn) = False Then
                 ' Tiles "DEMO" at one word-width spacing on both axes, starting 20 mm in, and only
@@ -157,7 +156,7 @@ Partial Public Class frmRaporOgrenci
             For MyAlanlar As Integer = 1 To dgvAlanlar.Rows.Count
 
                 Myss = dgvAlanlar.Item("BaslikFontName", MyAlanlar - 1).Value.ToString
-                Myst = dgvAlanlar.Item("BaslikFontsize", MyAlanlar - 1).Value
+                Myst = dgvAlanlar.Item("BaslikFontSize", MyAlanlar - 1).Value
                 If dgvAlanlar.Item("BaslikFontBold", MyAlanlar - 1).Value = "Evet" Then
                     MyXsel = XFontStyle.Bold
                 Else
@@ -331,7 +330,7 @@ Partial Public Class frmRaporOgrenci
                 ' IlkNumara 11 with 5 rows, that is 11 to 15, with 15 on the fifth row. Each
                 ' number is right-aligned 0.3 mm left of the grid, in the 5 mm margin that the
                 ' type-4 shading and frames reserve.
-                If dgvAlanlar.Item("Alanturu", MyAlanlar - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value > 0 Then
+                If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value > 0 Then
                     Dim MyBaslangic As Integer = dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value
                     Dim MyBitis As Integer = dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value + Val(dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value) - 1
                     For MyNumaraYaz As Integer = MyBaslangic To MyBitis
@@ -400,7 +399,7 @@ Partial Public Class frmRaporOgrenci
                 If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 5 Then
                     Dim MyStringForm As New XStringFormat()
                     Dim MyStringFonts As String = dgvAlanlar.Item("FontName", MyAlanlar - 1).Value.ToString
-                    Dim MyStringFontsize As Single = dgvAlanlar.Item("Fontsize", MyAlanlar - 1).Value
+                    Dim MyStringFontsize As Single = dgvAlanlar.Item("FontSize", MyAlanlar - 1).Value
                     Dim MyStringFontStyle As XFontStyle
                     If dgvAlanlar.Item("FontBold", MyAlanlar - 1).Value = "Evet" Then
                         MyStringFontStyle = XFontStyle.Bold

@@ -53,9 +53,8 @@ Partial Public Class frmRaporOgrenci
             Dim MyXGraphics As XGraphics = XGraphics.FromPdfPage(NewPage)
 
             Dim gc As New COwnerRegistration
-            Dim iPart = Split(GetSetting("FormMatik", "Settings", "Kyt", "").ToString(), "-")
-            ' The stored key must split on "-" into at least four parts. With fewer parts,
-            ' indexing iPart(3) throws before any licence check runs.
+            ' Three more dashes give the key its four parts even when the setting is empty.
+            Dim iPart = Split(GetSetting("FormMatik", "Settings", "Kyt", "").ToString() & "---", "-")
             Dim KeyText As String = iPart(0) & iPart(1) & iPart(2) & iPart(3)
             If Not gc.IsKeyOK(KeyText, GetSetting("FormMatik", "Settings", "LicNo", ""), MySrn) Then
                 ' Both tile counts use the measured width of "DEMO", so the grid step is the same
@@ -105,7 +104,7 @@ Partial Public Class frmRaporOgrenci
                 ' font name al
                 boFontName = dgvAlanlar.Item("BaslikFontName", k - 1).Value.ToString()
                 ' font size al
-                boFontsize = dgvAlanlar.Item("BaslikFontsize", k - 1).Value
+                boFontsize = dgvAlanlar.Item("BaslikFontSize", k - 1).Value
                 ' font Bold al
                 If dgvAlanlar.Item("BaslikFontBold", k - 1).Value = "Evet" Then
                     boFontStyle = XFontStyle.Bold
@@ -163,7 +162,7 @@ Partial Public Class frmRaporOgrenci
                 If dgvAlanlar.Item("AlanTuru", k - 1).Value = 5 Then ' Öğrenci no ve sicil no alanının dışındaki alanları yazıyoruz.
                     Dim sC As New XStringFormat
                     boFontName = dgvAlanlar.Item("FontName", k - 1).Value.ToString()
-                    boFontsize = dgvAlanlar.Item("Fontsize", k - 1).Value
+                    boFontsize = dgvAlanlar.Item("FontSize", k - 1).Value
                     If dgvAlanlar.Item("FontBold", k - 1).Value = "Evet" Then
                         boFontStyle = XFontStyle.Bold
                     Else

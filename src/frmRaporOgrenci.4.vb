@@ -118,7 +118,7 @@ Partial Public Class frmRaporOgrenci
                 ' Title bars use the Baslik font columns; text fields (type 5) use the FontName
                 ' columns instead.
                 alanAdi = dgvAlanlar.Item("BaslikFontName", k - 1).Value.ToString
-                fontSize = dgvAlanlar.Item("BaslikFontsize", k - 1).Value
+                fontSize = dgvAlanlar.Item("BaslikFontSize", k - 1).Value
                 If dgvAlanlar.Item("BaslikFontBold", k - 1).Value = "Evet" Then
                     fontsType = FontStyle.Bold
                 Else
@@ -288,7 +288,7 @@ Partial Public Class frmRaporOgrenci
                 End If
 
                 'Numara varsa onu da yaz surada...
-                If dgvAlanlar.Item("Alanturu", k - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", k - 1).Value > 0 Then
+                If dgvAlanlar.Item("AlanTuru", k - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", k - 1).Value > 0 Then
 
                     Dim i As Integer
                     ' Numbers run from IlkNumara for SatirSayisi rows. Example: 21 and 5 print 21
@@ -361,7 +361,7 @@ Partial Public Class frmRaporOgrenci
 
                     Dim Sf As New StringFormat
                     alanAdi = dgvAlanlar.Item("FontName", k - 1).Value.ToString
-                    fontSize = dgvAlanlar.Item("Fontsize", k - 1).Value
+                    fontSize = dgvAlanlar.Item("FontSize", k - 1).Value
                     If dgvAlanlar.Item("FontBold", k - 1).Value = "Evet" Then
                         fontsType = FontStyle.Bold
                     Else

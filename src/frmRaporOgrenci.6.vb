@@ -123,7 +123,7 @@ Partial Public Class frmRaporOgrenci
 
 
                 MyFontName = dgvAlanlar.Item("BaslikFontName", (myalan - 1)).Value.ToString
-                MyFontSize = dgvAlanlar.Item("BaslikFontsize", (myalan - 1)).Value
+                MyFontSize = dgvAlanlar.Item("BaslikFontSize", (myalan - 1)).Value
 
                 If dgvAlanlar.Item("BaslikFontBold", (myalan - 1)).Value = "Evet" Then
                     MyFontStyle = FontStyle.Bold
@@ -229,7 +229,7 @@ Partial Public Class frmRaporOgrenci
                 If dgvAlanlar.Item("AlanTuru", (myalan - 1)).Value = 5 Then
                     Dim myStringStyle As New StringFormat()
                     MyFontName = dgvAlanlar.Item("FontName", (myalan - 1)).Value.ToString
-                    MyFontSize = dgvAlanlar.Item("Fontsize", (myalan - 1)).Value
+                    MyFontSize = dgvAlanlar.Item("FontSize", (myalan - 1)).Value
 
                     If dgvAlanlar.Item("FontBold", (myalan - 1)).Value = "Evet" Then
                         MyFontStyle = FontStyle.Bold
