@@ -39,6 +39,7 @@ Public Class Ortam
         Next
         BaglantiCumlesi = "Data Source=127.0.0.1," & Port & ";Initial Catalog=FormMatik;User ID=sa;Password=FormMatik;Encrypt=False;Pooling=False"
         SaveSetting("FormMatik", "Settings", "SonOkulKodu", "")
+        Mesajlar.Clear()
         SaveSetting("FormMatik", "Ayarlar", "Renk", "")
     End Sub
 
@@ -111,6 +112,9 @@ Public Class Ortam
         Return F
     End Function
 
+    ' Yanıtlanan iletilerin metinleri.
+    Public Shared ReadOnly Mesajlar As New List(Of String)
+
     ' Açılacak kalıcı pencereleri sırayla yanıtlar: yazılacak metin (yoksa Nothing) ve basılacak düğme.
     Public Shared Sub Yanitla(ByVal ParamArray Yanitlar() As String)
         Dim Sira As New Queue(Of String)(Yanitlar)
@@ -120,6 +124,8 @@ Public Class Ortam
                                          For Each F As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
                                              If Not F.Modal OrElse Not F.Visible OrElse F.GetType.Namespace = "FormMatik" Then Continue For
                                              Dim Parca() As String = Sira.Dequeue().Split("|"c)
+                                             Dim Metin = F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                             If Metin IsNot Nothing Then Mesajlar.Add(CStr(Metin.GetValue(F)))
                                              If Parca.Length > 1 Then
                                                  Dim Kutu As Control = Kontroller(F).FirstOrDefault(Function(k) TypeOf k Is TextBox OrElse TypeOf k Is ComboBox AndAlso CType(k, ComboBox).DropDownStyle = ComboBoxStyle.DropDown)
                                                  Kutu.Text = Parca(0)
