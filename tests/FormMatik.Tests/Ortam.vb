@@ -177,6 +177,8 @@ Public Class Ortam
         If Module1.Baglanti.State <> ConnectionState.Closed Then Module1.Baglanti.Close()
         Try
             Sunucu.Kill()
+            Sunucu.WaitForExit(5000)
+            Directory.Delete(Klasor, True)
         Catch
         End Try
     End Sub
