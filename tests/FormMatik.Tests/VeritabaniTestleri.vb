@@ -29,7 +29,7 @@ Public Class VeritabaniTestleri
     End Sub
 
     <Fact>
-    Public Sub Kaydet_IzgaradaDegisenOgrencilerVeritabaninaGider()
+    Public Sub Kaydet_IzgaradaDegisenVeEklenenOgrencilerVeritabaninaGider()
         Using O As New Ortam
             O.OrnekVeri()
             SaveSetting("FormMatik", "Settings", "SonOkulKodu", "200")
@@ -37,9 +37,11 @@ Public Class VeritabaniTestleri
                                Dim F As frmMain = O.AnaPencere()
                                Yaz(F.dgvOgrenci, 0, "adisoyadi", "Ali Can Demir")
                                Yaz(F.dgvOgrenci, 1, "no", "13")
+                               ' A new row as the grid adds it to its table (Mono's grid drops rows typed into its new-row line).
+                               CType(F.dgvOgrenci.DataSource, DataView).Table.Rows.Add(Nothing, 14, "Yeni Öğrenci", "5", "C", Nothing, Nothing, Nothing, "200")
                                F.Ekle.PerformClick()
                            End Sub)
-            Assert.Equal({"11 Ali Can Demir", "13 Ayten Er"}, O.Sorgula("Select no, adisoyadi from Ogrenciler where okul_kodu='200' order by no").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)).ToArray)
+            Assert.Equal({"11 Ali Can Demir", "13 Ayten Er", "14 Yeni Öğrenci"}, O.Sorgula("Select no, adisoyadi from Ogrenciler where okul_kodu='200' order by no").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)).ToArray)
         End Using
     End Sub
 
