@@ -22,12 +22,7 @@ Public Class Ortam
         Dinleyici.Stop()
         Dim Bilgi As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --db ""{2}"" --schema ""{3}""", Path.Combine(Kok, "stubs/SqlServerStandIn/bin/Release/net10.0/SqlServerStandIn.dll"), Port, Path.Combine(Klasor, "FormMatik.db"), Path.Combine(Kok, "src/Veritabani.sql")))
         Bilgi.UseShellExecute = False
-        Bilgi.RedirectStandardOutput = Environment.GetEnvironmentVariable("SQL_IZLE") IsNot Nothing
         Sunucu = Process.Start(Bilgi)
-        If Bilgi.RedirectStandardOutput Then
-            AddHandler Sunucu.OutputDataReceived, Sub(s, e) Console.WriteLine("SQL " & e.Data)
-            Sunucu.BeginOutputReadLine()
-        End If
         For i As Integer = 1 To 100
             Try
                 Using Deneme As New TcpClient("127.0.0.1", Port)
