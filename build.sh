@@ -2,7 +2,7 @@
 # Temiz bir kopyada: makinenin gerektirdiklerini kurar, her şeyi derler ve testleri çalıştırır.
 set -uo pipefail
 cd "$(dirname "$0")"
-PAKETLER="mono-complete xvfb xauth cups printer-driver-cups-pdf xdg-utils fontconfig fonts-dejavu-core fonts-liberation poppler-utils"
+PAKETLER="mono-complete xvfb xauth cups printer-driver-cups-pdf xdg-utils mupdf fontconfig fonts-dejavu-core fonts-liberation poppler-utils"
 if ! dpkg -s $PAKETLER >/dev/null 2>&1; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $PAKETLER >/dev/null || exit 1
 fi

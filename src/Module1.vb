@@ -73,6 +73,15 @@ Module Module1
         MySrn = BitConverter.ToString(Ozet, 0, 6).Replace("-", "")
     End Sub
 
+    Public Sub sbDosyaAc(ByVal Dosya As String)
+        ' Kaydedilen dosya, sistemin ona bağladığı programla açılır; Mono bunu yapamazsa xdg-open'a verilir.
+        Try
+            Process.Start(Dosya)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start("xdg-open", """" & Dosya & """")
+        End Try
+    End Sub
+
     Public Function fncOnizlemeAraclari(ByVal ppd As PrintPreviewDialog) As ToolStrip
         ' Windows'ta önizleme penceresinin araç çubuğu Controls(1)'dir; Mono'da ToolStrip yoktur, eklenir.
         For Each Kontrol As Control In ppd.Controls

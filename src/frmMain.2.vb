@@ -8,6 +8,11 @@ Partial Public Class frmMain
 #Region "Default Declerations of the Form for Windows' sake"
     Public Sub New()
         InitializeComponent()
+        ' Mono works out the anchoring of the Hakkında tab's group when the page's layout resumes,
+        ' at the size TabControl1 gave the page before it had its own; it is worked out at the page's size.
+        TabPage1.SuspendLayout()
+        TabPage1.Size = TabControl1.DisplayRectangle.Size
+        TabPage1.ResumeLayout(False)
         dsOgrenci = New DataSet
         'Önizleme penceresine eklenen yazdır düğmesi ve renk seçimi
         PDB = New ToolStripButton("Yazdır")

@@ -254,10 +254,12 @@ Partial Public Class frmMain
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub picForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picForm.Click, picIzgara.Click, picAlan.Click, picSecim.Click
-        ' The four pictures lie on each other at 0,0, so the mouse point is the same in each.
+    Private Sub picForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picForm.Click, picIzgara.Click, picAlan.Click, picSecim.Click, lblSatirSutun.Click
+        ' The four pictures lie on each other at 0,0, so the mouse point is the same in each;
+        ' the label on picSecim counts as the square beneath it.
         If MyKareTable Is Nothing Or Not TypeOf e Is MouseEventArgs Then Exit Sub
         Dim Nokta As Point = CType(e, MouseEventArgs).Location
+        If sender Is lblSatirSutun Then Nokta.Offset(lblSatirSutun.Location)
         Dim Kare As DataRow = Nothing
         For Each Satir As DataRow In MyKareTable.Rows
             If Nokta.X >= Satir("X") And Nokta.X < Satir("X") + 0.4233 * MyPixelPerCmX And Nokta.Y >= Satir("Y") And Nokta.Y < Satir("Y") + 0.4233 * MyPixelPerCmY Then Kare = Satir
@@ -437,8 +439,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub TabPage2_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabPage2.Leave
-        If FormAcildi = False Or cmbFormAdi.SelectedIndex = -1 Then Exit Sub
+        ' "Soruldu": Mono raises Leave twice for one change of tab; it is asked once, until the tab is entered again.
+        If FormAcildi = False Or cmbFormAdi.SelectedIndex = -1 Or TabPage2.Tag = "Soruldu" Then Exit Sub
+        TabPage2.Tag = "Soruldu"
         If MsgBox("Formda yaptığınız değişiklikler kaydedilsin mi?", MsgBoxStyle.YesNo, "Uyarı") = MsgBoxResult.Yes Then Call sbFormKaydet()
+    End Sub
+
+    Private Sub TabPage2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabPage2.Enter
+        TabPage2.Tag = ""
     End Sub
 
     Private Sub cmbFormRenk_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFormRenk.SelectedIndexChanged

@@ -462,7 +462,7 @@ Partial Public Class frmMain
 
         doc.Save(dlg.FileName)
         ' The saved file is opened with whatever program Windows associates with .pdf.
-        Process.Start(dlg.FileName)
+        sbDosyaAc(dlg.FileName)
 
     End Sub
 

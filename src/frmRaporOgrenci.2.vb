@@ -477,7 +477,7 @@ Partial Public Class frmRaporOgrenci
 
         document.Save(dlgKaydet.FileName)
         ' Opens the saved file with the system's default PDF handler.
-        Process.Start(dlgKaydet.FileName)
+        sbDosyaAc(dlgKaydet.FileName)
 
     End Sub
 

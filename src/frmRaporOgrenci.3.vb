@@ -230,7 +230,7 @@ Partial Public Class frmRaporOgrenci
                 myDoc.Save(Dialog.FileName)
 
                 ' Opens the saved file with the viewer that Windows associates with .pdf.
-                System.Diagnostics.Process.Start(Dialog.FileName)
+                sbDosyaAc(Dialog.FileName)
             End If
         End If
     End Sub

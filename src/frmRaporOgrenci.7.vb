@@ -102,7 +102,7 @@ Partial Public Class frmRaporOgrenci
         If df.FileName Is Nothing Then Exit Sub
         doc.Save(df.FileName)
         ' Opens the saved file with whatever program Windows associates with .pdf.
-        Process.Start(df.FileName)
+        sbDosyaAc(df.FileName)
         Cursor = Cursors.Default
 
     End Sub
@@ -185,7 +185,7 @@ Partial Public Class frmRaporOgrenci
 
         If df.FileName Is Nothing Then Exit Sub
         doc.Save(df.FileName)
-        Process.Start(df.FileName)
+        sbDosyaAc(df.FileName)
         Cursor = Cursors.Default
 
     End Sub

@@ -13,6 +13,10 @@ Public Class KayitVeOkulTestleri
                                Assert.Equal(Seri, MySrn)
                                Assert.NotEmpty(MySrn)
                                F.TabControl1.SelectedTab = F.TabPage1
+                               Application.DoEvents()
+                               ' Kayıt Ol is clicked where it is seen: inside the window.
+                               Dim Dugme As Rectangle = F.RectangleToClient(F.cmdKayit.RectangleToScreen(F.cmdKayit.ClientRectangle))
+                               Assert.True(F.ClientRectangle.Contains(Dugme), Dugme.ToString)
                                F.cmdKayit.PerformClick()
                                Dim K As frmKyt = Global.FormMatik.My.MyProject.Forms.frmKyt
                                Assert.Equal(MySrn, K.txtOwnerApp.Text)

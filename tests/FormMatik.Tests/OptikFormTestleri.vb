@@ -10,10 +10,16 @@ Public Class OptikFormTestleri
         F.cmdFormEkle.PerformClick()
     End Sub
 
-    ' (satır, sütun) karesinin ortasına tıklar.
+    ' (satır, sütun) karesinin ortasına tıklar; orada "satır x sütun" yazısı varsa ona.
     Private Shared Sub KareyeTikla(ByVal F As frmMain, ByVal Satir As Integer, ByVal Sutun As Integer)
         sbKareBul(Satir, Sutun)
-        OgrencilerTestleri.Cagir(F, "picForm_Click", F.picSecim, New MouseEventArgs(MouseButtons.Left, 1, CInt(SonKareX + 5), CInt(SonKareY + 5), 0))
+        Dim Nokta As New Point(SonKareX + 5, SonKareY + 5)
+        Dim Hedef As Control = F.picSecim
+        If F.lblSatirSutun.Visible AndAlso F.lblSatirSutun.Bounds.Contains(Nokta) Then
+            Hedef = F.lblSatirSutun
+            Nokta.Offset(-F.lblSatirSutun.Left, -F.lblSatirSutun.Top)
+        End If
+        OgrencilerTestleri.Cagir(Hedef, "OnClick", New MouseEventArgs(MouseButtons.Left, 1, Nokta.X, Nokta.Y, 0))
     End Sub
 
     Private Shared Sub AlanYap(ByVal F As frmMain, ByVal S1 As Integer, ByVal C1 As Integer, ByVal S2 As Integer, ByVal C2 As Integer)
@@ -128,12 +134,21 @@ Public Class OptikFormTestleri
                                Dim F As frmMain = O.AnaPencere()
                                F.TabControl1.SelectedTab = F.TabPage2
                                FormEkle(F, "Sorulan|OK", "A4|OK")
-                               AlanYap(F, 2, 2, 2, 2)
-                               Ortam.Yanitla("Yes")
-                               F.TabControl1.SelectedTab = F.Ogrenciler
-                               Application.DoEvents()
+                               AlanYap(F, 2, 2, 3, 3)
+                               ' Asked once per leave, with the focus inside the tab (Mono raises Leave twice).
+                               Ortam.Yanitla("Yes", "No", "No", "No")
+                               For Ayrilis As Integer = 1 To 2
+                                   F.TabControl1.SelectedTab = F.TabPage2
+                                   F.dgvAlanlar.Focus()
+                                   F.TabControl1.SelectedTab = F.Ogrenciler
+                                   For i As Integer = 1 To 5
+                                       Application.DoEvents()
+                                       Threading.Thread.Sleep(100)
+                                   Next
+                               Next
                            End Sub)
             Assert.Equal(1, O.Sorgula("Select * from Alanlar").Rows.Count)
+            Assert.Equal(2, Ortam.Mesajlar.Count)
         End Using
     End Sub
 
@@ -146,6 +161,7 @@ Public Class OptikFormTestleri
                                F.mnuFormAdi.Checked = False
                                F.Close()
                                F.Dispose()
+                               Global.FormMatik.My.MySettings.Default.Reload()
                                F = O.AnaPencere()
                                Assert.Equal("Mavi", F.cmbFormRenk.Text)
                                Assert.Equal(Color.DodgerBlue, MyRenk)

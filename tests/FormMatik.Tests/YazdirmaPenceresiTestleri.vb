@@ -112,6 +112,12 @@ Public Class YazdirmaPenceresiTestleri
         Using O As New Ortam
             Hazirla(O)
             Dim Dosya As String = Path.Combine(O.Klasor, "optik.pdf")
+            ' The saved PDF is handed to xdg-open; this one notes what it was given.
+            Dim Acilan As String = Path.Combine(O.Klasor, "acilan.txt")
+            File.WriteAllText(Path.Combine(O.Klasor, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Acilan & """" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(O.Klasor, "xdg-open") & """").WaitForExit()
+            Dim Yol As String = Environment.GetEnvironmentVariable("PATH")
+            Environment.SetEnvironmentVariable("PATH", O.Klasor & ":" & Yol)
             Ortam.Arayuzde(Sub()
                                Dim R As frmRaporOgrenci = Pencere(O, "100/9/A")
                                R.cmbFormAdi.Focus()
@@ -122,12 +128,15 @@ Public Class YazdirmaPenceresiTestleri
                                Assert.Equal(2, OnizlemeSayfalari(R, R.pdOptik, R.cmdOptik))
                                R.chkPdf.Checked = True
                                Ortam.Yanitla(Dosya & "|Save")
-                               ' Saved, the PDF is opened with xdg-open, which has no viewer here.
-                               Try
-                                   R.cmdOptik.PerformClick()
-                               Catch ex As ComponentModel.Win32Exception
-                               End Try
+                               R.cmdOptik.PerformClick()
+                               Assert.True(R.Visible)
                            End Sub)
+            Environment.SetEnvironmentVariable("PATH", Yol)
+            For i As Integer = 1 To 50
+                If File.Exists(Acilan) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal(Dosya, File.ReadAllText(Acilan).Trim)
             Assert.Equal(2, Ortam.PdfSayfaSayisi(Dosya))
             Dim Metin As String = Ortam.PdfMetni(Dosya)
             Assert.Contains("Ayşe Yılmaz", Metin)
@@ -165,6 +174,7 @@ Public Class YazdirmaPenceresiTestleri
                                R.dgvRapor.SelectAll()
                                Assert.Equal(2, OnizlemeSayfalari(R, R.pdKodlama, R.cmdOptik))
                                R.Close()
+                               Global.FormMatik.My.MySettings.Default.Reload()
                                R = Pencere(O, "100/9/A")
                                Assert.Equal(4, R.trbYatay.Value)
                            End Sub)
