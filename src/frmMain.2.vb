@@ -13,6 +13,8 @@ Partial Public Class frmMain
         TabPage1.SuspendLayout()
         TabPage1.Size = TabControl1.DisplayRectangle.Size
         TabPage1.ResumeLayout(False)
+        ' Mono sizes an empty ToolStripTextBox 0 pixels wide; the search box keeps the width it is designed with.
+        ToolStripTextBox1.TextBox.MinimumSize = New Size(148, 0)
         dsOgrenci = New DataSet
         'Önizleme penceresine eklenen yazdır düğmesi ve renk seçimi
         PDB = New ToolStripButton("Yazdır")

@@ -448,6 +448,15 @@ Partial Public Class frmMain
         End If
     End Sub
 
+    Private Sub Yeni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Yeni.Click
+        ' A new student of the school shown; it is typed in the grid and saved with Kaydet.
+        Dim Satir As DataRow = dsOgrenci.Tables("Ogrenciler").NewRow
+        Satir("okul_kodu") = MyOkulKodu
+        dsOgrenci.Tables("Ogrenciler").Rows.Add(Satir)
+        dgvOgrenci.Focus()
+        dgvOgrenci.CurrentCell = dgvOgrenci.Rows(dsOgrenci.Tables("Ogrenciler").DefaultView.Cast(Of DataRowView).ToList.FindIndex(Function(v) v.Row Is Satir)).Cells("no")
+    End Sub
+
     Private Sub Ekle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ekle.Click
         Call sbOgrenciKaydet()
         Call sbSinifYenile(False)

@@ -24,6 +24,7 @@ Partial Class frmMain
         Me.Ekle = New System.Windows.Forms.ToolStripButton()
         Me.Sil = New System.Windows.Forms.ToolStripButton()
         Me.ExceldenAl = New System.Windows.Forms.ToolStripButton()
+        Me.Yeni = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripLabel1 = New System.Windows.Forms.ToolStripLabel()
         Me.cmbOkul = New System.Windows.Forms.ToolStripComboBox()
@@ -235,13 +236,23 @@ Partial Class frmMain
         Me.tsOgrenci.BackColor = System.Drawing.Color.Transparent
         Me.tsOgrenci.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.tsOgrenci.ImageScalingSize = New System.Drawing.Size(32, 32)
-        Me.tsOgrenci.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Ekle, Me.Sil, Me.ExceldenAl, Me.ToolStripSeparator2, Me.ToolStripLabel1, Me.cmbOkul, Me.ToolStripButton1, Me.ToolStripLabel3, Me.TsOgrenci_Sinif, Me.ToolStripSeparator3, Me.Secim, Me.ToolStripSplitButton4, Me.ToolStripSeparator1, Me.ToolStripLabel2, Me.ToolStripTextBox1, Me.ToolStripSeparator6, Me.ToolStripButton10})
+        Me.tsOgrenci.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.Yeni, Me.Ekle, Me.Sil, Me.ExceldenAl, Me.ToolStripSeparator2, Me.ToolStripLabel1, Me.cmbOkul, Me.ToolStripButton1, Me.ToolStripLabel3, Me.TsOgrenci_Sinif, Me.ToolStripSeparator3, Me.Secim, Me.ToolStripSplitButton4, Me.ToolStripSeparator1, Me.ToolStripLabel2, Me.ToolStripTextBox1, Me.ToolStripSeparator6, Me.ToolStripButton10})
         Me.tsOgrenci.Location = New System.Drawing.Point(4, 4)
         Me.tsOgrenci.Name = "tsOgrenci"
         Me.tsOgrenci.Padding = New System.Windows.Forms.Padding(0, 0, 2, 0)
         Me.tsOgrenci.Size = New System.Drawing.Size(1240, 62)
         Me.tsOgrenci.TabIndex = 1
         Me.tsOgrenci.Text = "ToolStrip1"
+        '
+        'Yeni
+        '
+        Me.Yeni.AutoSize = False
+        Me.Yeni.Font = New System.Drawing.Font("Segoe UI", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
+        Me.Yeni.Name = "Yeni"
+        Me.Yeni.Size = New System.Drawing.Size(70, 60)
+        Me.Yeni.Text = "Yeni"
+        Me.Yeni.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.Yeni.ToolTipText = "Yeni Öğrenci"
         '
         'Ekle
         '
@@ -452,6 +463,7 @@ Partial Class frmMain
         '
         'dgvOgrenci
         '
+        Me.dgvOgrenci.AllowUserToAddRows = False
         Me.dgvOgrenci.AllowUserToDeleteRows = False
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Bisque
         DataGridViewCellStyle1.ForeColor = System.Drawing.Color.Black

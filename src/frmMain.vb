@@ -41,6 +41,7 @@ Partial Public Class frmMain
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents tsOgrenci As System.Windows.Forms.ToolStrip
+    Friend WithEvents Yeni As System.Windows.Forms.ToolStripButton
     Friend WithEvents Ekle As System.Windows.Forms.ToolStripButton
     Friend WithEvents Sil As System.Windows.Forms.ToolStripButton
     Friend WithEvents ExceldenAl As System.Windows.Forms.ToolStripButton

@@ -30,6 +30,14 @@ Public Class OgrencilerTestleri
         End Using
     End Sub
 
+    ' Typed into a box: one WM_CHAR message a letter, as the keyboard sends it.
+    Private Shared Sub Yaz(ByVal Kutu As TextBox, ByVal Metin As String)
+        For Each Harf As Char In Metin
+            Dim Ileti As Message = Message.Create(Kutu.Handle, &H102, New IntPtr(AscW(Harf)), IntPtr.Zero)
+            Cagir(Kutu, "WndProc", Ileti)
+        Next
+    End Sub
+
     <Fact>
     Public Sub SinifVeArama_ListeyiDaraltir()
         Using O As New Ortam
@@ -39,10 +47,12 @@ Public Class OgrencilerTestleri
                                Dim F As frmMain = O.AnaPencere()
                                F.TsOgrenci_Sinif.SelectedItem = "9//A"
                                Assert.Equal({"Ayşe Yılmaz", "Mehmet Kaya"}, Ogrenciler(F))
-                               F.ToolStripTextBox1.Text = "Ayş"
+                               ' The search box is seen, and applies as it is typed in.
+                               Assert.True(F.ToolStripTextBox1.Width >= 148)
+                               Yaz(F.ToolStripTextBox1.TextBox, "Ayş")
                                Assert.Equal({"Ayşe Yılmaz"}, Ogrenciler(F))
                                F.TsOgrenci_Sinif.SelectedItem = "Tümü"
-                               F.ToolStripTextBox1.Text = "3"
+                               Yaz(F.ToolStripTextBox1.TextBox, ChrW(8) & ChrW(8) & ChrW(8) & "3")
                                Assert.Equal({"Zeynep Ak"}, Ogrenciler(F))
                            End Sub)
         End Using

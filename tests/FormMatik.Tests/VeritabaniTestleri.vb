@@ -37,11 +37,20 @@ Public Class VeritabaniTestleri
                                Dim F As frmMain = O.AnaPencere()
                                Yaz(F.dgvOgrenci, 0, "adisoyadi", "Ali Can Demir")
                                Yaz(F.dgvOgrenci, 1, "no", "13")
-                               ' A new row as the grid adds it to its table (Mono's grid drops rows typed into its new-row line).
-                               CType(F.dgvOgrenci.DataSource, DataView).Table.Rows.Add(Nothing, 14, "Yeni Öğrenci", "5", "C", Nothing, Nothing, Nothing, "200")
+                               ' Yeni: a row of the school shown, with its number cell current, typed in like the others.
+                               F.Yeni.PerformClick()
+                               Dim Yeni As Integer = F.dgvOgrenci.CurrentCell.RowIndex
+                               Assert.Equal("no", F.dgvOgrenci.CurrentCell.OwningColumn.Name)
+                               Yaz(F.dgvOgrenci, Yeni, "no", "14")
+                               Yaz(F.dgvOgrenci, Yeni, "adisoyadi", "Yeni Öğrenci")
+                               Yaz(F.dgvOgrenci, Yeni, "sinif", "5")
+                               Yaz(F.dgvOgrenci, Yeni, "sube", "C")
                                F.Ekle.PerformClick()
+                               F.cmbOkul.SelectedItem = "100//Atatürk Lisesi"
+                               F.cmbOkul.SelectedItem = "200//Cumhuriyet Ortaokulu"
+                               Assert.Contains("Yeni Öğrenci", F.dgvOgrenci.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("adisoyadi").Value)))
                            End Sub)
-            Assert.Equal({"11 Ali Can Demir", "13 Ayten Er", "14 Yeni Öğrenci"}, O.Sorgula("Select no, adisoyadi from Ogrenciler where okul_kodu='200' order by no").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1)).ToArray)
+            Assert.Equal({"11 Ali Can Demir 200", "13 Ayten Er 200", "14 Yeni Öğrenci 200"}, O.Sorgula("Select no, adisoyadi, okul_kodu from Ogrenciler where no > 10 order by no").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1) & " " & r(2)).ToArray)
         End Using
     End Sub
 
