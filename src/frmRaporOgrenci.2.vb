@@ -62,11 +62,11 @@ Partial Public Class frmRaporOgrenci
                 page.Width = GenX
                 page.Height = GenY
 
-                ' Custom sizes fit as many marks as the height allows after a 1.7 mm top
-                ' allowance, at the 4.233 mm mark pitch. Math.Round uses banker's rounding. For a
-                ' 297 mm height: GenY = 842, (842 - 4.82) / 12.0 ≈ 69.8, which rounds to 70, minus
-                ' 1 gives 69 marks.
-                MyBarkodSayisi = (Math.Round(((GenY) - 1.7 * Mycm) / (4.233 * Mycm), 0)) - 1
+                ' Custom sizes fit as many marks as the height allows after a 1.7 cm (17 mm) top
+                ' allowance, at the 4.233 mm mark pitch, one per row of the grid. Math.Round uses
+                ' banker's rounding. For a 297 mm height: GenY = 842, (842 - 48.19) / 12.0 ≈ 66.2,
+                ' which rounds to 66, minus 1 gives 65 marks, as on A4.
+                MyBarkodSayisi = (Math.Round(((GenY) - 17 * Mycm) / (4.233 * Mycm), 0)) - 1
             End If
 
 

@@ -116,11 +116,11 @@ Partial Public Class frmRaporOgrenci
                 ' bitis********************************************************************************************
                 ' alanın kutulannacağı sağ üst koşeye git
 
-                sbKareBulPdf(dgvAlanlar.Item("IlkSatir", k - 1).Value, dgvAlanlar.Item("IlkSutun", k - 1).Value)
-                ' The track bar values are millimetre offsets that shift every field on the page
-                ' by the same amount.
-                roX = SonKareX + trbYatay.Value * dPx
-                roY = SonKareY + trbDusey.Value * dPx
+                ' As the printed coding: the field starts on the Barkod Aralığı pitch from the grid's
+                ' first square, and each track bar step shifts every field on the page by 0.5 mm.
+                sbKareBulPdf(1, 1)
+                roX = SonKareX + (dgvAlanlar.Item("IlkSutun", k - 1).Value - 1) * txtAralik.Value * dPx + trbYatay.Value * 0.5 * dPx
+                roY = SonKareY + (dgvAlanlar.Item("IlkSatir", k - 1).Value - 1) * txtAralik.Value * dPx + trbDusey.Value * 0.5 * dPx
                 If dgvAlanlar.Item("AlanTuru", k - 1).Value = 0 _
                 Or dgvAlanlar.Item("AlanTuru", k - 1).Value = 4 Then ' Öğrenci No ve Sicil No alanlarını yazıyoruz
 

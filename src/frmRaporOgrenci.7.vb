@@ -79,11 +79,11 @@ Partial Public Class frmRaporOgrenci
             gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
             Y = Y + (0.5) * mm
 
-            SonSatir = i
+            SonSatir = i + 1
 
             ' A4 is about 842 points high, so a new page starts once Y passes roughly 842 - 42.5 =
-            ' 799.5 points.
-            If Y > page.Height.Point - (1.5) * mm Then
+            ' 799.5 points; it begins at the next row, and none follows the last row.
+            If Y > page.Height.Point - (1.5) * mm And i < dgvRapor.Rows.Count Then
                 GoTo 1
             End If
             If i = dgvRapor.Rows.Count Then
@@ -166,12 +166,12 @@ Partial Public Class frmRaporOgrenci
             gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
             Y = Y + (0.5) * mm
 
-            SonSatir = i
+            SonSatir = i + 1
 
-            If Y > page.Height.Point - (1.5) * mm Then
+            If Y > page.Height.Point - (1.5) * mm And i < MyMevcutTable.Rows.Count Then
                 GoTo 1
             End If
-            If i = dgvRapor.Rows.Count Then
+            If i = MyMevcutTable.Rows.Count Then
                 Exit For
             End If
         Next

@@ -179,9 +179,10 @@ Partial Public Class frmRaporOgrenci
             Belge.DefaultPageSettings.Landscape = dsGenel.Tables(0).Rows(0).Item("yatay").ToString = "Evet"
             MyBarkodSayisi = If(Belge.DefaultPageSettings.Landscape, 30, 45)
         Else
-            ' Genislik and Yukseklik are millimetres; the paper counts hundredths of an inch.
+            ' Genislik and Yukseklik are millimetres; the paper counts hundredths of an inch. The
+            ' marks fit below 1.7 cm (17 mm), as the grid's rows do.
             Belge.DefaultPageSettings.PaperSize = New PaperSize("Özel", CInt(dsGenel.Tables(0).Rows(0).Item("Genislik") / 0.254), CInt(dsGenel.Tables(0).Rows(0).Item("Yukseklik") / 0.254))
-            MyBarkodSayisi = Math.Round((dsGenel.Tables(0).Rows(0).Item("Yukseklik") - 1.7) / Aralik, 0) - 1
+            MyBarkodSayisi = Math.Round((dsGenel.Tables(0).Rows(0).Item("Yukseklik") - 17) / Aralik, 0) - 1
         End If
         Belge.DefaultPageSettings.Margins = New Margins(5, 5, 5, 5)
         myPrintableAreaHeight = Belge.DefaultPageSettings.Bounds.Height

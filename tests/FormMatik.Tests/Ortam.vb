@@ -13,9 +13,15 @@ Public Class Ortam
     Private ReadOnly Sunucu As Process
     Public ReadOnly Klasor As String = Path.Combine(Path.GetTempPath(), "formmatik-test-" & Guid.NewGuid.ToString("N"))
     Public ReadOnly BaglantiCumlesi As String
+    ' Saved PDFs are handed to xdg-open; the test's own one notes them here instead of opening a viewer.
+    Public ReadOnly Acilan As String = Path.Combine(Klasor, "acilan.txt")
+    Private ReadOnly Yol As String = Environment.GetEnvironmentVariable("PATH")
 
     Public Sub New()
         Directory.CreateDirectory(Klasor)
+        File.WriteAllText(Path.Combine(Klasor, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Acilan & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(Klasor, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", Klasor & ":" & Yol)
         Dim Dinleyici As New TcpListener(IPAddress.Loopback, 0)
         Dinleyici.Start()
         Dim Port As Integer = CType(Dinleyici.LocalEndpoint, IPEndPoint).Port
@@ -169,6 +175,7 @@ Public Class Ortam
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("PATH", Yol)
         If Module1.Baglanti.State <> ConnectionState.Closed Then Module1.Baglanti.Close()
         Try
             Sunucu.Kill()

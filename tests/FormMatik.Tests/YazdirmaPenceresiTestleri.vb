@@ -73,18 +73,26 @@ Public Class YazdirmaPenceresiTestleri
     Public Sub SinifListeleri_SinifBasinaBirSayfaOnizlerVePdfYazar()
         Using O As New Ortam
             Hazirla(O)
+            ' 10/B is longer than a page.
+            For No As Integer = 101 To 160
+                O.Calistir("Insert into Ogrenciler (okul_kodu, no, adisoyadi, sinif, sube) values ('100', @p0, @p1, '10', 'B')", No, "Öğrenci " & No)
+            Next
             Dim Dosya As String = Path.Combine(O.Klasor, "liste.pdf")
             Ortam.Arayuzde(Sub()
                                Dim R As frmRaporOgrenci = Pencere(O, "100/9/A", "100/10/B")
-                               Assert.Equal(2, OnizlemeSayfalari(R, R.pdRapor, R.cmdRapor))
+                               Assert.Equal(3, OnizlemeSayfalari(R, R.pdRapor, R.cmdRapor))
                                R.chkPdf.Checked = True
                                Ortam.Yanitla(Dosya & "|Save")
                                R.cmdRapor.PerformClick()
                            End Sub)
-            Assert.Equal(2, Ortam.PdfSayfaSayisi(Dosya))
+            ' Each student stands once: 10/B on two pages, then 9/A, and no page after it.
             Dim Metin As String = Ortam.PdfMetni(Dosya)
-            Assert.Contains("Mehmet Kaya", Metin)
-            Assert.Contains("Zeynep Ak", Metin)
+            Assert.Equal(3, Ortam.PdfSayfaSayisi(Dosya))
+            For Each Ad As String In {"Zeynep Ak", "Mehmet Kaya"}.Concat(Enumerable.Range(101, 60).Select(Function(n) "Öğrenci " & n))
+                Assert.Equal(1, Text.RegularExpressions.Regex.Matches(Metin, Ad & "\b").Count)
+            Next
+            Assert.Contains("Öğrenci 160", Metin.Split(ChrW(12))(1))
+            Assert.Contains("Mehmet Kaya", Metin.Split(ChrW(12))(2))
         End Using
     End Sub
 
@@ -96,14 +104,21 @@ Public Class YazdirmaPenceresiTestleri
             Ortam.Arayuzde(Sub()
                                Dim R As frmRaporOgrenci = Pencere(O, "100/9/A", "100/10/B")
                                Assert.Equal(1, OnizlemeSayfalari(R, R.pdMevcut, R.cmdSinifMevcutlari))
+                               ' Every ticked class is counted, whatever the students' grid shows (9/A's).
+                               For Each li As ListViewItem In R.lstSiniflar.Items
+                                   li.Checked = li.SubItems(1).Text = "9"
+                               Next
+                               OgrencilerTestleri.Cagir(R, "lstSiniflar_SelectedIndexChanged", R.lstSiniflar, EventArgs.Empty)
+                               For Each li As ListViewItem In R.lstSiniflar.Items
+                                   li.Checked = True
+                               Next
                                R.chkPdf.Checked = True
                                Ortam.Yanitla(Dosya & "|Save")
                                R.cmdSinifMevcutlari.PerformClick()
                            End Sub)
             Dim Metin As String = Ortam.PdfMetni(Dosya)
-            Assert.Contains("Atatürk Lisesi", Metin)
-            Assert.Matches("(?s)9.*A.*2", Metin)
-            Assert.Contains("3", Metin)
+            Assert.Matches("(?s)Atatürk Lisesi.*Toplam: 3.*10\s+B\s+1\s+9\s+A\s+2", Metin)
+            Assert.Matches("(?s)Cumhuriyet Ortaokulu.*Toplam: 2.*5\s+C\s+1\s+6\s+D\s+1", Metin)
         End Using
     End Sub
 
@@ -111,13 +126,10 @@ Public Class YazdirmaPenceresiTestleri
     Public Sub OptikForm_SeciliOgrencilerIcinSayfaVeKarekodYazar()
         Using O As New Ortam
             Hazirla(O)
+            O.Calistir("Alter table Formlar add Genislik int null")
+            O.Calistir("Alter table Formlar add Yukseklik int null")
+            O.Calistir("Insert into Formlar (form_adi, boyut, yatay, Genislik, Yukseklik) values ('Özel Boy', 'Özel', 'Hayir', 210, 297)")
             Dim Dosya As String = Path.Combine(O.Klasor, "optik.pdf")
-            ' The saved PDF is handed to xdg-open; this one notes what it was given.
-            Dim Acilan As String = Path.Combine(O.Klasor, "acilan.txt")
-            File.WriteAllText(Path.Combine(O.Klasor, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & Acilan & """" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(O.Klasor, "xdg-open") & """").WaitForExit()
-            Dim Yol As String = Environment.GetEnvironmentVariable("PATH")
-            Environment.SetEnvironmentVariable("PATH", O.Klasor & ":" & Yol)
             Ortam.Arayuzde(Sub()
                                Dim R As frmRaporOgrenci = Pencere(O, "100/9/A")
                                R.cmbFormAdi.Focus()
@@ -130,13 +142,23 @@ Public Class YazdirmaPenceresiTestleri
                                Ortam.Yanitla(Dosya & "|Save")
                                R.cmdOptik.PerformClick()
                                Assert.True(R.Visible)
+                               ' An Özel form as high as A4 has A4's 65 timing marks, one per row of its grid.
+                               R.chkPdf.Checked = False
+                               R.cmbFormAdi.SelectedIndex = 1
+                               OnizlemeSayfalari(R, R.pdOptik, R.cmdOptik)
+                               Assert.Equal(65, MyBarkodSayisi)
+                               R.chkPdf.Checked = True
+                               Ortam.Yanitla(Path.Combine(O.Klasor, "ozel.pdf") & "|Save")
+                               MyBarkodSayisi = 0
+                               R.cmdOptik.PerformClick()
+                               Assert.Equal(65, MyBarkodSayisi)
                            End Sub)
-            Environment.SetEnvironmentVariable("PATH", Yol)
+            ' Saved, the PDF is handed on to be opened, and the window stays.
             For i As Integer = 1 To 50
-                If File.Exists(Acilan) Then Exit For
+                If File.Exists(O.Acilan) Then Exit For
                 Threading.Thread.Sleep(100)
             Next
-            Assert.Equal(Dosya, File.ReadAllText(Acilan).Trim)
+            Assert.Contains(Dosya, File.ReadAllLines(O.Acilan))
             Assert.Equal(2, Ortam.PdfSayfaSayisi(Dosya))
             Dim Metin As String = Ortam.PdfMetni(Dosya)
             Assert.Contains("Ayşe Yılmaz", Metin)
@@ -146,21 +168,63 @@ Public Class YazdirmaPenceresiTestleri
         End Using
     End Sub
 
+    ' Bir PDF sayfasının resmi (pdftoppm), inç başına verilen nokta kadar.
+    Private Shared Function SayfaResmi(ByVal Pdf As String, ByVal Sayfa As Integer, ByVal Klasor As String, ByVal Cozunurluk As Integer) As String
+        Dim Resim As String = Path.Combine(Klasor, "sayfa" & Sayfa)
+        Process.Start("pdftoppm", String.Format("-r {3} -png -singlefile -f {2} -l {2} ""{0}"" ""{1}""", Pdf, Resim, Sayfa, Cozunurluk)).WaitForExit()
+        Return Resim & ".png"
+    End Function
+
     ' Bir sayfanın karekodu, okunduğu gibi.
     Private Shared Function Karekod(ByVal Pdf As String, ByVal Sayfa As Integer, ByVal Klasor As String) As String
-        Dim Resim As String = Path.Combine(Klasor, "sayfa" & Sayfa)
-        Process.Start("pdftoppm", String.Format("-r 200 -png -singlefile -f {2} -l {2} ""{0}"" ""{1}""", Pdf, Resim, Sayfa)).WaitForExit()
-        Using B As New Bitmap(Resim & ".png")
+        Using B As New Bitmap(SayfaResmi(Pdf, Sayfa, Klasor, 200))
             Dim Okuyucu As New ZXing.BarcodeReader
             Okuyucu.Options.TryHarder = True
             Return Okuyucu.Decode(B)?.Text
         End Using
     End Function
 
+    ' The filled bubbles of a page drawn at 100 dots an inch: dark round blobs about 3 mm across,
+    ' their centres in points.
+    Private Shared Function Kabarciklar(ByVal Sayfa As Image) As List(Of PointF)
+        Dim B As New Bitmap(Sayfa)
+        Dim Veri As Imaging.BitmapData = B.LockBits(New Rectangle(0, 0, B.Width, B.Height), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
+        Dim P(B.Width * B.Height - 1) As Integer
+        Runtime.InteropServices.Marshal.Copy(Veri.Scan0, P, 0, P.Length)
+        B.UnlockBits(Veri)
+        Dim W As Integer = B.Width
+        Dim Koyu = Function(i As Integer) As Boolean
+                       Dim C As Color = Color.FromArgb(P(i))
+                       Return C.A > 128 AndAlso Math.Min(C.R, Math.Min(C.G, C.B)) < 100
+                   End Function
+        Dim Goruldu(P.Length - 1) As Boolean
+        Dim Sonuc As New List(Of PointF)
+        For i As Integer = 0 To P.Length - 1
+            If Goruldu(i) OrElse Not Koyu(i) Then Continue For
+            Dim Yigin As New Stack(Of Integer)({i})
+            Goruldu(i) = True
+            Dim Sayi As Integer = 0, X1 As Integer = W, X2 As Integer = 0, Y1 As Integer = P.Length, Y2 As Integer = 0, SX As Double = 0, SY As Double = 0
+            While Yigin.Count > 0
+                Dim j As Integer = Yigin.Pop()
+                Dim X As Integer = j Mod W, Y As Integer = j \ W
+                Sayi += 1 : SX += X : SY += Y
+                X1 = Math.Min(X1, X) : X2 = Math.Max(X2, X) : Y1 = Math.Min(Y1, Y) : Y2 = Math.Max(Y2, Y)
+                For Each k As Integer In {If(X > 0, j - 1, -1), If(X < W - 1, j + 1, -1), j - W, j + W}
+                    If k >= 0 AndAlso k < P.Length AndAlso Not Goruldu(k) AndAlso Koyu(k) Then Goruldu(k) = True : Yigin.Push(k)
+                Next
+            End While
+            Dim G As Integer = X2 - X1 + 1, H As Integer = Y2 - Y1 + 1
+            If G >= 9 AndAlso G <= 15 AndAlso H >= 9 AndAlso H <= 15 AndAlso Sayi > 0.6 * G * H AndAlso Sayi < 0.9 * G * H Then Sonuc.Add(New PointF(SX / Sayi * 0.72, SY / Sayi * 0.72))
+        Next
+        Return Sonuc.OrderBy(Function(k) Math.Round(k.Y)).ThenBy(Function(k) k.X).ToList
+    End Function
+
     <Fact>
-    Public Sub SadeceKodlama_KaydirmalarSaklanirVeSayfalarBasilir()
+    Public Sub SadeceKodlama_KaydirmalarSaklanirPdfBasilanKodlamaylaAyniYerde()
         Using O As New Ortam
             Hazirla(O)
+            O.Calistir("Delete from Alanlar where alan_turu = 6")
+            Dim Dosya As String = Path.Combine(O.Klasor, "kodlama.pdf")
             Ortam.Arayuzde(Sub()
                                Dim R As frmRaporOgrenci = Pencere(O, "100/9/A")
                                R.cmbFormAdi.Focus()
@@ -168,15 +232,43 @@ Public Class YazdirmaPenceresiTestleri
                                R.cmbFormAdi.SelectedIndex = 0
                                R.chkKodlama.Checked = True
                                R.trbYatay.Focus()
-                               R.trbYatay.Value = 4
+                               R.trbYatay.Value = 6
                                OgrencilerTestleri.Cagir(R, "trbYatay_Scroll", R.trbYatay, EventArgs.Empty)
-                               Assert.Equal("2 mm", R.txtYatayDuzeltme.Text)
+                               Assert.Equal("3 mm", R.txtYatayDuzeltme.Text)
+                               R.trbDusey.Focus()
+                               R.trbDusey.Value = -4
+                               OgrencilerTestleri.Cagir(R, "trbDusey_Scroll", R.trbDusey, EventArgs.Empty)
+                               R.txtAralik.Value = 5
                                R.dgvRapor.SelectAll()
                                Assert.Equal(2, OnizlemeSayfalari(R, R.pdKodlama, R.cmdOptik))
+                               ' One student: the PDF puts each bubble where the printed coding does.
+                               R.dgvRapor.ClearSelection()
+                               R.dgvRapor.Rows(1).Selected = True
+                               ' The preview's page, from the preview controller that the status dialog's controller wraps.
+                               Dim Basilan As List(Of PointF) = Nothing
+                               Ortam.Gorununce(Function() R.ppdRapor, Sub(p)
+                                                                          Dim Onizleme As Printing.PreviewPrintController = R.pdKodlama.PrintController.GetType.GetField("underlyingController", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(R.pdKodlama.PrintController)
+                                                                          Basilan = Kabarciklar(Onizleme.GetPreviewPageInfo()(0).Image)
+                                                                          p.Close()
+                                                                      End Sub)
+                               R.cmdOptik.PerformClick()
+                               R.chkPdf.Checked = True
+                               Ortam.Yanitla(Dosya & "|Save")
+                               R.cmdOptik.PerformClick()
+                               Dim Yazilan As List(Of PointF)
+                               Using Pdf As New Bitmap(SayfaResmi(Dosya, 1, O.Klasor, 100))
+                                   Yazilan = Kabarciklar(Pdf)
+                               End Using
+                               Assert.NotEmpty(Basilan)
+                               Assert.Equal(Basilan.Count, Yazilan.Count)
+                               For i As Integer = 0 To Basilan.Count - 1
+                                   Assert.True(Math.Abs(Basilan(i).X - Yazilan(i).X) <= 1 And Math.Abs(Basilan(i).Y - Yazilan(i).Y) <= 1, Basilan(i).ToString & " " & Yazilan(i).ToString)
+                               Next
                                R.Close()
                                Global.FormMatik.My.MySettings.Default.Reload()
                                R = Pencere(O, "100/9/A")
-                               Assert.Equal(4, R.trbYatay.Value)
+                               Assert.Equal(6, R.trbYatay.Value)
+                               Assert.Equal(-4, R.trbDusey.Value)
                            End Sub)
         End Using
     End Sub
