@@ -112,6 +112,21 @@ Module Module1
         dgv.AllowUserToAddRows = YeniSatir
     End Sub
 
+    Public Class YaziciDenetcisi
+        Inherits System.Drawing.Printing.StandardPrintController
+        ' Under Mono the printer's text and images drawn from a source rectangle take only the world
+        ' transform, at a point a unit; each printed page is set up in points, 0.72 of a point a unit
+        ' (hundredths of an inch), set outright because Mono hands the same Graphics to every page.
+        Public Overrides Function OnStartPage(ByVal document As System.Drawing.Printing.PrintDocument, ByVal e As System.Drawing.Printing.PrintPageEventArgs) As Graphics
+            Dim Grafik As Graphics = MyBase.OnStartPage(document, e)
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                Grafik.PageUnit = GraphicsUnit.Point
+                Grafik.Transform = New Drawing2D.Matrix(0.72, 0, 0, 0.72, 0, 0)
+            End If
+            Return Grafik
+        End Function
+    End Class
+
     Private Class ResimHucresi
         Inherits DataGridViewImageCell
         ' An empty picture shows as no image (Mono would convert DBNull to an image and fail).

@@ -23,8 +23,8 @@ Partial Public Class frmMain
 
         ' A value of 1 is DialogResult.OK, so Cancel closes the dialog without printing.
         If sonuc = 1 Then
-            ' The preview leaves its own controller on the document under Mono; printing needs the standard one.
-            pdRapor.PrintController = New StandardPrintController
+            ' The preview leaves its own controller on the document under Mono; printing needs the standard one, set up for Mono's printer.
+            pdRapor.PrintController = New YaziciDenetcisi
             pdRapor.Print()
         End If
     End Sub

@@ -342,10 +342,10 @@ HataVar:
             Y1 = Y1 + e.Graphics.MeasureString("Salon Adı:", New Font("Arial", 9)).ToSize.Height
             e.Graphics.DrawLine(Pens.Black, New Point(50, Y1), New Point(pdRapor.DefaultPageSettings.PaperSize.Width - 50, Y1))
             Y1 = Y1 + 3
-            SonSatir = i
-            ' The page ends once Y1 is within 70 units of the printable height, and the next call
-            ' continues from SonSatir.
-            If Y1 > myPrintableAreaHeight - 70 Then
+            SonSatir = i + 1
+            ' The page ends once Y1 is within 70 units of the printable height, unless this was the
+            ' last row, and the next call continues from the following row, SonSatir.
+            If Y1 > myPrintableAreaHeight - 70 And i < dgvRapor.Rows.Count Then
                 Y1 = Y1 + 30
                 Exit Sub
             End If

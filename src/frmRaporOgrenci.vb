@@ -85,8 +85,8 @@ Partial Public Class frmRaporOgrenci
         ' Only OK prints. Any other result leaves the page unprinted.
         Dim DialogResult As DialogResult = pdiRapor.ShowDialog(Me)
         If DialogResult = Windows.Forms.DialogResult.OK Then
-            ' The preview leaves its own controller on the document under Mono; printing needs the standard one.
-            pdiRapor.Document.PrintController = New StandardPrintController
+            ' The preview leaves its own controller on the document under Mono; printing needs the standard one, set up for Mono's printer.
+            pdiRapor.Document.PrintController = New YaziciDenetcisi
             ' This mapping must stay the same as the one above, so the document printed is the one
             ' whose settings were chosen in the dialog.
             If MySonRaporTuru = "Optik" Then pdOptik.Print()

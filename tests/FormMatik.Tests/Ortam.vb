@@ -161,6 +161,44 @@ Public Class Ortam
         End Using
     End Function
 
+    ' The PDF printer's folder, and the first page printed there after a time.
+    Public Shared ReadOnly PdfKlasoru As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+
+    Public Shared Function BasilanPdf(ByVal Baslangic As DateTime) As String
+        Dim Yeni As String = Nothing
+        For i As Integer = 1 To 60
+            Yeni = Directory.GetFiles(PdfKlasoru).FirstOrDefault(Function(d) File.GetLastWriteTime(d) > Baslangic)
+            If Yeni IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.NotNull(Yeni)
+        Threading.Thread.Sleep(1000)
+        Return Yeni
+    End Function
+
+    ' Bir PDF sayfasının resmi (pdftoppm), inç başına verilen nokta kadar.
+    Public Shared Function SayfaResmi(ByVal Pdf As String, ByVal Sayfa As Integer, ByVal Klasor As String, ByVal Cozunurluk As Integer) As String
+        Dim Resim As String = Path.Combine(Klasor, "sayfa" & Sayfa)
+        Process.Start("pdftoppm", String.Format("-r {3} -png -singlefile -f {2} -l {2} ""{0}"" ""{1}""", Pdf, Resim, Sayfa, Cozunurluk)).WaitForExit()
+        Return Resim & ".png"
+    End Function
+
+    ' The first page of an open preview, from the preview controller that the status dialog's controller wraps.
+    Public Shared Function OnizlemeSayfasi(ByVal Belge As Printing.PrintDocument) As Image
+        Dim Onizleme As Printing.PreviewPrintController = Belge.PrintController.GetType.GetField("underlyingController", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Belge.PrintController)
+        Return Onizleme.GetPreviewPageInfo()(0).Image
+    End Function
+
+    ' The dark pixels of a page (black or coloured ink; not the gray watermark), row after row.
+    Public Shared Function Koyular(ByVal Sayfa As Image) As Boolean()
+        Dim B As New Bitmap(Sayfa)
+        Dim Veri As Imaging.BitmapData = B.LockBits(New Rectangle(0, 0, B.Width, B.Height), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
+        Dim P(B.Width * B.Height - 1) As Integer
+        Runtime.InteropServices.Marshal.Copy(Veri.Scan0, P, 0, P.Length)
+        B.UnlockBits(Veri)
+        Return P.Select(Function(Renk) Color.FromArgb(Renk).A > 128 AndAlso Math.Min(Color.FromArgb(Renk).R, Math.Min(Color.FromArgb(Renk).G, Color.FromArgb(Renk).B)) < 100).ToArray
+    End Function
+
     Public Shared Function PdfSayfaSayisi(ByVal Yol As String) As Integer
         Return PdfSharp.Pdf.IO.PdfReader.Open(Yol, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import).PageCount
     End Function

@@ -3,8 +3,6 @@ Imports System.IO
 ' Ana pencereden yazdırma: önizleme, yazıcı ve PDF.
 Public Class YazdirTestleri
 
-    Private Shared ReadOnly PdfKlasoru As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-
     Private Shared Sub FormHazirla(ByVal F As frmMain)
         F.TabControl1.SelectedTab = F.TabPage2
         Ortam.Yanitla("Deneme Formu|OK", "A4|OK")
@@ -18,11 +16,26 @@ Public Class YazdirTestleri
         F.dgvAlanlar.Rows(0).Cells("Degerler").Value = "0123456789"
     End Sub
 
+    ' Where the form's page puts the top and the middle of its name and the top-left corner of its
+    ' first timing mark, in points (the page drawn at 100 dots an inch).
+    Private Shared Function FormYerleri(ByVal Sayfa As Image) As Double()
+        Dim Murekkep() As Boolean = Ortam.Koyular(Sayfa)
+        Dim W As Integer = Sayfa.Width
+        Dim Koyu = Function(x As Integer, y As Integer) Murekkep(y * W + x)
+        Dim Ust As Integer = Enumerable.Range(0, Sayfa.Height).First(Function(y) Enumerable.Range(60, W - 60).Any(Function(x) Koyu(x, y)))
+        Dim Ad As List(Of Integer) = Enumerable.Range(Ust, 12).SelectMany(Function(y) Enumerable.Range(60, W - 60).Where(Function(x) Koyu(x, y))).ToList
+        ' The marks stand 0.5 to 0.85 cm from the left edge.
+        Dim Isaret As Integer = Enumerable.Range(0, Sayfa.Height).First(Function(y) Koyu(27, y))
+        Dim Sol As Integer = Enumerable.Range(0, W).First(Function(x) Koyu(x, Isaret + 2))
+        Return {Ust * 0.72, (Ad.Min + Ad.Max) / 2 * 0.72, Isaret * 0.72, Sol * 0.72}
+    End Function
+
     <Fact>
     Public Sub Yazdir_OnizlemeRenkSecimiyleAcilirVeYaziciyaDemoIleBasar()
-        Directory.CreateDirectory(PdfKlasoru)
+        Directory.CreateDirectory(Ortam.PdfKlasoru)
         Dim Baslangic As DateTime = DateTime.Now.AddSeconds(-1)
         Using O As New Ortam
+            Dim Onizlenen() As Double = Nothing
             Ortam.Arayuzde(Sub()
                                Dim F As frmMain = O.AnaPencere()
                                Dim Araclar As ToolStrip = fncOnizlemeAraclari(F.ppdRapor)
@@ -30,10 +43,12 @@ Public Class YazdirTestleri
                                Dim Renk As ToolStripComboBox = Araclar.Items.OfType(Of ToolStripComboBox).Single
                                Assert.Equal({"Renkli", "Gri Tonlamalı"}, Renk.Items.Cast(Of String).ToArray)
                                FormHazirla(F)
+                               F.mnuFormAdi.Checked = True
                                Dim Sayfa As Integer = 0
                                AddHandler F.pdRapor.PrintPage, Sub(s, e) Sayfa += 1
                                Ortam.Gorununce(Function() F.ppdRapor, Sub(p)
                                                                           Assert.True(Sayfa > 0)
+                                                                          Onizlenen = FormYerleri(Ortam.OnizlemeSayfasi(F.pdRapor))
                                                                           Ortam.Yanitla("OK")
                                                                           Araclar.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Yazdır").PerformClick()
                                                                           p.Close()
@@ -41,16 +56,16 @@ Public Class YazdirTestleri
                                F.cmdFormYazdir.PerformButtonClick()
                                Assert.Equal(2, Sayfa)
                            End Sub)
+            Dim Basilan As String = Ortam.BasilanPdf(Baslangic)
+            Assert.Contains("DEMO", Ortam.PdfMetni(Basilan))
+            ' The printed page's text and marks stand where the preview puts them.
+            Using Sayfa As New Bitmap(Ortam.SayfaResmi(Basilan, 1, O.Klasor, 100))
+                Dim Yerler() As Double = FormYerleri(Sayfa)
+                For i As Integer = 0 To 3
+                    Assert.True(Math.Abs(Onizlenen(i) - Yerler(i)) <= 2, String.Join(" ", Onizlenen) & " / " & String.Join(" ", Yerler))
+                Next
+            End Using
         End Using
-        Dim Yeni As String = Nothing
-        For i As Integer = 1 To 60
-            Yeni = Directory.GetFiles(PdfKlasoru).FirstOrDefault(Function(d) File.GetLastWriteTime(d) > Baslangic)
-            If Yeni IsNot Nothing Then Exit For
-            Threading.Thread.Sleep(500)
-        Next
-        Assert.NotNull(Yeni)
-        Threading.Thread.Sleep(1000)
-        Assert.Contains("DEMO", Ortam.PdfMetni(Yeni))
     End Sub
 
     <Fact>

@@ -78,9 +78,18 @@ Public Class YazdirmaPenceresiTestleri
                 O.Calistir("Insert into Ogrenciler (okul_kodu, no, adisoyadi, sinif, sube) values ('100', @p0, @p1, '10', 'B')", No, "Öğrenci " & No)
             Next
             Dim Dosya As String = Path.Combine(O.Klasor, "liste.pdf")
+            Directory.CreateDirectory(Ortam.PdfKlasoru)
+            Dim Baslangic As DateTime = DateTime.Now.AddSeconds(-1)
             Ortam.Arayuzde(Sub()
                                Dim R As frmRaporOgrenci = Pencere(O, "100/9/A", "100/10/B")
                                Assert.Equal(3, OnizlemeSayfalari(R, R.pdRapor, R.cmdRapor))
+                               ' Printed through the preview's Yazdır too.
+                               Ortam.Gorununce(Function() R.ppdRapor, Sub(p)
+                                                                          Ortam.Yanitla("OK")
+                                                                          fncOnizlemeAraclari(R.ppdRapor).Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Yazdır").PerformClick()
+                                                                          p.Close()
+                                                                      End Sub)
+                               R.cmdRapor.PerformClick()
                                R.chkPdf.Checked = True
                                Ortam.Yanitla(Dosya & "|Save")
                                R.cmdRapor.PerformClick()
@@ -93,6 +102,10 @@ Public Class YazdirmaPenceresiTestleri
             Next
             Assert.Contains("Öğrenci 160", Metin.Split(ChrW(12))(1))
             Assert.Contains("Mehmet Kaya", Metin.Split(ChrW(12))(2))
+            Dim Basilan As String = Ortam.PdfMetni(Ortam.BasilanPdf(Baslangic))
+            For No As Integer = 101 To 160
+                Assert.Equal(1, Text.RegularExpressions.Regex.Matches(Basilan, "renci " & No & "\b").Count)
+            Next
         End Using
     End Sub
 
@@ -168,16 +181,9 @@ Public Class YazdirmaPenceresiTestleri
         End Using
     End Sub
 
-    ' Bir PDF sayfasının resmi (pdftoppm), inç başına verilen nokta kadar.
-    Private Shared Function SayfaResmi(ByVal Pdf As String, ByVal Sayfa As Integer, ByVal Klasor As String, ByVal Cozunurluk As Integer) As String
-        Dim Resim As String = Path.Combine(Klasor, "sayfa" & Sayfa)
-        Process.Start("pdftoppm", String.Format("-r {3} -png -singlefile -f {2} -l {2} ""{0}"" ""{1}""", Pdf, Resim, Sayfa, Cozunurluk)).WaitForExit()
-        Return Resim & ".png"
-    End Function
-
     ' Bir sayfanın karekodu, okunduğu gibi.
     Private Shared Function Karekod(ByVal Pdf As String, ByVal Sayfa As Integer, ByVal Klasor As String) As String
-        Using B As New Bitmap(SayfaResmi(Pdf, Sayfa, Klasor, 200))
+        Using B As New Bitmap(Ortam.SayfaResmi(Pdf, Sayfa, Klasor, 200))
             Dim Okuyucu As New ZXing.BarcodeReader
             Okuyucu.Options.TryHarder = True
             Return Okuyucu.Decode(B)?.Text
@@ -187,30 +193,22 @@ Public Class YazdirmaPenceresiTestleri
     ' The filled bubbles of a page drawn at 100 dots an inch: dark round blobs about 3 mm across,
     ' their centres in points.
     Private Shared Function Kabarciklar(ByVal Sayfa As Image) As List(Of PointF)
-        Dim B As New Bitmap(Sayfa)
-        Dim Veri As Imaging.BitmapData = B.LockBits(New Rectangle(0, 0, B.Width, B.Height), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
-        Dim P(B.Width * B.Height - 1) As Integer
-        Runtime.InteropServices.Marshal.Copy(Veri.Scan0, P, 0, P.Length)
-        B.UnlockBits(Veri)
-        Dim W As Integer = B.Width
-        Dim Koyu = Function(i As Integer) As Boolean
-                       Dim C As Color = Color.FromArgb(P(i))
-                       Return C.A > 128 AndAlso Math.Min(C.R, Math.Min(C.G, C.B)) < 100
-                   End Function
-        Dim Goruldu(P.Length - 1) As Boolean
+        Dim Murekkep() As Boolean = Ortam.Koyular(Sayfa)
+        Dim W As Integer = Sayfa.Width
+        Dim Goruldu(Murekkep.Length - 1) As Boolean
         Dim Sonuc As New List(Of PointF)
-        For i As Integer = 0 To P.Length - 1
-            If Goruldu(i) OrElse Not Koyu(i) Then Continue For
+        For i As Integer = 0 To Murekkep.Length - 1
+            If Goruldu(i) OrElse Not Murekkep(i) Then Continue For
             Dim Yigin As New Stack(Of Integer)({i})
             Goruldu(i) = True
-            Dim Sayi As Integer = 0, X1 As Integer = W, X2 As Integer = 0, Y1 As Integer = P.Length, Y2 As Integer = 0, SX As Double = 0, SY As Double = 0
+            Dim Sayi As Integer = 0, X1 As Integer = W, X2 As Integer = 0, Y1 As Integer = Murekkep.Length, Y2 As Integer = 0, SX As Double = 0, SY As Double = 0
             While Yigin.Count > 0
                 Dim j As Integer = Yigin.Pop()
                 Dim X As Integer = j Mod W, Y As Integer = j \ W
                 Sayi += 1 : SX += X : SY += Y
                 X1 = Math.Min(X1, X) : X2 = Math.Max(X2, X) : Y1 = Math.Min(Y1, Y) : Y2 = Math.Max(Y2, Y)
                 For Each k As Integer In {If(X > 0, j - 1, -1), If(X < W - 1, j + 1, -1), j - W, j + W}
-                    If k >= 0 AndAlso k < P.Length AndAlso Not Goruldu(k) AndAlso Koyu(k) Then Goruldu(k) = True : Yigin.Push(k)
+                    If k >= 0 AndAlso k < Murekkep.Length AndAlso Not Goruldu(k) AndAlso Murekkep(k) Then Goruldu(k) = True : Yigin.Push(k)
                 Next
             End While
             Dim G As Integer = X2 - X1 + 1, H As Integer = Y2 - Y1 + 1
@@ -244,11 +242,9 @@ Public Class YazdirmaPenceresiTestleri
                                ' One student: the PDF puts each bubble where the printed coding does.
                                R.dgvRapor.ClearSelection()
                                R.dgvRapor.Rows(1).Selected = True
-                               ' The preview's page, from the preview controller that the status dialog's controller wraps.
                                Dim Basilan As List(Of PointF) = Nothing
                                Ortam.Gorununce(Function() R.ppdRapor, Sub(p)
-                                                                          Dim Onizleme As Printing.PreviewPrintController = R.pdKodlama.PrintController.GetType.GetField("underlyingController", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(R.pdKodlama.PrintController)
-                                                                          Basilan = Kabarciklar(Onizleme.GetPreviewPageInfo()(0).Image)
+                                                                          Basilan = Kabarciklar(Ortam.OnizlemeSayfasi(R.pdKodlama))
                                                                           p.Close()
                                                                       End Sub)
                                R.cmdOptik.PerformClick()
@@ -256,7 +252,7 @@ Public Class YazdirmaPenceresiTestleri
                                Ortam.Yanitla(Dosya & "|Save")
                                R.cmdOptik.PerformClick()
                                Dim Yazilan As List(Of PointF)
-                               Using Pdf As New Bitmap(SayfaResmi(Dosya, 1, O.Klasor, 100))
+                               Using Pdf As New Bitmap(Ortam.SayfaResmi(Dosya, 1, O.Klasor, 100))
                                    Yazilan = Kabarciklar(Pdf)
                                End Using
                                Assert.NotEmpty(Basilan)
