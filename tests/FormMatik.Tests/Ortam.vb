@@ -196,7 +196,10 @@ Public Class Ortam
         Dim P(B.Width * B.Height - 1) As Integer
         Runtime.InteropServices.Marshal.Copy(Veri.Scan0, P, 0, P.Length)
         B.UnlockBits(Veri)
-        Return P.Select(Function(Renk) Color.FromArgb(Renk).A > 128 AndAlso Math.Min(Color.FromArgb(Renk).R, Math.Min(Color.FromArgb(Renk).G, Color.FromArgb(Renk).B)) < 100).ToArray
+        Return P.Select(Function(Deger)
+                            Dim Renk As Color = Color.FromArgb(Deger)
+                            Return Renk.A > 128 AndAlso Math.Min(Renk.R, Math.Min(Renk.G, Renk.B)) < 100
+                        End Function).ToArray
     End Function
 
     Public Shared Function PdfSayfaSayisi(ByVal Yol As String) As Integer
