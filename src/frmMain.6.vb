@@ -389,9 +389,9 @@ Partial Public Class frmMain
                         e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, BackgroundBrush, kareY * -1, kareX * 1, sf)
 
                     End If
-                    ' This clears the rotation so later fields in the loop are drawn upright. It
-                    ' also drops any transform that was set before this field.
-                    e.Graphics.ResetTransform()
+                    ' This undoes the rotation so later fields in the loop are drawn upright. Any
+                    ' transform that was set before this field stays.
+                    e.Graphics.RotateTransform(90, Drawing2D.MatrixOrder.Append)
                 Else
                     If Me.dgvAlanlar.Item("MetinAlan", aI - 1).Value <> "" Then
                         e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Brushes.Black, kareX, kareY)

@@ -374,7 +374,7 @@ Partial Public Class frmRaporOgrenci
                         Sf.Alignment = StringAlignment.Near
                         Sf.LineAlignment = StringAlignment.Near
                         ' After the -90° rotation, the point (-MyY, MyX) lands on (MyX, MyY), so
-                        ' the text starts at the field's corner. The transform must be reset
+                        ' the text starts at the field's corner. The rotation must be undone
                         ' afterwards, or every later field on the page would be drawn rotated.
                         e.Graphics.RotateTransform(-90, Drawing2D.MatrixOrder.Append)
                         If dgvAlanlar.Item("MetinAlan", k - 1).Value <> "" Then
@@ -385,7 +385,7 @@ Partial Public Class frmRaporOgrenci
                         Else
                             e.Graphics.DrawString(dgvAlanlar.Item("Degerler", k - 1).Value, nMyFont, MyFirca, -1 * MyY, 1 * MyX, Sf)
                         End If
-                        e.Graphics.ResetTransform()
+                        e.Graphics.RotateTransform(90, Drawing2D.MatrixOrder.Append)
                     Else
                         If dgvAlanlar.Item("MetinAlan", k - 1).Value <> "" Then
                             e.Graphics.DrawString(fncMetinBul(k, q), nMyFont, Brushes.Black, MyX, MyY)

@@ -250,9 +250,9 @@ Partial Public Class frmRaporOgrenci
                         e.Graphics.DrawString(fncMetinBul(myalan, myrow), _
                                            redFont, Brushes.Black, -1 * MyYatay, 1 * MyDikey, myStringStyle)
 
-                        ' This must follow the rotated draw, otherwise every later field on the
-                        ' page would be drawn rotated.
-                        e.Graphics.ResetTransform()
+                        ' This undoes the rotation after the rotated draw, otherwise every later
+                        ' field on the page would be drawn rotated.
+                        e.Graphics.RotateTransform(90, MatrixOrder.Append)
 
                     Else ' Yatay Metin ise
                         ' Horizontal text is drawn only when MetinAlan is set.

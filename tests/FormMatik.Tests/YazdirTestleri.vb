@@ -7,17 +7,23 @@ Public Class YazdirTestleri
         F.TabControl1.SelectedTab = F.TabPage2
         Ortam.Yanitla("Deneme Formu|OK", "A4|OK")
         F.cmdFormEkle.PerformClick()
-        sbKareBul(3, 3)
-        OgrencilerTestleri.Cagir(F, "picForm_Click", F.picSecim, New MouseEventArgs(MouseButtons.Left, 1, CInt(SonKareX + 5), CInt(SonKareY + 5), 0))
-        sbKareBul(12, 6)
-        OgrencilerTestleri.Cagir(F, "picForm_Click", F.picSecim, New MouseEventArgs(MouseButtons.Left, 1, CInt(SonKareX + 5), CInt(SonKareY + 5), 0))
-        F.Button1.PerformClick()
-        F.dgvAlanlar.Rows(0).Cells("Baslik").Value = "Numara"
-        F.dgvAlanlar.Rows(0).Cells("Degerler").Value = "0123456789"
+        ' Alan 1 dikey bir metin, alan 2 numara kabarcıkları.
+        For Each Kareler As Integer() In {New Integer() {6, 12, 6, 14}, New Integer() {3, 3, 12, 6}}
+            For i As Integer = 0 To 2 Step 2
+                sbKareBul(Kareler(i), Kareler(i + 1))
+                OgrencilerTestleri.Cagir(F, "picForm_Click", F.picSecim, New MouseEventArgs(MouseButtons.Left, 1, CInt(SonKareX + 5), CInt(SonKareY + 5), 0))
+            Next
+            F.Button1.PerformClick()
+        Next
+        F.dgvAlanlar.Rows(0).Cells("AlanTuru").Value = 5
+        F.dgvAlanlar.Rows(0).Cells("Baslik").Value = "Dikey"
+        F.dgvAlanlar.Rows(0).Cells("Degerler").Value = "Ad"
+        F.dgvAlanlar.Rows(1).Cells("Baslik").Value = "Numara"
+        F.dgvAlanlar.Rows(1).Cells("Degerler").Value = "0123456789"
     End Sub
 
-    ' Where the form's page puts the top and the middle of its name and the top-left corner of its
-    ' first timing mark, in points (the page drawn at 100 dots an inch).
+    ' Where the form's page puts the top and the middle of its name, the top-left corner of its
+    ' first timing mark and the bottom of its fields, in points (the page drawn at 100 dots an inch).
     Private Shared Function FormYerleri(ByVal Sayfa As Image) As Double()
         Dim Murekkep() As Boolean = Ortam.Koyular(Sayfa)
         Dim W As Integer = Sayfa.Width
@@ -27,7 +33,8 @@ Public Class YazdirTestleri
         ' The marks stand 0.5 to 0.85 cm from the left edge.
         Dim Isaret As Integer = Enumerable.Range(0, Sayfa.Height).First(Function(y) Koyu(27, y))
         Dim Sol As Integer = Enumerable.Range(0, W).First(Function(x) Koyu(x, Isaret + 2))
-        Return {Ust * 0.72, (Ad.Min + Ad.Max) / 2 * 0.72, Isaret * 0.72, Sol * 0.72}
+        Dim Alt As Integer = Enumerable.Range(0, Sayfa.Height).Last(Function(y) Enumerable.Range(60, W - 60).Any(Function(x) Koyu(x, y)))
+        Return {Ust * 0.72, (Ad.Min + Ad.Max) / 2 * 0.72, Isaret * 0.72, Sol * 0.72, Alt * 0.72}
     End Function
 
     <Fact>
@@ -61,7 +68,8 @@ Public Class YazdirTestleri
             ' The printed page's text and marks stand where the preview puts them.
             Using Sayfa As New Bitmap(Ortam.SayfaResmi(Basilan, 1, O.Klasor, 100))
                 Dim Yerler() As Double = FormYerleri(Sayfa)
-                For i As Integer = 0 To 3
+                ' The numbers' field follows a vertical text, and still stands where the preview puts it.
+                For i As Integer = 0 To 4
                     Assert.True(Math.Abs(Onizlenen(i) - Yerler(i)) <= 2, String.Join(" ", Onizlenen) & " / " & String.Join(" ", Yerler))
                 Next
             End Using
