@@ -82,6 +82,15 @@ Module Module1
         End Try
     End Sub
 
+    ' Belgeyi yazdırır; yazdırılamazsa (örneğin yazıcı yoksa) bunu kullanıcıya söyler.
+    Public Sub sbYazdir(ByVal Belge As System.Drawing.Printing.PrintDocument)
+        Try
+            Belge.Print()
+        Catch ex As Exception
+            MsgBox("Yazdırma sırasında bir hata oluştu." & vbNewLine & ex.Message, MsgBoxStyle.OkOnly, "Hata")
+        End Try
+    End Sub
+
     Public Function fncOnizlemeAraclari(ByVal ppd As PrintPreviewDialog) As ToolStrip
         ' Windows'ta önizleme penceresinin araç çubuğu Controls(1)'dir; Mono'da ToolStrip yoktur, eklenir.
         For Each Kontrol As Control In ppd.Controls

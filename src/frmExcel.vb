@@ -138,7 +138,7 @@ Public Class frmExcel
 
             EkleSorgu = ""
             'Numara bilgisini kontrol et eşit olanları sil eklemeden önce
-            If chkNumaraKontrol.Checked = False Then
+            If chkNumaraKontrol.Checked = False And MyOgrenciNo <> 0 Then
                 ' Duplicate numbers are not allowed here, so any student with the same school and
                 ' number is replaced by the new row.
                 Sorgu = "Delete from Ogrenciler where okul_kodu=@okul_kodu and no=@no"
@@ -147,8 +147,9 @@ Public Class frmExcel
                 sla10.Parameters.AddWithValue("@no", MyOgrenciNo)
                 sla10.ExecuteNonQuery()
             Else
-                ' Duplicate numbers are allowed here, so only a student with the same school,
-                ' number and name is replaced. Others with that number stay.
+                ' Duplicate numbers are allowed here, or the row has no number (0), so only a
+                ' student with the same school, number and name is replaced. Others with that
+                ' number stay.
                 Sorgu = "Delete from Ogrenciler where okul_kodu=@okul_kodu and no=@no and adisoyadi=@adisoyadi"
                 Dim sla10 As New SqlCommand(Sorgu, baglanti)
                 sla10.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
@@ -175,6 +176,7 @@ Public Class frmExcel
         Next
         lblDurum.Text = ""
         xlApp.workbooks.close()
+        xlApp.Quit()
         xlApp = Nothing
         ' The path is saved only after every row is imported, and the Load handler reads it back
         ' next time.
@@ -193,6 +195,7 @@ Public Class frmExcel
 ' On any error a message is shown and the form stays open. Rows imported before the error remain
 ' in the database.
 hatavarGidon:
+        If xlApp IsNot Nothing Then xlApp.Quit()
         xlApp = Nothing
         Me.Cursor = Cursors.Default
         MsgBox("Beklenmedik bir hata oluştu." & vbNewLine & Err.Description, MsgBoxStyle.OkOnly, "Hata")

@@ -12,7 +12,7 @@ Partial Public Class frmMain
 
     Private Sub PDB_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PDB.Click
 
-        ' An error on any line below skips that line and runs the next.
+        ' An error on any line below skips that line and runs the next; a failed print is reported.
         On Error Resume Next
         Me.Cursor = Cursors.WaitCursor
         pdiRapor.Document = pdRapor
@@ -25,7 +25,7 @@ Partial Public Class frmMain
         If sonuc = 1 Then
             ' The preview leaves its own controller on the document under Mono; printing needs the standard one, set up for Mono's printer.
             pdRapor.PrintController = New YaziciDenetcisi
-            pdRapor.Print()
+            sbYazdir(pdRapor)
         End If
     End Sub
 
@@ -63,8 +63,11 @@ Partial Public Class frmMain
                 SeciliBrs = New SolidBrush(Color.FromArgb(100, System.Drawing.Color.Green))
             End If
             grAlan.FillRectangle(SeciliBrs, ktmp)
+            SeciliBrs.Dispose()
         Next
+        grAlan.Dispose()
 
+        If picAlan.Image IsNot Nothing Then picAlan.Image.Dispose()
         picAlan.Image = tmpOnPlan
         picAlan.Width = tmpOnPlan.Width
         picAlan.Height = tmpOnPlan.Height

@@ -20,6 +20,7 @@ Partial Public Class frmMain
         Dim SutunSayisi As Integer
 
 
+        If picSecim.Image IsNot Nothing Then picSecim.Image.Dispose()
         picSecim.Image = Nothing
         picSecim.Parent = picAlan
         picSecim.Left = 0
@@ -51,6 +52,7 @@ Partial Public Class frmMain
             ' An alpha of 100 out of 255 keeps the form visible under the selection.
             Firca = New SolidBrush(Color.FromArgb(100, Color.Red))
             Renk.FillRectangle(Firca, Konum)
+            Firca.Dispose()
             ' Both counts come from the bottom-right pixel edge of the selection and are converted
             ' with CInt, which rounds halves to the nearest even number. SecimSatir and SecimSutun
             ' are subtracted below, so the label shows the span rather than the end position.
@@ -156,7 +158,7 @@ Partial Public Class frmMain
         Try
             ' This is in a separate Try, so it is attempted on every start, not only when the
             ' column is new.
-            Sorgu = "Update Alanlar set baslik_font_name = 'Arial' where isnull(baslik_font_name,0)=0"
+            Sorgu = "Update Alanlar set baslik_font_name = 'Arial' where isnull(baslik_font_name,'')=''"
             sqlKomutu = New SqlCommand(Sorgu, Baglanti)
             sqlKomutu.ExecuteNonQuery()
         Catch ex As Exception
@@ -195,7 +197,7 @@ Partial Public Class frmMain
 
         Try
 
-            Sorgu = "Update Alanlar set baslik_font_bold = 'Hayir' where isnull(baslik_font_bold,0)=0"
+            Sorgu = "Update Alanlar set baslik_font_bold = 'Hayir' where isnull(baslik_font_bold,'')=''"
             sqlKomutu = New SqlCommand(Sorgu, Baglanti)
             sqlKomutu.ExecuteNonQuery()
 
@@ -470,7 +472,13 @@ Partial Public Class frmMain
         Else
             ' Validate pushes pending control edits into the data before Update writes them.
             Me.Validate()
+            Err.Clear()
             sdaOgrenci.Update(dsOgrenci.Tables("Ogrenciler"))
+            ' A failed update leaves the unsaved rows as they are, so they can be mended and saved again.
+            If Err.Number <> 0 Then
+                MsgBox("Kayıt sırasında bir hata oluştu." & vbNewLine & Err.Description, MsgBoxStyle.OkOnly, "Hata")
+                Exit Sub
+            End If
             dsOgrenci.AcceptChanges()
         End If
     End Sub
@@ -616,6 +624,8 @@ L0:
         YeniOrnek = New Bitmap(CInt(Oran * Ornek.Width), CInt(Oran * Ornek.Height))
         Grafik = Graphics.FromImage(YeniOrnek)
         Grafik.DrawImage(Ornek, 0, 0, (Oran * Ornek.Width), (Oran * Ornek.Height))
+        Grafik.Dispose()
+        Ornek.Dispose()
         ' The student's row gets the image bytes, which the reports decode.
         Dim Akis As New System.IO.MemoryStream
         YeniOrnek.Save(Akis, ImageFormat.Png)

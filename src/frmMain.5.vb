@@ -14,6 +14,7 @@ Partial Public Class frmMain
         picIzgara.Parent = picForm
         picIzgara.Left = 0
         picIzgara.Top = 0
+        If picIzgara.Image IsNot Nothing Then picIzgara.Image.Dispose()
         picIzgara.Image = Nothing
         picIzgara.Image = New Bitmap(picForm.Image.Width, picForm.Image.Height)
         picIzgara.BackColor = Color.Transparent
@@ -22,12 +23,13 @@ Partial Public Class frmMain
         Dim G = Graphics.FromImage(picIzgara.Image)
         Dim MyRectangle As Rectangle
         Dim i, j As Integer
+        Dim Kalem As New Pen(Color.FromArgb(50, Color.Blue))
         ' Both counts depend on the image size, so picForm.Image must already exist; sbFormYukle
         ' creates it. For example, at 40 px per cm, a height of 1169 gives Round((1169 - 68) /
         ' 16.932) - 1 = 65 - 1 = 64 rows. Math.Round uses banker's rounding, so an exact .5 goes
         ' to the even number.
         MyKareSatirSayisi = Math.Round((picForm.Height - (1.7 * MyPixelPerCmY)) / (0.4233 * MyPixelPerCmY), 0) - 1
-        MyKareSutunSayisi = Math.Round((picForm.Width - (1.6483 * MyPixelPerCmY)) / (0.4233 * MyPixelPerCmY), 0)
+        MyKareSutunSayisi = Math.Round((picForm.Width - (1.6483 * MyPixelPerCmX)) / (0.4233 * MyPixelPerCmX), 0)
         MyKareTable = New DataTable
         ' Columns added without a type are String columns, so X, Y, W, H and the row and column
         ' numbers are stored as text and readers must convert them back.
@@ -46,7 +48,7 @@ Partial Public Class frmMain
                 ' separates neighbours.
                 MyRectangle.X = (0.9483 * MyPixelPerCmX) + (((j - 1) * 0.4233) * MyPixelPerCmX)
                 MyRectangle.Y = (1.115 * MyPixelPerCmY) + (((i - 1) * 0.4233) * MyPixelPerCmY)
-                G.DrawRectangle(New Pen(Color.FromArgb(50, Color.Blue)), MyRectangle)
+                G.DrawRectangle(Kalem, MyRectangle)
                 ' One row is added per square in row-major order, with SatirNo and SutunNo both
                 ' starting at 1.
                 MyKareTable.Rows.Add()
@@ -58,15 +60,18 @@ Partial Public Class frmMain
                 MyKareTable.Rows(MyKareTable.Rows.Count - 1).Item("SutunNo") = j
             Next
         Next
+        Kalem.Dispose()
         G.Dispose()
     End Sub
 
     Sub sbFormKaydet()
         ' Saving replaces the form's fields: all rows are deleted first and then reinserted one
-        ' command at a time. If an insert fails partway, the form keeps only the rows inserted
-        ' before it.
+        ' command at a time, in one transaction. If an insert fails partway, it is rolled back and
+        ' the form keeps the fields it had.
+        Dim Islem As SqlTransaction = Baglanti.BeginTransaction()
+        Try
         Sorgu = "Delete from Alanlar where form_id like '" & FormIdDizi(cmbFormAdi.SelectedIndex) & "'"
-        Dim MyKmt As New SqlCommand(Sorgu, Baglanti)
+        Dim MyKmt As New SqlCommand(Sorgu, Baglanti, Islem)
         ' ExecuteNonQuery needs Baglanti to be open already, unlike SqlDataAdapter.Fill, which
         ' opens a closed connection itself.
         MyKmt.ExecuteNonQuery()
@@ -77,7 +82,7 @@ Partial Public Class frmMain
             FormIdDizi(cmbFormAdi.SelectedIndex) & "', '" & i & "', " & _
             "@AlanTuru, @AlanAdi, @IlkSatir, @IlkSutun, @SatirSayisi, @SutunSayisi,@Degerler, @SatirdanOku,@Baslik" & _
             ", @FontName, @FontSize, @FontBold, @IlkNumara, @Logo, @MetinAlan,@GolgeKaydir,@BaslikFontName,@BaslikFontSize,@BaslikFontBold)"
-            MyKmt = New SqlCommand(Sorgu, Baglanti)
+            MyKmt = New SqlCommand(Sorgu, Baglanti, Islem)
             ' Prefixing with "" turns Nothing or DBNull cells into empty strings.
             MyKmt.Parameters.AddWithValue("@AlanTuru", "" & dgvAlanlar("AlanTuru", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@AlanAdi", "" & dgvAlanlar("AlanAdi", i - 1).Value)
@@ -85,11 +90,9 @@ Partial Public Class frmMain
             MyKmt.Parameters.AddWithValue("@IlkSutun", "" & dgvAlanlar("IlkSutun", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@SatirSayisi", "" & dgvAlanlar("SatirSayisi", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@SutunSayisi", "" & dgvAlanlar("SutunSayisi", i - 1).Value)
-            ' Degerler and Baslik have no "" prefix, so an empty cell is passed with its own value
-            ' instead of an empty string.
-            MyKmt.Parameters.AddWithValue("@Degerler", dgvAlanlar("Degerler", i - 1).Value)
+            MyKmt.Parameters.AddWithValue("@Degerler", "" & dgvAlanlar("Degerler", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@SatirdanOku", "" & dgvAlanlar("SatirdanOku", i - 1).Value)
-            MyKmt.Parameters.AddWithValue("@Baslik", dgvAlanlar("Baslik", i - 1).Value)
+            MyKmt.Parameters.AddWithValue("@Baslik", "" & dgvAlanlar("Baslik", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@FontName", "" & dgvAlanlar("FontName", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@FontSize", "" & dgvAlanlar("FontSize", i - 1).Value)
             MyKmt.Parameters.AddWithValue("@FontBold", "" & dgvAlanlar("FontBold", i - 1).Value)
@@ -102,6 +105,11 @@ Partial Public Class frmMain
             MyKmt.Parameters.AddWithValue("@BaslikFontBold", "" & dgvAlanlar("BaslikFontBold", i - 1).Value)
             MyKmt.ExecuteNonQuery()
         Next
+        Islem.Commit()
+        Catch
+            Islem.Rollback()
+            Throw
+        End Try
     End Sub
 
     Sub sbFormYukle()
@@ -131,6 +139,7 @@ Partial Public Class frmMain
             ' A missing form row leaves the previous image and grid untouched.
             Exit Sub
         End If
+        If picForm.Image IsNot Nothing Then picForm.Image.Dispose()
         picForm.Image = Nothing
         picForm.Image = New Bitmap(picForm.Width, picForm.Height)
         dgvAlanlar.Rows.Clear()

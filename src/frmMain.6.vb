@@ -341,6 +341,7 @@ Partial Public Class frmMain
                     ' 78.5) / 2 ≈ 18 down to centre it. Small images are scaled up as well.
                     OraniBoyuna = Math.Min(((Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX) / LogoImage.Width), ((Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY) / LogoImage.Height))
                     e.Graphics.DrawImage(LogoImage, New Rectangle(kareX + (Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - OraniBoyuna * LogoImage.Width) / 2, kareY + (Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - OraniBoyuna * LogoImage.Height) / 2, OraniBoyuna * LogoImage.Width, OraniBoyuna * LogoImage.Height), 0, 0, LogoImage.Width, LogoImage.Height, GraphicsUnit.Pixel)
+                    LogoImage.Dispose()
 
                 End If
             End If
@@ -356,11 +357,12 @@ Partial Public Class frmMain
                     Dim OraniBoyuna As Single
                     OraniBoyuna = Math.Min(((Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX) / PictureImage.Width), ((Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY) / PictureImage.Height))
                     e.Graphics.DrawImage(PictureImage, New Rectangle(kareX + (Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - OraniBoyuna * PictureImage.Width) / 2, kareY + (Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - OraniBoyuna * PictureImage.Height) / 2, OraniBoyuna * PictureImage.Width, OraniBoyuna * PictureImage.Height), 0, 0, PictureImage.Width, PictureImage.Height, GraphicsUnit.Pixel)
+                    PictureImage.Dispose()
                 End If
             End If
 
             'Metin alanı ise
-            If Me.dgvAlanlar.Item("AlanTuru", aI - 1).Value = 5 And Me.dgvAlanlar.Item("MetinAlan", aI - 1).Value = Nothing Then
+            If Me.dgvAlanlar.Item("AlanTuru", aI - 1).Value = 5 Then
 
                 Dim sf As New StringFormat()
                 ' Text fields use their own font columns, replacing the header font set at the
@@ -420,6 +422,7 @@ Partial Public Class frmMain
                 Dim OraniBoyuna As Single
                 OraniBoyuna = Math.Min(((Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX) / myImage.Width), ((Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY) / myImage.Height))
                 e.Graphics.DrawImage(myImage, New Rectangle(kareX + (Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - OraniBoyuna * myImage.Width) / 2, kareY + (Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - OraniBoyuna * myImage.Height) / 2, OraniBoyuna * myImage.Width, OraniBoyuna * myImage.Height), 0, 0, myImage.Width, myImage.Height, GraphicsUnit.Pixel)
+                myImage.Dispose()
             End If
 
         Next

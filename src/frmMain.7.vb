@@ -4,8 +4,10 @@ Partial Public Class frmMain
     Private Sub PDFOlarakKaydetToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PDFOlarakKaydetToolStripMenuItem.Click
 
         ' Any runtime error moves on to the next statement. A failing step, such as a missing grid
-        ' cell or a bad font name, leaves that element out and the export carries on.
+        ' cell or a bad font name, leaves that element out and the export carries on. Without a
+        ' form nothing is made, and a file that cannot be saved is reported and not opened.
         On Error Resume Next
+        If cmbFormAdi.SelectedIndex = -1 Then Exit Sub
 
         Dim doc As New PdfSharp.Pdf.PdfDocument
         doc.Info.Title = "FormMatik Optik Form"
@@ -176,8 +178,8 @@ Partial Public Class frmMain
                     Next
                 End If
 
-                ' When the grid is read by row, every even row gets a band. For type 4 the band
-                ' starts 5 mm left to include the row numbers, and GolgeKaydir moves its left edge
+                ' When the grid is read by row, every even row gets a band. For type 4 with row
+                ' numbers the band starts 5 mm left to include them, and GolgeKaydir moves its left edge
                 ' or changes its width by whole columns.
                 If dgvAlanlar.Item("SatirdanOku", ForSayac - 1).Value = "Evet" And dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value > 1 Then
 
@@ -186,7 +188,7 @@ Partial Public Class frmMain
                             If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 4 Then
                                 If dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value = 0 Then
                                     If dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value < 0 Then
-                                        ForX = SonKareX - (5 * Cv) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Cv)
+                                        ForX = SonKareX - (0.5 * Cv) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Cv)
                                         ForY = SonKareY - (0.5 * Cv) + (ForSayac2 - 1) * (4.233 * Cv)
                                         YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) - (0.2 * Cv)
                                         YKalY = 4 * Cv
@@ -194,18 +196,18 @@ Partial Public Class frmMain
                                     Else
                                         'Sağ ve Sol Kaydırma Oluyor.
                                         'Sağ
-                                        ForX = SonKareX - (5 * Cv)
+                                        ForX = SonKareX - (0.5 * Cv)
                                         ForY = SonKareY - (0.5 * Cv) + (ForSayac2 - 1) * (4.233 * Cv)
                                         YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) - (0.2 * Cv)
-                                        YKalY = (0.4 * Cv)
+                                        YKalY = (4 * Cv)
                                         ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                                     End If
                                 Else
                                     If dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value < 0 Then
                                         ForX = SonKareX - (5 * Cv) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Cv)
                                         ForY = SonKareY - (0.5 * Cv) + (ForSayac2 - 1) * (4.233 * Cv)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) + (0.44 * Cv)
-                                        YKalY = (0.4 * Cv)
+                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) + (4.4 * Cv)
+                                        YKalY = (4 * Cv)
                                         ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                                     Else
                                         'Sağ ve Sol Kaydırma Oluyor.
@@ -215,7 +217,7 @@ Partial Public Class frmMain
                                     End If
                                 End If
                             Else
-                                ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Cv), SonKareY - (0.5 * Cv) + ((ForSayac2 - 1) * (4.233 * Cv)), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), (4 * Cv))
+                                ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (0.5 * Cv) + ((ForSayac2 - 1) * (4.233 * Cv)), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), (4 * Cv))
                             End If
                             gfx.DrawRectangle(New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(15, RenkD)), ForRect)
                         End If
@@ -381,7 +383,7 @@ Partial Public Class frmMain
                 End If
             End If
             '6-Sertifika Metin Alanları
-            If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 5 And dgvAlanlar.Item("MetinAlan", ForSayac - 1).Value = Nothing Then
+            If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 5 Then
                 Dim strFormat As New PdfSharp.Drawing.XStringFormat
 
                 BaslikFontName = dgvAlanlar.Item("FontName", ForSayac - 1).Value.ToString
@@ -436,7 +438,10 @@ Partial Public Class frmMain
                 ' The code always encodes the same fixed text, not field data. It renders at 4
                 ' pixels per module with error correction level H and passes through the stream as
                 ' PNG.
-                qrCodeEncoder.Encode("FormMatik").Save(strm, System.Drawing.Imaging.ImageFormat.Png)
+                Dim QrResmi As System.Drawing.Image = qrCodeEncoder.Encode("FormMatik")
+                QrResmi.Save(strm, System.Drawing.Imaging.ImageFormat.Png)
+                QrResmi.Dispose()
+                strm.Position = 0
 
                 Dim Converter As New ImageConverter
 
@@ -446,7 +451,7 @@ Partial Public Class frmMain
                 Dim Oran As Single
                 Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Logo.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Logo.Height)
 
-                gfx.DrawImage(Logo, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelWidth)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (0.1233 * Cv)) - (Oran * Logo.PixelHeight)) / 2, (Oran * Logo.Width), (Oran * Logo.Height))
+                gfx.DrawImage(Logo, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelWidth)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelHeight)) / 2, (Oran * Logo.Width), (Oran * Logo.Height))
 
             End If
 
@@ -460,7 +465,12 @@ Partial Public Class frmMain
         If dlg.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
         If dlg.FileName Is Nothing Then Exit Sub
 
+        Err.Clear()
         doc.Save(dlg.FileName)
+        If Err.Number <> 0 Then
+            MsgBox("PDF kaydedilemedi." & vbNewLine & Err.Description, MsgBoxStyle.OkOnly, "Hata")
+            Exit Sub
+        End If
         ' The saved file is opened with whatever program Windows associates with .pdf.
         sbDosyaAc(dlg.FileName)
 

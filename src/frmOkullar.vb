@@ -28,7 +28,7 @@ Public Class frmOkullar
     Private Sub cmdEkle_Click(sender As Object, e As EventArgs) Handles cmdEkle.Click
         Dim OkulKodu As String = InputBox("Eklemek istediğiniz okul kodunu yazınız.", "Okul Kodu Ekleme")
         ' A cancelled InputBox returns an empty string, so nothing is added, but the grid is still
-        ' reloaded.
+        ' reloaded, keeping the names typed but not yet saved.
         If OkulKodu.Length > 0 Then
             Sorgu = "Select count(*) from Okullar where okul_kodu=@okul_kodu"
             sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
@@ -51,8 +51,9 @@ Public Class frmOkullar
         dsGenel = New DataSet
         sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
         sdaGenel.Fill(dsGenel)
+        sbAdlariKoru(dsGenel.Tables(0))
         dgvOkullar.DataSource = dsGenel.Tables(0)
-        dgvOkullar.Rows(dgvOkullar.Rows.Count - 1).Selected = True
+        If dgvOkullar.Rows.Count > 0 Then dgvOkullar.Rows(dgvOkullar.Rows.Count - 1).Selected = True
 
 
     End Sub
@@ -116,6 +117,7 @@ Public Class frmOkullar
         dsGenel = New DataSet
         sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
         sdaGenel.Fill(dsGenel)
+        sbAdlariKoru(dsGenel.Tables(0))
         dgvOkullar.DataSource = dsGenel.Tables(0)
         If dgvOkullar.Rows.Count > 0 Then dgvOkullar.Rows(dgvOkullar.Rows.Count - 1).Selected = True
 
@@ -166,9 +168,19 @@ Public Class frmOkullar
             dsGenel = New DataSet
             sdaGenel = New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
             sdaGenel.Fill(dsGenel)
+            sbAdlariKoru(dsGenel.Tables(0))
             dgvOkullar.DataSource = dsGenel.Tables(0)
             dgvOkullar.Rows(dgvOkullar.Rows.Count - 1).Selected = True
         End If
+    End Sub
+
+    ' Okullar yeniden okunurken, listede yazılıp henüz kaydedilmemiş okul adları yeni tabloya geçer.
+    Private Sub sbAdlariKoru(ByVal Yeni As DataTable)
+        For Each Satir As DataGridViewRow In dgvOkullar.Rows
+            For Each YeniSatir As DataRow In Yeni.Rows
+                If YeniSatir(0).Equals(Satir.Cells(0).Value) Then YeniSatir(2) = Satir.Cells(2).Value
+            Next
+        Next
     End Sub
 
     Private Sub dgvOkullar_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvOkullar.CellEndEdit

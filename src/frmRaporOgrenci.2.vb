@@ -151,7 +151,7 @@ Partial Public Class frmRaporOgrenci
             End If
 
 
-            If dgvAlanlar.Rows.Count = 0 Then Exit Sub
+            If dgvAlanlar.Rows.Count = 0 Then Continue For
 
             For MyAlanlar As Integer = 1 To dgvAlanlar.Rows.Count
 
@@ -199,31 +199,31 @@ Partial Public Class frmRaporOgrenci
                                 If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 4 Then
                                     If dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value = 0 Then
                                         If dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value < 0 Then
-                                            Dim MyXx As Single = MySonX - (5 * Mycm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mycm)
+                                            Dim MyXx As Single = MySonX - (0.5 * Mycm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mycm)
                                             Dim MyXy As Single = MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm)
                                             Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 - (0.2 * Mycm)
                                             Dim Y As Single = 4 * Mycm
                                             rectS = New XRect(MyXx, MyXy, X, Y)
                                         Else
-                                            Dim MyXx As Single = MySonX - (5 * Mycm)
+                                            Dim MyXx As Single = MySonX - (0.5 * Mycm)
                                             Dim MyXy As Single = MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm)
                                             Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value + dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 - (0.2 * Mycm)
-                                            Dim Y As Single = 0.4 * Mycm
+                                            Dim Y As Single = 4 * Mycm
                                             rectS = New XRect(MyXx, MyXy, X, Y)
                                         End If
                                     Else
                                         If dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value < 0 Then
                                             Dim MyXx As Single = MySonX - (5 * Mycm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mycm)
                                             Dim MyXy As Single = MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm)
-                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 + (0.44 * Mycm)
-                                            Dim Y As Single = 0.4 * Mycm
+                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 + (4.4 * Mycm)
+                                            Dim Y As Single = 4 * Mycm
                                             rectS = New XRect(MyXx, MyXy, X, Y)
                                         Else
                                             rectS = New XRect(MySonX - (5 * Mycm), MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value + dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 + (4.4 * Mycm), 4 * Mycm)
                                         End If
                                     End If
                                 Else
-                                    rectS = New XRect(MySonX - (5 * Mycm), MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm), 4 * Mycm)
+                                    rectS = New XRect(MySonX - (0.5 * Mycm), MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm), 4 * Mycm)
                                 End If
                                 gfx.DrawRectangle(New XSolidBrush(XColor.FromArgb(15, MyXRenk)), rectS)
                             End If
@@ -379,6 +379,7 @@ Partial Public Class frmRaporOgrenci
                         ' = 0.445.
                         Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / LogoResmi.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / LogoResmi.Height)
                         gfx.DrawImage(LogoResmi, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * LogoResmi.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * LogoResmi.PixelHeight)) / 2, MyLogoOran * LogoResmi.Width, MyLogoOran * LogoResmi.Height)
+                        LogoResmi.Dispose()
                     End If
 
                 End If
@@ -450,13 +451,16 @@ Partial Public Class frmRaporOgrenci
 
                     Dim ms As New MemoryStream()
 
-                    barcodeEncoder.Encode(fncMetinBul(MyAlanlar, satir.Index + 1)).Save(ms, Imaging.ImageFormat.Png)
+                    Dim QrResmi As Image = barcodeEncoder.Encode(fncMetinBul(MyAlanlar, satir.Index + 1))
+                    QrResmi.Save(ms, Imaging.ImageFormat.Png)
+                    QrResmi.Dispose()
+                    ms.Position = 0
 
                     Dim c As New System.Drawing.ImageConverter()
 
                     Dim MyXImage As XImage = XImage.FromStream(ms)
                     Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / MyXImage.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / MyXImage.Height)
-                    gfx.DrawImage(MyXImage, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * MyXImage.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (0.1233 * Mycm)) - (MyLogoOran * MyXImage.PixelHeight)) / 2, MyLogoOran * MyXImage.Width, MyLogoOran * MyXImage.Height)
+                    gfx.DrawImage(MyXImage, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * MyXImage.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * MyXImage.PixelHeight)) / 2, MyLogoOran * MyXImage.Width, MyLogoOran * MyXImage.Height)
                 End If
 
             Next

@@ -206,7 +206,10 @@ Partial Public Class frmRaporOgrenci
                     ' marked or smudged.
                     qrEncoder.QRCodeErrorCorrect = QRCodeEncoder.ERROR_CORRECTION.H
                     Dim QR As New System.IO.MemoryStream
-                    qrEncoder.Encode(fncMetinBul(k, drw.Index + 1)).Save(QR, System.Drawing.Imaging.ImageFormat.Png)
+                    Dim QrResmi As System.Drawing.Image = qrEncoder.Encode(fncMetinBul(k, drw.Index + 1))
+                    QrResmi.Save(QR, System.Drawing.Imaging.ImageFormat.Png)
+                    QrResmi.Dispose()
+                    QR.Position = 0
                     Dim ind As New System.Drawing.ImageConverter
                     Dim imgG As XImage = XImage.FromStream(QR)
                     Dim z As Single

@@ -339,6 +339,7 @@ Partial Public Class frmRaporOgrenci
                         buyutmeKatsayisi = Math.Min(((dgvAlanlar.Item("SutunSayisi", k - 1).Value * 0.4233 * MyPixelPerCmX) - (0.1233 * MyPixelPerCmX)) / myImage.Width, ((dgvAlanlar.Item("SatirSayisi", k - 1).Value * 0.4233 * MyPixelPerCmY) - (0.1233 * MyPixelPerCmY)) / myImage.Height)
                         'kutunun orta noktasi bulunup cizimin oraya gelmesi saglanmali. 2 ye bolerek
                         e.Graphics.DrawImage(myImage, New Rectangle(MyX + (((dgvAlanlar.Item("SutunSayisi", k - 1).Value * 0.4233 * MyPixelPerCmX) - (0.1233 * MyPixelPerCmX) - (buyutmeKatsayisi * myImage.Width)) / 2), MyY + (((dgvAlanlar.Item("SatirSayisi", k - 1).Value * 0.4233 * MyPixelPerCmY) - (0.1233 * MyPixelPerCmY) - (buyutmeKatsayisi * myImage.Height)) / 2), buyutmeKatsayisi * myImage.Width, buyutmeKatsayisi * myImage.Height), 0, 0, myImage.Width, myImage.Height, GraphicsUnit.Pixel)
+                        myImage.Dispose()
                     End If
                 End If
 
@@ -354,6 +355,8 @@ Partial Public Class frmRaporOgrenci
                         buyutmeKatsayisi = Math.Min(((dgvAlanlar.Item("SutunSayisi", k - 1).Value * 0.4233 * MyPixelPerCmX) - (0.1233 * MyPixelPerCmX)) / myImage.Width, ((dgvAlanlar.Item("SatirSayisi", k - 1).Value * 0.4233 * MyPixelPerCmY) - (0.1233 * MyPixelPerCmY)) / myImage.Height)
                         'kutunun orta noktasi bulunup cizimin oraya gelmesi saglanmali. 2 ye bolerek
                         e.Graphics.DrawImage(myImage, New Rectangle(MyX + (((dgvAlanlar.Item("SutunSayisi", k - 1).Value * 0.4233 * MyPixelPerCmX) - (0.1233 * MyPixelPerCmX) - (buyutmeKatsayisi * myImage.Width)) / 2), MyY + (((dgvAlanlar.Item("SatirSayisi", k - 1).Value * 0.4233 * MyPixelPerCmY) - (0.1233 * MyPixelPerCmY) - (buyutmeKatsayisi * myImage.Height)) / 2), buyutmeKatsayisi * myImage.Width, buyutmeKatsayisi * myImage.Height), 0, 0, myImage.Width, myImage.Height, GraphicsUnit.Pixel)
+                        myImage.Dispose()
+                        imgMemoryStream.Dispose()
                     End If
                 End If
 
@@ -412,6 +415,7 @@ Partial Public Class frmRaporOgrenci
                     'kutunun orta noktasi bulunup cizimin oraya gelmesi saglanmali. 2 ye bolerek
 
                     e.Graphics.DrawImage(imgQRCode, New Rectangle(MyX + (((dgvAlanlar.Item("SutunSayisi", k - 1).Value * 0.4233 * MyPixelPerCmX) - (0.1233 * MyPixelPerCmX) - (buyutmeKatsayisi * imgQRCode.Width)) / 2), MyY + (((dgvAlanlar.Item("SatirSayisi", k - 1).Value * 0.4233 * MyPixelPerCmY) - (0.1233 * MyPixelPerCmY) - (buyutmeKatsayisi * imgQRCode.Height)) / 2), buyutmeKatsayisi * imgQRCode.Width, buyutmeKatsayisi * imgQRCode.Height), 0, 0, imgQRCode.Width, imgQRCode.Height, GraphicsUnit.Pixel)
+                    imgQRCode.Dispose()
 
                 End If
 

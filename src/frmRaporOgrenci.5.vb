@@ -3,7 +3,7 @@ Partial Public Class frmRaporOgrenci
 
     Private Sub cmbFormAdi_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbFormAdi.SelectedIndexChanged
         ' Any failing step is skipped and the next one runs, so a missing column leaves its cell
-        ' empty without notice.
+        ' empty without notice. A failed query leaves no table, and the print button is disabled.
         On Error Resume Next
 
         ' Runs only when the combo box has focus, so selection changes made in code while it is
@@ -18,7 +18,7 @@ Partial Public Class frmRaporOgrenci
 
         ' The print button is enabled only when the template exists; the next query disables it
         ' again if the template has no fields.
-        If dsGenel.Tables(0).Rows.Count > 0 Then
+        If dsGenel.Tables.Count > 0 AndAlso dsGenel.Tables(0).Rows.Count > 0 Then
             cmdOptik.Enabled = True
         Else
             cmdOptik.Enabled = False
@@ -38,7 +38,7 @@ Partial Public Class frmRaporOgrenci
         dsGenel = New DataSet
         sdaGenel.Fill(dsGenel, "Alanlar")
 
-        If dsGenel.Tables(0).Rows.Count > 0 Then
+        If dsGenel.Tables.Count > 0 AndAlso dsGenel.Tables(0).Rows.Count > 0 Then
             cmdOptik.Enabled = True
         Else
             cmdOptik.Enabled = False

@@ -131,6 +131,7 @@ Partial Public Class frmRaporOgrenci
                     MyFontStyle = FontStyle.Regular
                 End If
 
+                If MyFont IsNot Nothing Then MyFont.Dispose()
                 MyFont = New Font(MyFontName, MyFontSize, MyFontStyle)
 
                 ' MyDikey is the x coordinate and MyYatay is the y coordinate. Each trackbar step
@@ -190,6 +191,9 @@ Partial Public Class frmRaporOgrenci
                         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                         ' The scaled image is centred within the same box used for the scale.
                         e.Graphics.DrawImage(newImage, New Point(MyDikey + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - newImage.Width) / 2, MyYatay + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - newImage.Height) / 2))
+                        g.Dispose()
+                        newImage.Dispose()
+                        logoImage.Dispose()
 
                     End If
                 End If
@@ -219,6 +223,10 @@ Partial Public Class frmRaporOgrenci
 
                         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                         e.Graphics.DrawImage(newImage, New Point(MyDikey + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - newImage.Width) / 2, MyYatay + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - newImage.Height) / 2))
+                        g.Dispose()
+                        newImage.Dispose()
+                        MyImage.Dispose()
+                        ImageStream.Dispose()
 
                     End If
 
@@ -282,6 +290,7 @@ Partial Public Class frmRaporOgrenci
                     Dim resizeFactor As Single = Min((((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX) / qrImage.Width), (((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY) / qrImage.Height))
 
                     e.Graphics.DrawImage(qrImage, New Rectangle(MyDikey + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - (resizeFactor * qrImage.Width)) / 2, MyYatay + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - (resizeFactor * qrImage.Height)) / 2, CInt(resizeFactor * qrImage.Width), CInt(resizeFactor * qrImage.Height)), 0, 0, qrImage.Width, qrImage.Height, GraphicsUnit.Pixel)
+                    qrImage.Dispose()
                 End If
 
             Next

@@ -48,7 +48,7 @@ Partial Public Class frmRaporOgrenci
         gfx.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("okul_adi").Value.ToString, New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
         X = page.Width.Point - (0.5) * mm - gfx.MeasureString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New XFont("Arial", 12)).Width
         gfx.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
-        X = X - gfx.MeasureString("Saat:", New XFont("Arial", 12, FontStyle.Bold)).Width
+        X = X - gfx.MeasureString("Sınıf:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString("Sınıf:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(X, Y))
         Y = Y + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12)).Height
         gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
@@ -100,7 +100,12 @@ Partial Public Class frmRaporOgrenci
         If df.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         If df.FileName Is Nothing Then Exit Sub
+        Err.Clear()
         doc.Save(df.FileName)
+        If Err.Number <> 0 Then
+            MsgBox("PDF kaydedilemedi." & vbNewLine & Err.Description, MsgBoxStyle.OkOnly, "Hata")
+            Exit Sub
+        End If
         ' Opens the saved file with whatever program Windows associates with .pdf.
         sbDosyaAc(df.FileName)
         Cursor = Cursors.Default
@@ -184,7 +189,12 @@ Partial Public Class frmRaporOgrenci
         If df.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
 
         If df.FileName Is Nothing Then Exit Sub
+        Err.Clear()
         doc.Save(df.FileName)
+        If Err.Number <> 0 Then
+            MsgBox("PDF kaydedilemedi." & vbNewLine & Err.Description, MsgBoxStyle.OkOnly, "Hata")
+            Exit Sub
+        End If
         sbDosyaAc(df.FileName)
         Cursor = Cursors.Default
 
@@ -296,16 +306,15 @@ HataVar:
         X1 = 50 + e.Graphics.MeasureString("Okul Kodu:", mFont).ToSize.Width
         e.Graphics.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("okul_kodu").Value.ToString, New Font("Arial", 12), Brushes.Black, New Point(X1, Y1))
         Y1 = Y1 + e.Graphics.MeasureString("Okul Kodu:", mFont).ToSize.Height
-        ' The print preview groups pages by sinif and sube only, without okul_kodu. Two schools
-        ' with the same class and section therefore stay on one page here, while the PDF splits
-        ' them.
-        SonSinif = dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString
+        ' The print preview groups pages by okul_kodu, sinif and sube, as the PDF does, so two
+        ' schools with the same class and section get a page each.
+        SonSinif = dgvRapor.Rows(SonSatir - 1).Cells("okul_kodu").Value.ToString & "_" & dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & "_" & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString
         e.Graphics.DrawString("Okul Adı:", mFont, Brushes.Black, New Point(50, Y1))
         X1 = 50 + e.Graphics.MeasureString("Okul Adı:", mFont).ToSize.Width
         e.Graphics.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("okul_adi").Value.ToString, New Font("Arial", 12), Brushes.Black, New Point(X1, Y1))
         X1 = pdRapor.DefaultPageSettings.PaperSize.Width - 50 - e.Graphics.MeasureString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New Font("Arial", 12)).ToSize.Width
         e.Graphics.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New Font("Arial", 12), Brushes.Black, New Point(X1, Y1))
-        X1 = X1 - e.Graphics.MeasureString("Saat:", mFont).ToSize.Width
+        X1 = X1 - e.Graphics.MeasureString("Sınıf:", mFont).ToSize.Width
         e.Graphics.DrawString("Sınıf:", mFont, Brushes.Black, New Point(X1, Y1))
         Y1 = Y1 + e.Graphics.MeasureString("Okul Adı:", New Font("Arial", 12)).ToSize.Height
         e.Graphics.DrawLine(Pens.Black, New Point(50, Y1), New Point(pdRapor.DefaultPageSettings.PaperSize.Width - 50, Y1))
@@ -324,9 +333,9 @@ HataVar:
         ' row where the previous call stopped.
         For i As Integer = SonSatir To dgvRapor.Rows.Count
             On Error Resume Next
-            ' A change of class or section ends this page, so each class starts on a new page.
+            ' A change of school, class or section ends this page, so each class starts on a new page.
             ' SonSatir then holds the new group's first row.
-            If SonSinif <> dgvRapor.Rows(i - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(i - 1).Cells("sube").Value.ToString Then
+            If SonSinif <> dgvRapor.Rows(i - 1).Cells("okul_kodu").Value.ToString & "_" & dgvRapor.Rows(i - 1).Cells("sinif").Value.ToString & "_" & dgvRapor.Rows(i - 1).Cells("sube").Value.ToString Then
                 Y1 = Y1 + 30
                 SonSatir = i
                 Exit Sub

@@ -21,8 +21,9 @@ Partial Public Class frmRaporOgrenci
         Next
 
         ' The placeholders are joined with "\\" while looping, then turned into a comma list for
-        ' the IN clause, e.g. "@p0,@p1,@p2".
+        ' the IN clause, e.g. "@p0,@p1,@p2"; with no class checked it is '', which matches no row.
         MyListValues = Trim(MyListValues).Replace("\\", ",")
+        If MyListValues.Length = 0 Then MyListValues = "''"
 
         ' DISTINCT collapses the per-student rows to one per section. Mevcut counts that section
         ' and Toplam counts the whole school. The ordering keeps each school's rows together,
@@ -42,6 +43,7 @@ Partial Public Class frmRaporOgrenci
         Data.Fill(MyMevcutTable)
 
         If MyMevcutTable.Rows.Count = 0 Then
+            Me.Cursor = Cursors.Default
             MsgBox("Seçtiğiniz kriterlere uygun veri bulunamadı.", MsgBoxStyle.OkOnly, "Uyarı")
         Else
             ' SonSatir is the 1-based row the next printed page starts from, so it is reset before
@@ -146,7 +148,7 @@ Partial Public Class frmRaporOgrenci
 
             Y1 = Y1 + 5
             e.Graphics.DrawString(TextBox2.Text, New Font("Arial", 10, FontStyle.Bold), Brushes.Black, 50, Y1)
-            Y1 = CInt(Y1 + e.Graphics.MeasureString(TextBox1.Text, New Font("Arial", 10, FontStyle.Bold)).Height)
+            Y1 = CInt(Y1 + e.Graphics.MeasureString(TextBox2.Text, New Font("Arial", 10, FontStyle.Bold)).Height)
             e.Graphics.DrawLine(Pens.Black, New Point(50, Y1), New Point(pdRapor.DefaultPageSettings.PaperSize.Width - 50, Y1))
             Y1 = Y1 + 5
         End With

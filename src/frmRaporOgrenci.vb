@@ -65,8 +65,8 @@ Partial Public Class frmRaporOgrenci
     Private WithEvents PDB As System.Windows.Forms.ToolStripButton
 
     Private Sub PDB_Click1(sender As Object, e As EventArgs) Handles PDB.Click
-        ' Any error in this handler is skipped silently, so a failing assignment or Print call
-        ' ends with no message.
+        ' Any error in this handler is skipped, so a failing assignment goes unnoticed; a failed
+        ' Print call is reported.
         On Error Resume Next
         ' Reset the shared counters on every click, before the dialog, so they are reset even when
         ' the user then cancels.
@@ -89,10 +89,10 @@ Partial Public Class frmRaporOgrenci
             pdiRapor.Document.PrintController = New YaziciDenetcisi
             ' This mapping must stay the same as the one above, so the document printed is the one
             ' whose settings were chosen in the dialog.
-            If MySonRaporTuru = "Optik" Then pdOptik.Print()
-            If MySonRaporTuru = "Kodlama" Then pdKodlama.Print()
-            If MySonRaporTuru = "Rapor" Then pdRapor.Print()
-            If MySonRaporTuru = "Mevcut" Then pdMevcut.Print()
+            If MySonRaporTuru = "Optik" Then sbYazdir(pdOptik)
+            If MySonRaporTuru = "Kodlama" Then sbYazdir(pdKodlama)
+            If MySonRaporTuru = "Rapor" Then sbYazdir(pdRapor)
+            If MySonRaporTuru = "Mevcut" Then sbYazdir(pdMevcut)
         End If
     End Sub
 

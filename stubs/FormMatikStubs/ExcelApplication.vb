@@ -38,6 +38,11 @@ Public Class ExcelApplication
         End Get
     End Property
 
+    ' Uygulama kapanır: açık kalan kitap da kapatılır.
+    Public Sub Quit()
+        Workbooks.Close()
+    End Sub
+
 End Class
 
 Public Class ExcelWorkbooks

@@ -51,6 +51,11 @@ Public Class KayitVeOkulTestleri
                                                Sub(P)
                                                    Dim Ok As frmOkullar = P
                                                    Dim Satir As DataGridViewRow = Ok.dgvOkullar.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(1).Value = "200")
+                                                   ' A name typed before the code changes stays until Kaydet.
+                                                   Ok.dgvOkullar.CurrentCell = Satir.Cells(2)
+                                                   OgrencilerTestleri.Cagir(Ok, "dgvOkullar_CellDoubleClick", Ok.dgvOkullar, New DataGridViewCellEventArgs(2, Satir.Index))
+                                                   Ok.dgvOkullar.EditingControl.Text = "Cumhuriyet Anadolu Ortaokulu"
+                                                   Ok.dgvOkullar.EndEdit()
                                                    Ok.dgvOkullar.CurrentCell = Satir.Cells(1)
                                                    Ortam.Yanitla("250|OK")
                                                    OgrencilerTestleri.Cagir(Ok, "dgvOkullar_CellDoubleClick", Ok.dgvOkullar, New DataGridViewCellEventArgs(1, Satir.Index))
@@ -60,10 +65,10 @@ Public Class KayitVeOkulTestleri
                                                    Ok.dgvOkullar.CurrentCell = Satir.Cells(1)
                                                    Ortam.Yanitla("Yes")
                                                    Ok.cmdSil.PerformClick()
-                                                   Ok.Close()
+                                                   Ok.cmdKaydet.PerformClick()
                                                End Sub)
                                F.ToolStripButton1.PerformClick()
-                               Assert.Equal({"250//Cumhuriyet Ortaokulu"}, F.cmbOkul.Items.Cast(Of String).ToArray)
+                               Assert.Equal({"250//Cumhuriyet Anadolu Ortaokulu"}, F.cmbOkul.Items.Cast(Of String).ToArray)
                            End Sub)
             Assert.Equal(2, O.Sorgula("Select * from Ogrenciler where okul_kodu='250'").Rows.Count)
             Assert.Equal(2, O.Sorgula("Select * from Ogrenciler").Rows.Count)

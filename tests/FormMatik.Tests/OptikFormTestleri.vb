@@ -128,6 +128,28 @@ Public Class OptikFormTestleri
     End Sub
 
     <Fact>
+    Public Sub Kaydet_VeritabaniReddederseFormunAlanlariKalir()
+        Using O As New Ortam
+            ' The database refuses two fields of one form with the same name.
+            O.Calistir("Create unique index AlanAdi on Alanlar (form_id, alan_adi)")
+            Ortam.Arayuzde(Sub()
+                               Dim F As frmMain = O.AnaPencere()
+                               FormEkle(F, "Asıl|OK", "A4|OK")
+                               AlanYap(F, 3, 3, 4, 7)
+                               AlanYap(F, 8, 3, 9, 7)
+                               F.dgvAlanlar.Rows(1).Cells("AlanAdi").Value = "Numara"
+                               F.cmdFormKaydet.PerformButtonClick()
+                               F.dgvAlanlar.CurrentCell = F.dgvAlanlar.Rows(0).Cells("AlanAdi")
+                               F.cmdAlanDuzenle.PerformClick()
+                               F.dgvAlanlar.EditingControl.Text = "Numara"
+                               F.dgvAlanlar.EndEdit()
+                               Assert.ThrowsAny(Of Exception)(Sub() F.cmdFormKaydet.PerformButtonClick())
+                           End Sub)
+            Assert.Equal({"", "Numara"}, O.Sorgula("Select alan_adi from Alanlar order by alan_no").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SekmedenCikinca_KaydetmeyiSorar()
         Using O As New Ortam
             Ortam.Arayuzde(Sub()

@@ -49,6 +49,13 @@ Public Class VeritabaniTestleri
                                F.cmbOkul.SelectedItem = "100//Atatürk Lisesi"
                                F.cmbOkul.SelectedItem = "200//Cumhuriyet Ortaokulu"
                                Assert.Contains("Yeni Öğrenci", F.dgvOgrenci.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("adisoyadi").Value)))
+                               ' A save that the database refuses (here a number already taken) is reported.
+                               O.Calistir("Create unique index OkulNo on Ogrenciler (okul_kodu, no)")
+                               F.Yeni.PerformClick()
+                               Yaz(F.dgvOgrenci, F.dgvOgrenci.CurrentCell.RowIndex, "no", "14")
+                               Ortam.Yanitla("OK")
+                               F.Ekle.PerformClick()
+                               Assert.StartsWith("Kayıt sırasında bir hata oluştu.", Ortam.Mesajlar.Single)
                            End Sub)
             Assert.Equal({"11 Ali Can Demir 200", "13 Ayten Er 200", "14 Yeni Öğrenci 200"}, O.Sorgula("Select no, adisoyadi, okul_kodu from Ogrenciler where no > 10 order by no").Rows.Cast(Of DataRow).Select(Function(r) r(0) & " " & r(1) & " " & r(2)).ToArray)
         End Using

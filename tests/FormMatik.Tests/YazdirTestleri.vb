@@ -50,12 +50,18 @@ Public Class YazdirTestleri
                                Dim Renk As ToolStripComboBox = Araclar.Items.OfType(Of ToolStripComboBox).Single
                                Assert.Equal({"Renkli", "Gri Tonlamalı"}, Renk.Items.Cast(Of String).ToArray)
                                FormHazirla(F)
+                               ' A text filled from the student's data shows its sample text (Degerler) on the form.
+                               F.dgvAlanlar.Rows(0).Cells("MetinAlan").Value = "Adı Soyadı"
                                F.mnuFormAdi.Checked = True
                                Dim Sayfa As Integer = 0
                                AddHandler F.pdRapor.PrintPage, Sub(s, e) Sayfa += 1
                                Ortam.Gorununce(Function() F.ppdRapor, Sub(p)
                                                                           Assert.True(Sayfa > 0)
-                                                                          Onizlenen = FormYerleri(Ortam.OnizlemeSayfasi(F.pdRapor))
+                                                                          Dim Onizleme As Image = Ortam.OnizlemeSayfasi(F.pdRapor)
+                                                                          sbKareBul(6, 12)
+                                                                          Dim Murekkep() As Boolean = Ortam.Koyular(Onizleme)
+                                                                          Assert.Contains(True, Enumerable.Range(CInt(SonKareY) - 30, 30).SelectMany(Function(y) Enumerable.Range(CInt(SonKareX), 16).Select(Function(x) Murekkep(y * Onizleme.Width + x))))
+                                                                          Onizlenen = FormYerleri(Onizleme)
                                                                           Ortam.Yanitla("OK")
                                                                           Araclar.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Yazdır").PerformClick()
                                                                           p.Close()
@@ -83,6 +89,9 @@ Public Class YazdirTestleri
             Ortam.Arayuzde(Sub()
                                Dim F As frmMain = O.AnaPencere()
                                FormHazirla(F)
+                               F.dgvAlanlar.Rows(0).Cells("Baslik").Value = ""
+                               F.dgvAlanlar.Rows(0).Cells("MetinAlan").Value = "Adı Soyadı"
+                               F.dgvAlanlar.Rows(0).Cells("Degerler").Value = "Öğrencinin Adı"
                                Ortam.Yanitla(Dosya & "|Save")
                                F.PDFOlarakKaydetToolStripMenuItem.PerformClick()
                            End Sub)
@@ -90,6 +99,7 @@ Public Class YazdirTestleri
             Assert.Contains("Deneme Formu", Metin)
             Assert.Contains("DEMO", Metin)
             Assert.Contains("Numara", Metin)
+            Assert.Contains("Öğrencinin Adı", Metin)
         End Using
     End Sub
 

@@ -74,6 +74,7 @@ Public Class YazdirmaPenceresiTestleri
         Using O As New Ortam
             Hazirla(O)
             ' 10/B is longer than a page.
+            O.Calistir("Insert into Ogrenciler (okul_kodu, no, adisoyadi, sinif, sube) values ('200', 13, 'Can Ay', '9', 'A')")
             For No As Integer = 101 To 160
                 O.Calistir("Insert into Ogrenciler (okul_kodu, no, adisoyadi, sinif, sube) values ('100', @p0, @p1, '10', 'B')", No, "Öğrenci " & No)
             Next
@@ -93,6 +94,11 @@ Public Class YazdirmaPenceresiTestleri
                                R.chkPdf.Checked = True
                                Ortam.Yanitla(Dosya & "|Save")
                                R.cmdRapor.PerformClick()
+                               ' 9/A of two schools: a page each.
+                               R.chkPdf.Checked = False
+                               R.Close()
+                               R = Pencere(O, "100/9/A", "200/9/A")
+                               Assert.Equal(2, OnizlemeSayfalari(R, R.pdRapor, R.cmdRapor))
                            End Sub)
             ' Each student stands once: 10/B on two pages, then 9/A, and no page after it.
             Dim Metin As String = Ortam.PdfMetni(Dosya)
@@ -115,7 +121,14 @@ Public Class YazdirmaPenceresiTestleri
             Hazirla(O)
             Dim Dosya As String = Path.Combine(O.Klasor, "mevcut.pdf")
             Ortam.Arayuzde(Sub()
-                               Dim R As frmRaporOgrenci = Pencere(O, "100/9/A", "100/10/B")
+                               Dim R As frmRaporOgrenci = Pencere(O)
+                               ' With no class ticked nothing is found.
+                               Ortam.Yanitla("OK")
+                               R.cmdSinifMevcutlari.PerformClick()
+                               Assert.Equal({"Seçtiğiniz kriterlere uygun veri bulunamadı."}, Ortam.Mesajlar.ToArray)
+                               Assert.Equal(Cursors.Default, R.Cursor)
+                               R.Close()
+                               R = Pencere(O, "100/9/A", "100/10/B")
                                Assert.Equal(1, OnizlemeSayfalari(R, R.pdMevcut, R.cmdSinifMevcutlari))
                                ' Every ticked class is counted, whatever the students' grid shows (9/A's).
                                For Each li As ListViewItem In R.lstSiniflar.Items
