@@ -66,8 +66,8 @@ Partial Public Class frmMain
 
     Sub sbFormKaydet()
         ' Saving replaces the form's fields: all rows are deleted first and then reinserted one
-        ' command at a time, in one transaction. If an insert fails partway, it is rolled back and
-        ' the form keeps the fields it had.
+        ' command at a time, in one transaction. If an insert fails partway, it is rolled back, the
+        ' error is shown and the form keeps the fields it had.
         Dim Islem As SqlTransaction = Baglanti.BeginTransaction()
         Try
         Sorgu = "Delete from Alanlar where form_id like '" & FormIdDizi(cmbFormAdi.SelectedIndex) & "'"
@@ -106,9 +106,9 @@ Partial Public Class frmMain
             MyKmt.ExecuteNonQuery()
         Next
         Islem.Commit()
-        Catch
+        Catch ex As Exception
             Islem.Rollback()
-            Throw
+            MsgBox("Kayıt sırasında bir hata oluştu." & vbNewLine & ex.Message, MsgBoxStyle.OkOnly, "Hata")
         End Try
     End Sub
 

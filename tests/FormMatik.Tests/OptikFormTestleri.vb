@@ -143,7 +143,9 @@ Public Class OptikFormTestleri
                                F.cmdAlanDuzenle.PerformClick()
                                F.dgvAlanlar.EditingControl.Text = "Numara"
                                F.dgvAlanlar.EndEdit()
-                               Assert.ThrowsAny(Of Exception)(Sub() F.cmdFormKaydet.PerformButtonClick())
+                               Ortam.Yanitla("OK")
+                               F.cmdFormKaydet.PerformButtonClick()
+                               Assert.StartsWith("Kayıt sırasında bir hata oluştu.", Ortam.Mesajlar.Single)
                            End Sub)
             Assert.Equal({"", "Numara"}, O.Sorgula("Select alan_adi from Alanlar order by alan_no").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
         End Using

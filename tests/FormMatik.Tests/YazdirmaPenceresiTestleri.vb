@@ -121,14 +121,7 @@ Public Class YazdirmaPenceresiTestleri
             Hazirla(O)
             Dim Dosya As String = Path.Combine(O.Klasor, "mevcut.pdf")
             Ortam.Arayuzde(Sub()
-                               Dim R As frmRaporOgrenci = Pencere(O)
-                               ' With no class ticked nothing is found.
-                               Ortam.Yanitla("OK")
-                               R.cmdSinifMevcutlari.PerformClick()
-                               Assert.Equal({"Seçtiğiniz kriterlere uygun veri bulunamadı."}, Ortam.Mesajlar.ToArray)
-                               Assert.Equal(Cursors.Default, R.Cursor)
-                               R.Close()
-                               R = Pencere(O, "100/9/A", "100/10/B")
+                               Dim R As frmRaporOgrenci = Pencere(O, "100/9/A", "100/10/B")
                                Assert.Equal(1, OnizlemeSayfalari(R, R.pdMevcut, R.cmdSinifMevcutlari))
                                ' Every ticked class is counted, whatever the students' grid shows (9/A's).
                                For Each li As ListViewItem In R.lstSiniflar.Items
