@@ -174,7 +174,8 @@ Public Class frmOkullar
         End If
     End Sub
 
-    ' Okullar yeniden okunurken, listede yazılıp henüz kaydedilmemiş okul adları yeni tabloya geçer.
+    ' When the schools are read again, names typed in the grid but not yet saved are carried into
+    ' the new table by Id.
     Private Sub sbAdlariKoru(ByVal Yeni As DataTable)
         For Each Satir As DataGridViewRow In dgvOkullar.Rows
             For Each YeniSatir As DataRow In Yeni.Rows
