@@ -75,7 +75,7 @@ Public Class frmExcel
                 If MyOkulKodu.Length = 0 Then Continue For
 
                 Sorgu = "Select count(*) from Okullar Where okul_kodu=@okul_kodu"
-                Dim da As New SqlClient.SqlDataAdapter(Sorgu, baglanti)
+                Dim da As New SqlClient.SqlDataAdapter(Sorgu, Baglanti)
                 da.SelectCommand.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
                 Dim dt As New DataTable
                 da.Fill(dt)
@@ -83,10 +83,10 @@ Public Class frmExcel
                 ' it are written.
                 If dt.Rows(0).Item(0) = 0 Or IsDBNull(dt.Rows(0).Item(0)) Then
                     Sorgu = "Insert into Okullar(okul_kodu,okul_adi) values(@okul_kodu,@okul_adi)"
-                    Dim Satici As New SqlClient.SqlCommand(Sorgu, baglanti)
-                    Satici.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
-                    Satici.Parameters.AddWithValue("@okul_adi", MyOkulAdi)
-                    Satici.ExecuteNonQuery()
+                    Dim OkulKomutu As New SqlClient.SqlCommand(Sorgu, Baglanti)
+                    OkulKomutu.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
+                    OkulKomutu.Parameters.AddWithValue("@okul_adi", MyOkulAdi)
+                    OkulKomutu.ExecuteNonQuery()
                 End If
 
 
@@ -142,36 +142,36 @@ Public Class frmExcel
                 ' Duplicate numbers are not allowed here, so any student with the same school and
                 ' number is replaced by the new row.
                 Sorgu = "Delete from Ogrenciler where okul_kodu=@okul_kodu and no=@no"
-                Dim sla10 As New SqlCommand(Sorgu, baglanti)
-                sla10.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
-                sla10.Parameters.AddWithValue("@no", MyOgrenciNo)
-                sla10.ExecuteNonQuery()
+                Dim SilKomutu As New SqlCommand(Sorgu, Baglanti)
+                SilKomutu.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
+                SilKomutu.Parameters.AddWithValue("@no", MyOgrenciNo)
+                SilKomutu.ExecuteNonQuery()
             Else
                 ' Duplicate numbers are allowed here, or the row has no number (0), so only a
                 ' student with the same school, number and name is replaced. Others with that
                 ' number stay.
                 Sorgu = "Delete from Ogrenciler where okul_kodu=@okul_kodu and no=@no and adisoyadi=@adisoyadi"
-                Dim sla10 As New SqlCommand(Sorgu, baglanti)
-                sla10.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
-                sla10.Parameters.AddWithValue("@no", MyOgrenciNo)
-                sla10.Parameters.AddWithValue("@adisoyadi", MyAd)
-                sla10.ExecuteNonQuery()
+                Dim SilKomutu As New SqlCommand(Sorgu, Baglanti)
+                SilKomutu.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
+                SilKomutu.Parameters.AddWithValue("@no", MyOgrenciNo)
+                SilKomutu.Parameters.AddWithValue("@adisoyadi", MyAd)
+                SilKomutu.ExecuteNonQuery()
             End If
 
             '--------------------------------------ogrenciler tablosuına okutuklrını ekl.
             EkleSorgu = "Insert into Ogrenciler (no, adisoyadi, sinif, sube,okul_kodu" & IIf(IsNumeric(MyKimlikNo), ",kimlik_no", "") & IIf(IsNumeric(MyTelNo), ",tel_no", "") & ") values" & "(@no,@adisoyadi,@sinif,@sube,@okul_kodu" & IIf(IsNumeric(MyKimlikNo), ",@kimlik_no", "") & IIf(IsNumeric(MyTelNo), ",@tel_no", "") & ")"
-            Dim sla11 As New SqlCommand(EkleSorgu, baglanti)
+            Dim EkleKomutu As New SqlCommand(EkleSorgu, Baglanti)
 
-            sla11.Parameters.AddWithValue("@no", IIf(IsNumeric(MyOgrenciNo), MyOgrenciNo, 0))
-            sla11.Parameters.AddWithValue("@adisoyadi", MyAd)
-            sla11.Parameters.AddWithValue("@sinif", MySinif)
-            sla11.Parameters.AddWithValue("@sube", MySube)
-            sla11.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
-            sla11.Parameters.AddWithValue("@kimlik_no", IIf(IsNumeric(MyKimlikNo), MyKimlikNo, ""))
-            sla11.Parameters.AddWithValue("@tel_no", IIf(IsNumeric(MyTelNo), MyTelNo, ""))
+            EkleKomutu.Parameters.AddWithValue("@no", IIf(IsNumeric(MyOgrenciNo), MyOgrenciNo, 0))
+            EkleKomutu.Parameters.AddWithValue("@adisoyadi", MyAd)
+            EkleKomutu.Parameters.AddWithValue("@sinif", MySinif)
+            EkleKomutu.Parameters.AddWithValue("@sube", MySube)
+            EkleKomutu.Parameters.AddWithValue("@okul_kodu", MyOkulKodu)
+            EkleKomutu.Parameters.AddWithValue("@kimlik_no", IIf(IsNumeric(MyKimlikNo), MyKimlikNo, ""))
+            EkleKomutu.Parameters.AddWithValue("@tel_no", IIf(IsNumeric(MyTelNo), MyTelNo, ""))
 
-            If baglanti.State = ConnectionState.Closed Then baglanti.Open()
-            sla11.ExecuteNonQuery()
+            If Baglanti.State = ConnectionState.Closed Then Baglanti.Open()
+            EkleKomutu.ExecuteNonQuery()
             lblDurum.Text = MyOkulKodu & " " & MyOgrenciNo & " " & MyAd
         Next
         lblDurum.Text = ""

@@ -13,7 +13,7 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Public Sub sbSecimCiz(ByVal sX As Integer, ByVal sY As Integer, ByVal sW As Integer, ByVal sH As Integer)
-        Dim Renk As Graphics
+        Dim Grafik As Graphics
         Dim Konum As Rectangle
         Dim Firca As SolidBrush
         Dim SatirSayisi As Integer
@@ -43,7 +43,7 @@ Partial Public Class frmMain
             lblSatirSutun.Visible = False
             lblSecim.Text = ""
         Else
-            Renk = Graphics.FromImage(picSecim.Image)
+            Grafik = Graphics.FromImage(picSecim.Image)
             Konum = New Rectangle
             Konum.X = sX
             Konum.Y = sY
@@ -51,7 +51,7 @@ Partial Public Class frmMain
             Konum.Width = sW
             ' An alpha of 100 out of 255 keeps the form visible under the selection.
             Firca = New SolidBrush(Color.FromArgb(100, Color.Red))
-            Renk.FillRectangle(Firca, Konum)
+            Grafik.FillRectangle(Firca, Konum)
             Firca.Dispose()
             ' Both counts come from the bottom-right pixel edge of the selection and are converted
             ' with CInt, which rounds halves to the nearest even number. SecimSatir and SecimSutun
@@ -66,7 +66,7 @@ Partial Public Class frmMain
             lblSatirSutun.Visible = True
             lblSecim.Text = "Satır=" & SonKareSatir & " Sütun=" & SonKareSutun & " Satır Sayısı=" & (SatirSayisi - SecimSatir) & " Sütun Sayısı=" & (SutunSayisi - SecimSutun)
 
-            Renk.Dispose()
+            Grafik.Dispose()
         End If
     End Sub
 

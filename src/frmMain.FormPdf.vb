@@ -12,7 +12,7 @@ Partial Public Class frmMain
         Dim doc As New PdfSharp.Pdf.PdfDocument
         doc.Info.Title = "FormMatik Optik Form"
         '1 inch = (2.54 cm) = 72 point'
-        Dim Cv As Double = 2.83465
+        Dim Mm As Double = 2.83465
         Dim page As PdfSharp.Pdf.PdfPage = doc.AddPage
 
         Sorgu = "Select * from Formlar where Id=@Id"
@@ -39,8 +39,8 @@ Partial Public Class frmMain
 
         Else
             'Özel Boyut
-            Dim OzelGenislik As Integer = Cv * dsGenel.Tables(0).Rows(0).Item("Genislik")
-            Dim OzelYukseklik As Integer = Cv * dsGenel.Tables(0).Rows(0).Item("Yukseklik")
+            Dim OzelGenislik As Integer = Mm * dsGenel.Tables(0).Rows(0).Item("Genislik")
+            Dim OzelYukseklik As Integer = Mm * dsGenel.Tables(0).Rows(0).Item("Yukseklik")
 
             page.Width = OzelGenislik
             page.Height = OzelYukseklik
@@ -48,7 +48,7 @@ Partial Public Class frmMain
             ' This counts the 4.233 mm rows that fit below a 1.7 mm offset, minus one. For a 297
             ' mm height, 842 pt minus 4.82 is 837.18, divided by 12.0 is 69.77, which rounds to 70
             ' and gives 69.
-            MyBarkodSayisi = Math.Round(((OzelYukseklik - (1.7 * Cv)) / (4.233 * Cv)), 0) - 1
+            MyBarkodSayisi = Math.Round(((OzelYukseklik - (1.7 * Mm)) / (4.233 * Mm)), 0) - 1
         End If
         Dim gfx As PdfSharp.Drawing.XGraphics = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
 
@@ -68,15 +68,15 @@ Partial Public Class frmMain
 
         If obj.IsKeyOK(strKey, strRegisteredNo, MySrn) = False Then
             Dim AnaAyri As Integer
-            AnaAyri = (page.Width.Point - (40 * Cv)) / (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)
+            AnaAyri = (page.Width.Point - (40 * Mm)) / (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)
             ' The usable width is the page minus 20 mm on each side, measured in "DEMO" widths.
             ' Step 2 leaves one word width of gap between copies, and the same word width is used
             ' as the vertical pitch.
             For AnaAyriX = 1 To AnaAyri Step 2
                 Dim AnaAyriY As Integer
-                AnaAyriY = (page.Height.Point - (40 * Cv)) / (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)
+                AnaAyriY = (page.Height.Point - (40 * Mm)) / (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)
                 For AnaAyriSayac = 1 To AnaAyriY Step 2
-                    gfx.DrawString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold), PdfSharp.Drawing.XBrushes.Gray, ((AnaAyriX - 1) * (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)) + 20 * Cv, ((AnaAyriSayac - 1) * (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)) + 20 * Cv)
+                    gfx.DrawString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold), PdfSharp.Drawing.XBrushes.Gray, ((AnaAyriX - 1) * (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)) + 20 * Mm, ((AnaAyriSayac - 1) * (gfx.MeasureString("DEMO", New PdfSharp.Drawing.XFont("Arial", 18, PdfSharp.Drawing.XFontStyle.Bold)).Width)) + 20 * Mm)
                 Next
 
             Next
@@ -110,7 +110,7 @@ Partial Public Class frmMain
             BaslikFont = New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyle.Bold)
             ' The form name is centred across the page width, with its baseline 6 mm from the top.
             ForX = (page.Width.Point - gfx.MeasureString(cmbFormAdi.Text, New PdfSharp.Drawing.XFont("Arial", 12, PdfSharp.Drawing.XFontStyle.Bold)).Width) / 2
-            ForY = 6 * Cv
+            ForY = 6 * Mm
             gfx.DrawString(cmbFormAdi.Text, BaslikFont, Firca, ForX, ForY)
         End If
         'Form Barkod Yazısı
@@ -118,12 +118,12 @@ Partial Public Class frmMain
         Else
 
             'Kare Yaz
-            ForX = 5 * Cv
+            ForX = 5 * Mm
             ' Alignment marks are 3.5 × 1.3 mm, 5 mm from the left edge, starting 12 mm down. They
             ' are drawn only when barcode hiding is off.
-            ForY = 12 * Cv
-            YKalX = 3.5 * Cv
-            YKalY = 1.3 * Cv
+            ForY = 12 * Mm
+            YKalX = 3.5 * Mm
+            YKalY = 1.3 * Mm
             ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
             gfx.DrawRectangle(PdfSharp.Drawing.XPens.Black, PdfSharp.Drawing.XBrushes.Black, ForRect)
@@ -131,11 +131,11 @@ Partial Public Class frmMain
             ' MyKareSatirSayisi marks are drawn in total. A count of 1 or less leaves only the
             ' first mark.
             For ForSayac = 1 To MyKareSatirSayisi - 1
-                ForX = 5 * Cv
+                ForX = 5 * Mm
                 ' Rows are 4.233 mm apart, which is 12 pt. The bubble grid, shading, row numbers
                 ' and image boxes all use the same pitch, so changing it here alone would put the
                 ' marks out of line with the grid.
-                ForY = (12 * Cv) + (ForSayac * 4.233 * Cv)
+                ForY = (12 * Mm) + (ForSayac * 4.233 * Mm)
                 ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                 gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                 gfx.DrawRectangle(PdfSharp.Drawing.XPens.Black, PdfSharp.Drawing.XBrushes.Black, ForRect)
@@ -168,10 +168,10 @@ Partial Public Class frmMain
 
                     For ForSayac2 = 1 To dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value
                         If ForSayac2 Mod 2 = 0 Then
-                            ForX = SonKareX - (0.5 * Cv) + (ForSayac2 - 1) * 4.233 * Cv
-                            ForY = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, SonKareY - 5 * Cv, SonKareY - (0.5 * Cv))
-                            YKalX = 4 * Cv
-                            YKalY = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv + (4.4 * Cv), dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv)
+                            ForX = SonKareX - (0.5 * Mm) + (ForSayac2 - 1) * 4.233 * Mm
+                            ForY = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, SonKareY - 5 * Mm, SonKareY - (0.5 * Mm))
+                            YKalX = 4 * Mm
+                            YKalY = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm + (4.4 * Mm), dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm)
                             ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                             gfx.DrawRectangle(New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(15, RenkD)), ForRect)
                         End If
@@ -188,36 +188,36 @@ Partial Public Class frmMain
                             If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 4 Then
                                 If dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value = 0 Then
                                     If dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value < 0 Then
-                                        ForX = SonKareX - (0.5 * Cv) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Cv)
-                                        ForY = SonKareY - (0.5 * Cv) + (ForSayac2 - 1) * (4.233 * Cv)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) - (0.2 * Cv)
-                                        YKalY = 4 * Cv
+                                        ForX = SonKareX - (0.5 * Mm) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Mm)
+                                        ForY = SonKareY - (0.5 * Mm) + (ForSayac2 - 1) * (4.233 * Mm)
+                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) - (0.2 * Mm)
+                                        YKalY = 4 * Mm
                                         ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                                     Else
                                         'Sağ ve Sol Kaydırma Oluyor.
                                         'Sağ
-                                        ForX = SonKareX - (0.5 * Cv)
-                                        ForY = SonKareY - (0.5 * Cv) + (ForSayac2 - 1) * (4.233 * Cv)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) - (0.2 * Cv)
-                                        YKalY = (4 * Cv)
+                                        ForX = SonKareX - (0.5 * Mm)
+                                        ForY = SonKareY - (0.5 * Mm) + (ForSayac2 - 1) * (4.233 * Mm)
+                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) - (0.2 * Mm)
+                                        YKalY = (4 * Mm)
                                         ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                                     End If
                                 Else
                                     If dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value < 0 Then
-                                        ForX = SonKareX - (5 * Cv) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Cv)
-                                        ForY = SonKareY - (0.5 * Cv) + (ForSayac2 - 1) * (4.233 * Cv)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) + (4.4 * Cv)
-                                        YKalY = (4 * Cv)
+                                        ForX = SonKareX - (5 * Mm) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Mm)
+                                        ForY = SonKareY - (0.5 * Mm) + (ForSayac2 - 1) * (4.233 * Mm)
+                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) + (4.4 * Mm)
+                                        YKalY = (4 * Mm)
                                         ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
                                     Else
                                         'Sağ ve Sol Kaydırma Oluyor.
 
-                                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Cv), SonKareY - (0.5 * Cv) + ((ForSayac2 - 1) * (4.233 * Cv)), (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Cv * 4.233) + (4.4 * Cv)), (4 * Cv))
+                                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Mm), SonKareY - (0.5 * Mm) + ((ForSayac2 - 1) * (4.233 * Mm)), (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) + (4.4 * Mm)), (4 * Mm))
 
                                     End If
                                 End If
                             Else
-                                ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (0.5 * Cv) + ((ForSayac2 - 1) * (4.233 * Cv)), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), (4 * Cv))
+                                ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (0.5 * Mm) + ((ForSayac2 - 1) * (4.233 * Mm)), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), (4 * Mm))
                             End If
                             gfx.DrawRectangle(New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(15, RenkD)), ForRect)
                         End If
@@ -230,7 +230,7 @@ Partial Public Class frmMain
                     For ForSayac3 = 1 To dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value
                         ' Each bubble is a 3 mm circle on the 4.233 mm pitch. The white fill keeps
                         ' the alternating shading from showing inside the bubble.
-                        ForRect = New PdfSharp.Drawing.XRect(SonKareX + ((ForSayac3 - 1) * 4.233 * Cv), SonKareY + ((ForSayac4 - 1) * 4.233 * Cv), (3 * Cv), (3 * Cv))
+                        ForRect = New PdfSharp.Drawing.XRect(SonKareX + ((ForSayac3 - 1) * 4.233 * Mm), SonKareY + ((ForSayac4 - 1) * 4.233 * Mm), (3 * Mm), (3 * Mm))
                         gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                         gfx.DrawEllipse(KalemD, PdfSharp.Drawing.XBrushes.White, ForRect)
                         Dim RenkX As PdfSharp.Drawing.XColor
@@ -240,10 +240,10 @@ Partial Public Class frmMain
                         ' end of Degerler give an empty letter, so nothing is printed there.
                         If dgvAlanlar.Item("SatirdanOku", ForSayac - 1).Value = "Hayir" Then
                             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                            gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, ForSayac4, 1), New PdfSharp.Drawing.XFont("Arial", 7), New PdfSharp.Drawing.XSolidBrush(RenkX), (0.6 * Cv) + SonKareX + ((ForSayac3 - 1) * 4.233 * Cv), SonKareY + ((ForSayac4 - 1) * 4.233 * Cv) + (2.4 * Cv))
+                            gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, ForSayac4, 1), New PdfSharp.Drawing.XFont("Arial", 7), New PdfSharp.Drawing.XSolidBrush(RenkX), (0.6 * Mm) + SonKareX + ((ForSayac3 - 1) * 4.233 * Mm), SonKareY + ((ForSayac4 - 1) * 4.233 * Mm) + (2.4 * Mm))
                         Else
                             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                            gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, ForSayac3, 1), New PdfSharp.Drawing.XFont("Arial", 7), New PdfSharp.Drawing.XSolidBrush(RenkX), (0.6 * Cv) + SonKareX + ((ForSayac3 - 1) * 4.233 * Cv), SonKareY + ((ForSayac4 - 1) * 4.233 * Cv) + (2.4 * Cv))
+                            gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, ForSayac3, 1), New PdfSharp.Drawing.XFont("Arial", 7), New PdfSharp.Drawing.XSolidBrush(RenkX), (0.6 * Mm) + SonKareX + ((ForSayac3 - 1) * 4.233 * Mm), SonKareY + ((ForSayac4 - 1) * 4.233 * Mm) + (2.4 * Mm))
                         End If
                     Next
                 Next
@@ -253,7 +253,7 @@ Partial Public Class frmMain
             If Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0 And (dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 0 Or dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 4) Then
                 'Başlık
                 If dgvAlanlar.Item("SatirdanOku", ForSayac - 1).Value = "Hayir" Then
-                    ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) + (4.5 * Cv)))
+                    ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) + (4.5 * Mm)))
                     gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
 
                     gfx.DrawRectangle(KalemD, ForRect)
@@ -261,18 +261,18 @@ Partial Public Class frmMain
                     ' second column, and sit 0.65 mm left of each column.
                     For ForSayac2 = 2 To dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value
                         gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                        gfx.DrawLine(KalemD, New PdfSharp.Drawing.XPoint((SonKareX - (0.65 * Cv)) + (4.233 * (ForSayac2 - 1) * Cv), SonKareY - (4.8 * Cv)), New PdfSharp.Drawing.XPoint((SonKareX - (0.65 * Cv)) + (4.233 * (ForSayac2 - 1) * Cv), SonKareY - (0.5 * Cv)))
+                        gfx.DrawLine(KalemD, New PdfSharp.Drawing.XPoint((SonKareX - (0.65 * Mm)) + (4.233 * (ForSayac2 - 1) * Mm), SonKareY - (4.8 * Mm)), New PdfSharp.Drawing.XPoint((SonKareX - (0.65 * Mm)) + (4.233 * (ForSayac2 - 1) * Mm), SonKareY - (0.5 * Mm)))
 
                     Next
                     gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                    gfx.DrawLine(KalemD, New PdfSharp.Drawing.XPoint(SonKareX - (0.5 * Cv), SonKareY - (0.5 * Cv)), New PdfSharp.Drawing.XPoint((SonKareX + (dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233)) - (0.7 * Cv), SonKareY - (0.5 * Cv)))
+                    gfx.DrawLine(KalemD, New PdfSharp.Drawing.XPoint(SonKareX - (0.5 * Mm), SonKareY - (0.5 * Mm)), New PdfSharp.Drawing.XPoint((SonKareX + (dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233)) - (0.7 * Mm), SonKareY - (0.5 * Mm)))
                 Else
                     ' A numbered type 4 grid is framed 5 mm wider on the left so the frame
                     ' encloses the row numbers.
                     If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value > 0 Then
-                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Cv), SonKareY - (0.5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) + (4.4 * Cv)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (0.2 * Cv)))
+                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Mm), SonKareY - (0.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) + (4.4 * Mm)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (0.2 * Mm)))
                     Else
-                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (0.5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (0.01 * Cv)))
+                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (0.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (0.01 * Mm)))
                     End If
 
                     gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
@@ -284,24 +284,24 @@ Partial Public Class frmMain
                 If Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0 And dgvAlanlar.Item("Baslik", ForSayac - 1).Value <> " " Then
                     If dgvAlanlar.Item("SatirdanOku", ForSayac - 1).Value = "Hayir" Then
                         'Basliği Sütunlara Yaz
-                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (10 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), (5 * Cv))
+                        ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (10 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), (5 * Mm))
                         gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                         gfx.DrawRectangle(KalemD, Firca, ForRect)
                         gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                        gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (0.5 * Cv)) + ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2, SonKareY - (6.5 * Cv)))
+                        gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (0.5 * Mm)) + ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2, SonKareY - (6.5 * Mm)))
                     Else
                         If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 4 And dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value > 0 Then
-                            ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Cv), SonKareY - (5.5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) + (4.4 * Cv)), (5 * Cv))
+                            ForRect = New PdfSharp.Drawing.XRect(SonKareX - (5 * Mm), SonKareY - (5.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) + (4.4 * Mm)), (5 * Mm))
                             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                             gfx.DrawRectangle(KalemD, Firca, ForRect)
                             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                            gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (5 * Cv)) + ((((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) + (4.4 * Cv)) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2), SonKareY - (2 * Cv)))
+                            gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (5 * Mm)) + ((((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) + (4.4 * Mm)) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2), SonKareY - (2 * Mm)))
                         Else
-                            ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (5.5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), (5 * Cv))
+                            ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (5.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), (5 * Mm))
                             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                             gfx.DrawRectangle(KalemD, Firca, ForRect)
                             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                            gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (0.5 * Cv)) + ((((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2), SonKareY - (2 * Cv)))
+                            gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (0.5 * Mm)) + ((((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2), SonKareY - (2 * Mm)))
                         End If
 
                     End If
@@ -319,7 +319,7 @@ Partial Public Class frmMain
                     gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                     ' Numbers are right-aligned 0.3 mm left of the first bubble column, with the
                     ' baseline 2.6 mm into each row.
-                    gfx.DrawString(Sayi, New PdfSharp.Drawing.XFont("Arial", 9), Firca, New PdfSharp.Drawing.XPoint(SonKareX - gfx.MeasureString(Sayi, New PdfSharp.Drawing.XFont("Arial", 9)).Width - (0.3 * Cv), SonKareY + 4.233 * (Sayi - dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value) * Cv + (2.6 * Cv)))
+                    gfx.DrawString(Sayi, New PdfSharp.Drawing.XFont("Arial", 9), Firca, New PdfSharp.Drawing.XPoint(SonKareX - gfx.MeasureString(Sayi, New PdfSharp.Drawing.XFont("Arial", 9)).Width - (0.3 * Mm), SonKareY + 4.233 * (Sayi - dgvAlanlar.Item("IlkNumara", ForSayac - 1).Value) * Mm + (2.6 * Mm)))
 
                 Next
 
@@ -330,14 +330,14 @@ Partial Public Class frmMain
             If dgvAlanlar.Item("AlanTuru", ForSayac - 1).Value = 3 Then
                 ' The text field is an empty frame the size of its cell block. A title band is
                 ' drawn above it only when Baslik is not empty.
-                ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (0.5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (0.1 * Cv)))
+                ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (0.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (0.1 * Mm)))
                 gfx.DrawRectangle(KalemD, ForRect)
                 If Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0 Then
-                    ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Cv), SonKareY - (5.5 * Cv), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)), (5 * Cv))
+                    ForRect = New PdfSharp.Drawing.XRect(SonKareX - (0.5 * Mm), SonKareY - (5.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)), (5 * Mm))
                     gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                     gfx.DrawRectangle(KalemD, Firca, ForRect)
                     gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
-                    gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (0.5 * Cv)) + ((((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Cv * 4.233) - (0.2 * Cv)) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2), SonKareY - (2 * Cv)))
+                    gfx.DrawString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.White, New PdfSharp.Drawing.XPoint((SonKareX - (0.5 * Mm)) + ((((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * Mm * 4.233) - (0.2 * Mm)) - gfx.MeasureString(dgvAlanlar.Item("Baslik", ForSayac - 1).Value, BaslikFont).Width) / 2), SonKareY - (2 * Mm)))
                 End If
 
                 For ForSayac2 = dgvAlanlar.Item("IlkSatir", ForSayac - 1).Value To (dgvAlanlar.Item("IlkSatir", ForSayac - 1).Value + dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value) - 1
@@ -360,9 +360,9 @@ Partial Public Class frmMain
                     ' The scale is the smaller of the two fit ratios for a box of columns × 4.233
                     ' mm minus 1.233 mm. Five columns give a 19.93 mm (56.5 pt) wide box, and the
                     ' image keeps its aspect ratio.
-                    Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Logo.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Logo.Height)
+                    Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Logo.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Logo.Height)
 
-                    gfx.DrawImage(Logo, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelWidth)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelHeight)) / 2, (Oran * Logo.Width), (Oran * Logo.Height))
+                    gfx.DrawImage(Logo, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (Oran * Logo.PixelWidth)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (Oran * Logo.PixelHeight)) / 2, (Oran * Logo.Width), (Oran * Logo.Height))
 
                 End If
             End If
@@ -376,9 +376,9 @@ Partial Public Class frmMain
                     Dim Foto As PdfSharp.Drawing.XImage = PdfSharp.Drawing.XImage.FromFile(Application.StartupPath & "\Data\Resimler\default_photo.bmp")
 
                     Dim Oran As Single
-                    Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Foto.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Foto.Height)
+                    Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Foto.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Foto.Height)
 
-                    gfx.DrawImage(Foto, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Foto.Width)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Foto.Height)) / 2, (Oran * Foto.PixelWidth), (Oran * Foto.PixelHeight))
+                    gfx.DrawImage(Foto, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (Oran * Foto.Width)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (Oran * Foto.Height)) / 2, (Oran * Foto.PixelWidth), (Oran * Foto.PixelHeight))
 
                 End If
             End If
@@ -414,9 +414,9 @@ Partial Public Class frmMain
                 Else
                     If dgvAlanlar.Item("MetinAlan", ForSayac - 1).Value <> "" Then
                         ' In horizontal mode the baseline sits 3 mm below the field's top edge.
-                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.Black, SonKareX, SonKareY + (3 * Cv))
+                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.Black, SonKareX, SonKareY + (3 * Mm))
                     Else
-                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, Firca, SonKareX, SonKareY + (3 * Cv))
+                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, Firca, SonKareX, SonKareY + (3 * Mm))
                     End If
 
                 End If
@@ -449,9 +449,9 @@ Partial Public Class frmMain
                 Dim Logo As PdfSharp.Drawing.XImage = PdfSharp.Drawing.XImage.FromStream(strm)
 
                 Dim Oran As Single
-                Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Logo.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) / Logo.Height)
+                Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Logo.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Logo.Height)
 
-                gfx.DrawImage(Logo, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelWidth)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Cv) - (1.233 * Cv)) - (Oran * Logo.PixelHeight)) / 2, (Oran * Logo.Width), (Oran * Logo.Height))
+                gfx.DrawImage(Logo, SonKareX + (((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (Oran * Logo.PixelWidth)) / 2, SonKareY + (((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (Oran * Logo.PixelHeight)) / 2, (Oran * Logo.Width), (Oran * Logo.Height))
 
             End If
 

@@ -37,40 +37,40 @@ Partial Public Class frmMain
         picAlan.Top = 0
         ' The overlay is sized to picForm's image, not picIzgara, so the field rectangles line up
         ' with the form image's pixels.
-        Dim tmpOnPlan As New Bitmap(picForm.Image.Width, picForm.Image.Height)
-        tmpOnPlan.MakeTransparent(Color.White)
-        Dim grAlan As Graphics = Graphics.FromImage(tmpOnPlan)
+        Dim OnPlan As New Bitmap(picForm.Image.Width, picForm.Image.Height)
+        OnPlan.MakeTransparent(Color.White)
+        Dim grAlan As Graphics = Graphics.FromImage(OnPlan)
         ' Only selected rows are drawn. With no selection, the overlay is a blank bitmap that
         ' replaces the previous marks.
-        For Each ndgvr As DataGridViewRow In dgvAlanlar.SelectedRows
-            Dim ktmp As Rectangle
-            ktmp = New Rectangle
+        For Each Satir As DataGridViewRow In dgvAlanlar.SelectedRows
+            Dim AlanKutusu As Rectangle
+            AlanKutusu = New Rectangle
             ' SonKareX and SonKareY are read right after this call, so it must stay ahead of them.
-            sbKareBul(ndgvr.Cells("IlkSatir").Value, ndgvr.Cells("IlkSutun").Value)
-            ktmp.X = SonKareX
-            ktmp.Y = SonKareY
+            sbKareBul(Satir.Cells("IlkSatir").Value, Satir.Cells("IlkSutun").Value)
+            AlanKutusu.X = SonKareX
+            AlanKutusu.Y = SonKareY
             ' Each row is 0.4233 cm tall, scaled to pixels. For example, 10 rows at 40 px/cm give
             ' 169.32, stored as 169 because Rectangle sizes are integers.
-            ktmp.Height = (0.4233 * ndgvr.Cells("SatirSayisi").Value) * (MyPixelPerCmY)
-            ktmp.Width = ((0.4233) * ndgvr.Cells("SutunSayisi").Value) * (MyPixelPerCmX)
+            AlanKutusu.Height = (0.4233 * Satir.Cells("SatirSayisi").Value) * MyPixelPerCmY
+            AlanKutusu.Width = (0.4233 * Satir.Cells("SutunSayisi").Value) * MyPixelPerCmX
 
             Dim SeciliBrs As SolidBrush
-            If ndgvr Is dgvAlanlar.CurrentRow Then
+            If Satir Is dgvAlanlar.CurrentRow Then
                 ' Alpha 100 of 255 keeps the grid visible under the mark. The yellow mark appears
                 ' only when the current row is also selected.
                 SeciliBrs = New SolidBrush(Color.FromArgb(100, System.Drawing.Color.Yellow))
             Else
                 SeciliBrs = New SolidBrush(Color.FromArgb(100, System.Drawing.Color.Green))
             End If
-            grAlan.FillRectangle(SeciliBrs, ktmp)
+            grAlan.FillRectangle(SeciliBrs, AlanKutusu)
             SeciliBrs.Dispose()
         Next
         grAlan.Dispose()
 
         If picAlan.Image IsNot Nothing Then picAlan.Image.Dispose()
-        picAlan.Image = tmpOnPlan
-        picAlan.Width = tmpOnPlan.Width
-        picAlan.Height = tmpOnPlan.Height
+        picAlan.Image = OnPlan
+        picAlan.Width = OnPlan.Width
+        picAlan.Height = OnPlan.Height
         picAlan.Left = 0
         picAlan.Top = 0
     End Sub

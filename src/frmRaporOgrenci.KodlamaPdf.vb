@@ -15,7 +15,7 @@ Partial Public Class frmRaporOgrenci
         Dim myDoc As New PdfDocument
         myDoc.Info.Title = "FormMatik Optik Form"
         ' Her sayfanın yazıldığı bölüm
-        Dim dPx As Double = 2.83465
+        Dim Mm As Double = 2.83465
         Dim Dialog As New SaveFileDialog
         For Each drw As DataGridViewRow In dgvRapor.SelectedRows
             Dim NewPage As PdfPage = myDoc.AddPage()
@@ -40,15 +40,15 @@ Partial Public Class frmRaporOgrenci
                 End If
             Else
                 ' parametreyle gelen değerlere göre kart size'ı
-                Dim pwc As Integer = dPx * dsGenel.Tables(0).Rows(0).Item("Genislik")
-                Dim php As Integer = dPx * dsGenel.Tables(0).Rows(0).Item("Yukseklik")
-                NewPage.Width = pwc
-                NewPage.Height = php
+                Dim GenX As Integer = Mm * dsGenel.Tables(0).Rows(0).Item("Genislik")
+                Dim GenY As Integer = Mm * dsGenel.Tables(0).Rows(0).Item("Yukseklik")
+                NewPage.Width = GenX
+                NewPage.Height = GenY
                 ' For custom sizes the count comes from the page height less a 1.7 mm margin,
                 ' divided by the grid pitch, minus one. For example, a height of 100 mm gives 283
                 ' pt; with a pitch of 4 mm that is (283 − 4.82) / 11.34 ≈ 24.5, which rounds to 25
                 ' and then becomes 24.
-                MyBarkodSayisi = CInt(Math.Round((php - (1.7 * dPx)) / (Convert.ToDouble(txtAralik.Value) * dPx), 0) - 1)
+                MyBarkodSayisi = CInt(Math.Round((GenY - (1.7 * Mm)) / (Convert.ToDouble(txtAralik.Value) * Mm), 0) - 1)
             End If
             Dim MyXGraphics As XGraphics = XGraphics.FromPdfPage(NewPage)
 
@@ -70,19 +70,19 @@ Partial Public Class frmRaporOgrenci
             End If
 
             gc = Nothing
-            Dim bsh As XBrush
-            Dim rnk As XColor
-            Dim kle As XPen
+            Dim Firca As XBrush
+            Dim Renk As XColor
+            Dim Kalem As XPen
             ' Index 0 prints with the configured brush, colour and pen. Any other choice prints
             ' everything in black.
             If PDC.SelectedIndex = 0 Then
-                bsh = MyXFirca
-                rnk = MyXRenk
-                kle = MyXKalem
+                Firca = MyXFirca
+                Renk = MyXRenk
+                Kalem = MyXKalem
             Else
-                bsh = XBrushes.Black
-                rnk = XColors.Black
-                kle = XPens.Black
+                Firca = XBrushes.Black
+                Renk = XColors.Black
+                Kalem = XPens.Black
             End If
             Dim boFontName As String
             Dim boFontsize As Single
@@ -119,8 +119,8 @@ Partial Public Class frmRaporOgrenci
                 ' As the printed coding: the field starts on the Barkod Aralığı pitch from the grid's
                 ' first square, and each track bar step shifts every field on the page by 0.5 mm.
                 sbKareBulPdf(1, 1)
-                roX = SonKareX + (dgvAlanlar.Item("IlkSutun", k - 1).Value - 1) * txtAralik.Value * dPx + trbYatay.Value * 0.5 * dPx
-                roY = SonKareY + (dgvAlanlar.Item("IlkSatir", k - 1).Value - 1) * txtAralik.Value * dPx + trbDusey.Value * 0.5 * dPx
+                roX = SonKareX + (dgvAlanlar.Item("IlkSutun", k - 1).Value - 1) * txtAralik.Value * Mm + trbYatay.Value * 0.5 * Mm
+                roY = SonKareY + (dgvAlanlar.Item("IlkSatir", k - 1).Value - 1) * txtAralik.Value * Mm + trbDusey.Value * 0.5 * Mm
                 If dgvAlanlar.Item("AlanTuru", k - 1).Value = 0 _
                 Or dgvAlanlar.Item("AlanTuru", k - 1).Value = 4 Then ' Öğrenci No ve Sicil No alanlarını yazıyoruz
 
@@ -129,15 +129,15 @@ Partial Public Class frmRaporOgrenci
                             ' Each bubble is a 3 mm square placed at the grid pitch. For example,
                             ' with a 4 mm pitch, column 3 sits 22.68 pt to the right of the field
                             ' origin.
-                            KutuCizgi = New XRect(roX + (c - 1) * txtAralik.Value * dPx, roY + (r - 1) * txtAralik.Value * dPx, 3 * dPx, 3 * dPx)
+                            KutuCizgi = New XRect(roX + (c - 1) * txtAralik.Value * Mm, roY + (r - 1) * txtAralik.Value * Mm, 3 * Mm, 3 * Mm)
                             ' The field and student row are passed one-based, which is why the
                             ' zero-based grid indexes have 1 added.
                             If fncKodlamaVar(k, drw.Index + 1, r, c) = True Then
-                                MyXGraphics.DrawEllipse(kle, bsh, KutuCizgi)
+                                MyXGraphics.DrawEllipse(Kalem, Firca, KutuCizgi)
                                 If dgvAlanlar.Item("SatirdanOku", k - 1).Value = "Hayir" Then
                                     ' The value is written 1.8 mm above the first row, over the
                                     ' column of the marked bubble.
-                                    MyXGraphics.DrawString(MyYazilacakDeger, New XFont("Arial", 10, XFontStyle.Regular), XBrushes.Black, roX + (c - 1) * txtAralik.Value * dPx, roY - 1.8 * dPx)
+                                    MyXGraphics.DrawString(MyYazilacakDeger, New XFont("Arial", 10, XFontStyle.Regular), XBrushes.Black, roX + (c - 1) * txtAralik.Value * Mm, roY - 1.8 * Mm)
                                 End If
                             End If
                         Next
@@ -154,8 +154,8 @@ Partial Public Class frmRaporOgrenci
                         ' Scales the photo to fit the field's cell area, less 1.233 mm, while
                         ' keeping its aspect ratio. The offsets on the next line centre it in the
                         ' leftover space.
-                        z = Math.Min((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx) / resim.Width, (dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx) / resim.Height)
-                        MyXGraphics.DrawImage(resim, CDbl(roX + ((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx - z * resim.Width) / 2)), CDbl(roY + ((dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx - z * resim.Height) / 2)), z * resim.PixelWidth, z * resim.PixelHeight)
+                        z = Math.Min((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm) / resim.Width, (dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm) / resim.Height)
+                        MyXGraphics.DrawImage(resim, CDbl(roX + ((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm - z * resim.Width) / 2)), CDbl(roY + ((dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm - z * resim.Height) / 2)), z * resim.PixelWidth, z * resim.PixelHeight)
                     End If
                 End If
 
@@ -188,7 +188,7 @@ Partial Public Class frmRaporOgrenci
                     Else
                         If dgvAlanlar.Item("MetinAlan", k - 1).Value <> "" Then
 
-                            MyXGraphics.DrawString(fncMetinBul(k, drw.Index + 1), boFont, XBrushes.Black, roX, roY + 3 * dPx)
+                            MyXGraphics.DrawString(fncMetinBul(k, drw.Index + 1), boFont, XBrushes.Black, roX, roY + 3 * Mm)
                         End If
 
                     End If
@@ -215,9 +215,9 @@ Partial Public Class frmRaporOgrenci
                     Dim z As Single
                     ' This uses the same fit-and-centre rule as the photo field, so the code stays
                     ' inside its block of cells.
-                    z = Math.Min((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx) / imgG.Width, (dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx) / imgG.Height)
-                    sX = roX + ((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx - z * imgG.PixelWidth) / 2)
-                    sY = roY + ((dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * dPx - 1.233 * dPx - z * imgG.PixelHeight) / 2)
+                    z = Math.Min((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm) / imgG.Width, (dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm) / imgG.Height)
+                    sX = roX + ((dgvAlanlar.Item("SutunSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm - z * imgG.PixelWidth) / 2)
+                    sY = roY + ((dgvAlanlar.Item("SatirSayisi", k - 1).Value * txtAralik.Value * Mm - 1.233 * Mm - z * imgG.PixelHeight) / 2)
                     MyXGraphics.DrawImage(imgG, sX, sY, z * imgG.Width, z * imgG.Height)
 
                 End If

@@ -93,10 +93,10 @@ Partial Public Class frmRaporOgrenci
 
 
             Dim myalan, iSutunuzak, iSatiruzak As Integer
-            Dim enDusey As Rectangle
+            Dim Daire As Rectangle
 
-            Dim MyDikey As Double
-            Dim MyYatay As Double
+            Dim MyX As Double
+            Dim MyY As Double
 
             Dim Firca As Brush
             Dim Renk As Color
@@ -134,11 +134,11 @@ Partial Public Class frmRaporOgrenci
                 If MyFont IsNot Nothing Then MyFont.Dispose()
                 MyFont = New Font(MyFontName, MyFontSize, MyFontStyle)
 
-                ' MyDikey is the x coordinate and MyYatay is the y coordinate. Each trackbar step
+                ' MyX and MyY are the field's top-left corner. Each trackbar step
                 ' is 0.05 cm (0.5 mm). Example with pitch 4 (0.4 cm), IlkSutun 3 and trbYatay 2:
                 ' 37.35 + 31.50 + 3.94 ≈ 72.8 units.
-                MyDikey = 0.9483 * MyPixelPerCmX + (dgvAlanlar("IlkSutun", (myalan - 1)).Value - 1) * (txtAralik.Value / 10) * MyPixelPerCmX + (trbYatay.Value * 0.5 * MyPixelPerCmX * 0.1)
-                MyYatay = 1.115 * MyPixelPerCmY + (dgvAlanlar("IlkSatir", (myalan - 1)).Value - 1) * (txtAralik.Value / 10) * MyPixelPerCmY + (trbDusey.Value * 0.5 * MyPixelPerCmY * 0.1)
+                MyX = 0.9483 * MyPixelPerCmX + (dgvAlanlar("IlkSutun", (myalan - 1)).Value - 1) * (txtAralik.Value / 10) * MyPixelPerCmX + (trbYatay.Value * 0.5 * MyPixelPerCmX * 0.1)
+                MyY = 1.115 * MyPixelPerCmY + (dgvAlanlar("IlkSatir", (myalan - 1)).Value - 1) * (txtAralik.Value / 10) * MyPixelPerCmY + (trbDusey.Value * 0.5 * MyPixelPerCmY * 0.1)
 
                 ' Field types 0 and 4 are bubble grids.
                 If dgvAlanlar("AlanTuru", myalan - 1).Value = 0 Or dgvAlanlar("AlanTuru", myalan - 1).Value = 4 Then
@@ -149,8 +149,8 @@ Partial Public Class frmRaporOgrenci
 
                             ' Each bubble is 0.3 cm across on a pitch of txtAralik/10 cm. The
                             ' Double coordinates are rounded to whole units here.
-                            enDusey = New Rectangle(MyDikey + Convert.ToDouble((iSutunuzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
-                                                   MyYatay + Convert.ToDouble((iSatiruzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmY, _
+                            Daire = New Rectangle(MyX + Convert.ToDouble((iSutunuzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
+                                                   MyY + Convert.ToDouble((iSatiruzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmY, _
                                                    0.3 * MyPixelPerCmX, 0.3 * MyPixelPerCmY)
 
 
@@ -159,14 +159,14 @@ Partial Public Class frmRaporOgrenci
 
 
                             If fncKodlamaVar(myalan, myrow, iSatiruzak, iSutunuzak) Then
-                                e.Graphics.FillEllipse(Brushes.Black, enDusey)
+                                e.Graphics.FillEllipse(Brushes.Black, Daire)
 
                                 ' Only for fields not read by row and that have a heading: the
                                 ' value is written 0.48 cm above the top row, in the filled
                                 ' bubble's column.
                                 If dgvAlanlar("SatirdanOku", myalan - 1).Value = "Hayir" And dgvAlanlar("Baslik", myalan - 1).Value IsNot Nothing Then
-                                    e.Graphics.DrawString(MyYazilacakDeger, New Font("Arial", 10, FontStyle.Regular), Brushes.Black, MyDikey + Convert.ToDouble((iSutunuzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
-                                                       MyYatay - 0.48 * MyPixelPerCmY)
+                                    e.Graphics.DrawString(MyYazilacakDeger, New Font("Arial", 10, FontStyle.Regular), Brushes.Black, MyX + Convert.ToDouble((iSutunuzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
+                                                       MyY - 0.48 * MyPixelPerCmY)
                                 End If
                             End If
 
@@ -190,7 +190,7 @@ Partial Public Class frmRaporOgrenci
 
                         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
                         ' The scaled image is centred within the same box used for the scale.
-                        e.Graphics.DrawImage(newImage, New Point(MyDikey + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - newImage.Width) / 2, MyYatay + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - newImage.Height) / 2))
+                        e.Graphics.DrawImage(newImage, New Point(MyX + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - newImage.Width) / 2, MyY + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - newImage.Height) / 2))
                         g.Dispose()
                         newImage.Dispose()
                         logoImage.Dispose()
@@ -222,7 +222,7 @@ Partial Public Class frmRaporOgrenci
                                     resizeFactor * MyImage.Height)
 
                         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-                        e.Graphics.DrawImage(newImage, New Point(MyDikey + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - newImage.Width) / 2, MyYatay + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - newImage.Height) / 2))
+                        e.Graphics.DrawImage(newImage, New Point(MyX + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - newImage.Width) / 2, MyY + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * (txtAralik.Value / 10) * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - newImage.Height) / 2))
                         g.Dispose()
                         newImage.Dispose()
                         MyImage.Dispose()
@@ -245,18 +245,18 @@ Partial Public Class frmRaporOgrenci
                         MyFontStyle = FontStyle.Regular
                     End If
 
-                    Dim redFont As New Font(MyFontName, MyFontSize, MyFontStyle)
+                    Dim MetinFont As New Font(MyFontName, MyFontSize, MyFontStyle)
 
                     If dgvAlanlar.Item("Baslik", (myalan - 1)).Value = "Dikey" Then
                         myStringStyle.Alignment = StringAlignment.Near
                         myStringStyle.LineAlignment = StringAlignment.Near
 
-                        ' A -90° rotation maps the drawing point (-MyYatay, MyDikey) back to page
-                        ' point (MyDikey, MyYatay), so the text starts at the field origin and
+                        ' A -90° rotation maps the drawing point (-MyY, MyX) back to page
+                        ' point (MyX, MyY), so the text starts at the field origin and
                         ' runs upward.
                         e.Graphics.RotateTransform(-90, MatrixOrder.Append)
                         e.Graphics.DrawString(fncMetinBul(myalan, myrow), _
-                                           redFont, Brushes.Black, -1 * MyYatay, 1 * MyDikey, myStringStyle)
+                                           MetinFont, Brushes.Black, -1 * MyY, 1 * MyX, myStringStyle)
 
                         ' This undoes the rotation after the rotated draw, otherwise every later
                         ' field on the page would be drawn rotated.
@@ -266,7 +266,7 @@ Partial Public Class frmRaporOgrenci
                         ' Horizontal text is drawn only when MetinAlan is set.
                         If Not dgvAlanlar.Item("MetinAlan", (myalan - 1)).Value = Nothing Then
                             e.Graphics.DrawString(fncMetinBul(myalan, myrow), _
-                                               redFont, Brushes.Black, MyDikey, MyYatay)
+                                               MetinFont, Brushes.Black, MyX, MyY)
                         End If
                     End If
 
@@ -289,7 +289,7 @@ Partial Public Class frmRaporOgrenci
                     ' margin and centring as images.
                     Dim resizeFactor As Single = Min((((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX) / qrImage.Width), (((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY) / qrImage.Height))
 
-                    e.Graphics.DrawImage(qrImage, New Rectangle(MyDikey + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - (resizeFactor * qrImage.Width)) / 2, MyYatay + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - (resizeFactor * qrImage.Height)) / 2, CInt(resizeFactor * qrImage.Width), CInt(resizeFactor * qrImage.Height)), 0, 0, qrImage.Width, qrImage.Height, GraphicsUnit.Pixel)
+                    e.Graphics.DrawImage(qrImage, New Rectangle(MyX + ((dgvAlanlar("SutunSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmX - 0.1233 * MyPixelPerCmX - (resizeFactor * qrImage.Width)) / 2, MyY + ((dgvAlanlar("SatirSayisi", (myalan - 1)).Value) * 0.4233 * MyPixelPerCmY - 0.1233 * MyPixelPerCmY - (resizeFactor * qrImage.Height)) / 2, CInt(resizeFactor * qrImage.Width), CInt(resizeFactor * qrImage.Height)), 0, 0, qrImage.Width, qrImage.Height, GraphicsUnit.Pixel)
                     qrImage.Dispose()
                 End If
 

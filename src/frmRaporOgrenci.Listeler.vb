@@ -25,38 +25,38 @@ Partial Public Class frmRaporOgrenci
         page.Size = PageSize.A4
         page.Orientation = PageOrientation.Portrait
 
-        ' X and Y are Integer, so each Double position is rounded when assigned; (0.5) * mm lands
+        ' X and Y are Integer, so each Double position is rounded when assigned; 0.5 * Cm lands
         ' on 14.
         Dim X As Integer
         Dim Y As Integer
 
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
 
-        ' 28.3465 points per centimetre (72 / 2.54), so (0.5) * mm is about 14.17 points.
-        Dim mm As Double = 28.3465
+        ' 28.3465 points per centimetre (72 / 2.54), so 0.5 * Cm is about 14.17 points.
+        Dim Cm As Double = 28.3465
 
-        gfx.DrawString("ÖĞRENCİ LİSTESİ", New XFont("Arial", 14, FontStyle.Bold), XBrushes.Black, ((page.Width.Point - (gfx.MeasureString("ÖĞRENCİ LİSTESİ", New XFont("Arial", 14, FontStyle.Bold))).Width)) / 2, (1) * mm)
+        gfx.DrawString("ÖĞRENCİ LİSTESİ", New XFont("Arial", 14, FontStyle.Bold), XBrushes.Black, ((page.Width.Point - (gfx.MeasureString("ÖĞRENCİ LİSTESİ", New XFont("Arial", 14, FontStyle.Bold))).Width)) / 2, 1 * Cm)
 
-        Y = (1) * mm + gfx.MeasureString("ÖĞRENCİ LİSTESİ", New XFont("Arial", 14, FontStyle.Bold)).Height + (0.3) * mm
-        gfx.DrawString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint((0.5) * mm, Y))
-        X = (0.5) * mm + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Width
+        Y = 1 * Cm + gfx.MeasureString("ÖĞRENCİ LİSTESİ", New XFont("Arial", 14, FontStyle.Bold)).Height + 0.3 * Cm
+        gfx.DrawString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(0.5 * Cm, Y))
+        X = 0.5 * Cm + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("okul_kodu").Value.ToString, New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
         Y = Y + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Height
         SonSinif = dgvRapor.Rows(SonSatir - 1).Cells("okul_kodu").Value.ToString & "_" & dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & "_" & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString
-        gfx.DrawString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint((0.5) * mm, Y))
-        X = (0.5) * mm + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold)).Width
+        gfx.DrawString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(0.5 * Cm, Y))
+        X = 0.5 * Cm + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("okul_adi").Value.ToString, New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
-        X = page.Width.Point - (0.5) * mm - gfx.MeasureString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New XFont("Arial", 12)).Width
+        X = page.Width.Point - 0.5 * Cm - gfx.MeasureString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New XFont("Arial", 12)).Width
         gfx.DrawString(dgvRapor.Rows(SonSatir - 1).Cells("sinif").Value.ToString & dgvRapor.Rows(SonSatir - 1).Cells("sube").Value.ToString, New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
         X = X - gfx.MeasureString("Sınıf:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString("Sınıf:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(X, Y))
         Y = Y + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12)).Height
-        gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
-        Y = Y + (0.5) * mm
-        gfx.DrawString(TextBox1.Text, New XFont("Arial", 10, FontStyle.Bold), XBrushes.Black, (0.5) * mm, Y)
+        gfx.DrawLine(XPens.Black, New XPoint(0.5 * Cm, Y), New XPoint((page.Width.Point - 0.5 * Cm), Y))
+        Y = Y + 0.5 * Cm
+        gfx.DrawString(TextBox1.Text, New XFont("Arial", 10, FontStyle.Bold), XBrushes.Black, 0.5 * Cm, Y)
         Y = Y + gfx.MeasureString("ABC", New XFont("Arial", 10, FontStyle.Bold)).Height
-        gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
-        Y = Y + (0.4) * mm
+        gfx.DrawLine(XPens.Black, New XPoint(0.5 * Cm, Y), New XPoint((page.Width.Point - 0.5 * Cm), Y))
+        Y = Y + 0.4 * Cm
 
         For i As Integer = SonSatir To dgvRapor.Rows.Count
             On Error Resume Next
@@ -65,25 +65,25 @@ Partial Public Class frmRaporOgrenci
             If SonSinif <> dgvRapor.Rows(i - 1).Cells("okul_kodu").Value.ToString & "_" & dgvRapor.Rows(i - 1).Cells("sinif").Value.ToString & "_" & dgvRapor.Rows(i - 1).Cells("sube").Value.ToString Then SonSatir = i : GoTo 1
 
             ' The number is right-aligned so that it ends 2 cm from the left edge.
-            gfx.DrawString(dgvRapor.Rows(i - 1).Cells("no").Value.ToString, New XFont("Arial", 9), XBrushes.Black, (2) * mm - gfx.MeasureString(dgvRapor.Rows(i - 1).Cells("no").Value.ToString, New XFont("Arial", 9)).Width, Y)
+            gfx.DrawString(dgvRapor.Rows(i - 1).Cells("no").Value.ToString, New XFont("Arial", 9), XBrushes.Black, 2 * Cm - gfx.MeasureString(dgvRapor.Rows(i - 1).Cells("no").Value.ToString, New XFont("Arial", 9)).Width, Y)
             ' Names longer than 25 characters are cut to their first 25 so they do not run into
             ' the kimlik_no column.
             If Len(dgvRapor.Rows(i - 1).Cells("adisoyadi").Value.ToString) > 25 Then
-                gfx.DrawString(dgvRapor.Rows(i - 1).Cells("adisoyadi").Value.ToString.Substring(0, 25), New XFont("Arial", 9), XBrushes.Black, (2.4) * mm, Y)
+                gfx.DrawString(dgvRapor.Rows(i - 1).Cells("adisoyadi").Value.ToString.Substring(0, 25), New XFont("Arial", 9), XBrushes.Black, 2.4 * Cm, Y)
             Else
-                gfx.DrawString(dgvRapor.Rows(i - 1).Cells("adisoyadi").Value.ToString, New XFont("Arial", 9), XBrushes.Black, (2.4) * mm, Y)
+                gfx.DrawString(dgvRapor.Rows(i - 1).Cells("adisoyadi").Value.ToString, New XFont("Arial", 9), XBrushes.Black, 2.4 * Cm, Y)
             End If
-            gfx.DrawString(dgvRapor.Rows(i - 1).Cells("kimlik_no").Value.ToString, New XFont("Arial", 9), XBrushes.Black, (10) * mm, Y)
-            gfx.DrawString(dgvRapor.Rows(i - 1).Cells("tel_no").Value.ToString, New XFont("Arial", 9), XBrushes.Black, (15) * mm, Y)
-            Y = Y + (0.1) * mm
-            gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
-            Y = Y + (0.5) * mm
+            gfx.DrawString(dgvRapor.Rows(i - 1).Cells("kimlik_no").Value.ToString, New XFont("Arial", 9), XBrushes.Black, 10 * Cm, Y)
+            gfx.DrawString(dgvRapor.Rows(i - 1).Cells("tel_no").Value.ToString, New XFont("Arial", 9), XBrushes.Black, 15 * Cm, Y)
+            Y = Y + 0.1 * Cm
+            gfx.DrawLine(XPens.Black, New XPoint(0.5 * Cm, Y), New XPoint((page.Width.Point - 0.5 * Cm), Y))
+            Y = Y + 0.5 * Cm
 
             SonSatir = i + 1
 
             ' A4 is about 842 points high, so a new page starts once Y passes roughly 842 - 42.5 =
             ' 799.5 points; it begins at the next row, and none follows the last row.
-            If Y > page.Height.Point - (1.5) * mm And i < dgvRapor.Rows.Count Then
+            If Y > page.Height.Point - 1.5 * Cm And i < dgvRapor.Rows.Count Then
                 GoTo 1
             End If
             If i = dgvRapor.Rows.Count Then
@@ -131,49 +131,49 @@ Partial Public Class frmRaporOgrenci
 
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
 
-        Dim mm As Double = 28.3465
+        Dim Cm As Double = 28.3465
 
-        gfx.DrawString("SINIF MEVCUTLARI", New XFont("Arial", 14, FontStyle.Bold), XBrushes.Black, ((page.Width.Point - (gfx.MeasureString("SINIF MEVCUTLARI", New XFont("Arial", 14, FontStyle.Bold))).Width)) / 2, (1) * mm)
+        gfx.DrawString("SINIF MEVCUTLARI", New XFont("Arial", 14, FontStyle.Bold), XBrushes.Black, ((page.Width.Point - (gfx.MeasureString("SINIF MEVCUTLARI", New XFont("Arial", 14, FontStyle.Bold))).Width)) / 2, 1 * Cm)
 
-        Y = (1) * mm + gfx.MeasureString("SINIF MEVCUTLARI", New XFont("Arial", 14, FontStyle.Bold)).Height + (0.3) * mm
-        gfx.DrawString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint((0.5) * mm, Y))
-        X = (0.5) * mm + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Width
+        Y = 1 * Cm + gfx.MeasureString("SINIF MEVCUTLARI", New XFont("Arial", 14, FontStyle.Bold)).Height + 0.3 * Cm
+        gfx.DrawString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(0.5 * Cm, Y))
+        X = 0.5 * Cm + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString(MyMevcutTable.Rows(SonSatir - 1).Item("okul_kodu"), New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
         ' The summary groups pages by okul_kodu only. Every class row of one school shares a page,
         ' and Toplam is taken from that school's first row.
         SonOkul = MyMevcutTable.Rows(SonSatir - 1).Item("okul_kodu")
         Y = Y + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Height
         SonOkul = MyMevcutTable.Rows(SonSatir - 1).Item("okul_kodu")
-        gfx.DrawString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint((0.5) * mm, Y))
-        X = (0.5) * mm + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold)).Width
+        gfx.DrawString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(0.5 * Cm, Y))
+        X = 0.5 * Cm + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString(MyMevcutTable.Rows(SonSatir - 1).Item("okul_adi"), New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
-        X = page.Width.Point - (0.5) * mm - gfx.MeasureString(MyMevcutTable.Rows(SonSatir - 1).Item("Toplam").ToString, New XFont("Arial", 12)).Width
+        X = page.Width.Point - 0.5 * Cm - gfx.MeasureString(MyMevcutTable.Rows(SonSatir - 1).Item("Toplam").ToString, New XFont("Arial", 12)).Width
         gfx.DrawString(MyMevcutTable.Rows(SonSatir - 1).Item("Toplam").ToString, New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))
         X = X - gfx.MeasureString("Toplam:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString("Toplam:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(X, Y))
         Y = Y + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12)).Height
-        gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
-        Y = Y + (0.5) * mm
-        gfx.DrawString(TextBox2.Text, New XFont("Arial", 10, FontStyle.Bold), XBrushes.Black, (0.5) * mm, Y)
+        gfx.DrawLine(XPens.Black, New XPoint(0.5 * Cm, Y), New XPoint((page.Width.Point - 0.5 * Cm), Y))
+        Y = Y + 0.5 * Cm
+        gfx.DrawString(TextBox2.Text, New XFont("Arial", 10, FontStyle.Bold), XBrushes.Black, 0.5 * Cm, Y)
         Y = Y + gfx.MeasureString("ABC", New XFont("Arial", 10, FontStyle.Bold)).Height
-        gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
-        Y = Y + (0.4) * mm
+        gfx.DrawLine(XPens.Black, New XPoint(0.5 * Cm, Y), New XPoint((page.Width.Point - 0.5 * Cm), Y))
+        Y = Y + 0.4 * Cm
 
         For i As Integer = SonSatir To MyMevcutTable.Rows.Count
             On Error Resume Next
             ' A different okul_kodu starts a new page headed by that school, continuing from row
             ' i.
             If SonOkul <> MyMevcutTable.Rows(i - 1).Item("okul_kodu") Then SonSatir = i : GoTo 1
-            gfx.DrawString(MyMevcutTable.Rows(i - 1).Item("sinif"), New XFont("Arial", 9), XBrushes.Black, (0.5) * mm, Y)
-            gfx.DrawString(MyMevcutTable.Rows(i - 1).Item("sube"), New XFont("Arial", 9), XBrushes.Black, (8) * mm, Y)
-            gfx.DrawString(MyMevcutTable.Rows(i - 1).Item("Mevcut"), New XFont("Arial", 9), XBrushes.Black, (17) * mm, Y)
-            Y = Y + (0.1) * mm
-            gfx.DrawLine(XPens.Black, New XPoint((0.5) * mm, Y), New XPoint((page.Width.Point - (0.5) * mm), Y))
-            Y = Y + (0.5) * mm
+            gfx.DrawString(MyMevcutTable.Rows(i - 1).Item("sinif"), New XFont("Arial", 9), XBrushes.Black, 0.5 * Cm, Y)
+            gfx.DrawString(MyMevcutTable.Rows(i - 1).Item("sube"), New XFont("Arial", 9), XBrushes.Black, 8 * Cm, Y)
+            gfx.DrawString(MyMevcutTable.Rows(i - 1).Item("Mevcut"), New XFont("Arial", 9), XBrushes.Black, 17 * Cm, Y)
+            Y = Y + 0.1 * Cm
+            gfx.DrawLine(XPens.Black, New XPoint(0.5 * Cm, Y), New XPoint((page.Width.Point - 0.5 * Cm), Y))
+            Y = Y + 0.5 * Cm
 
             SonSatir = i + 1
 
-            If Y > page.Height.Point - (1.5) * mm And i < MyMevcutTable.Rows.Count Then
+            If Y > page.Height.Point - 1.5 * Cm And i < MyMevcutTable.Rows.Count Then
                 GoTo 1
             End If
             If i = MyMevcutTable.Rows.Count Then

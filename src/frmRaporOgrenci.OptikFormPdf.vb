@@ -20,9 +20,9 @@ Partial Public Class frmRaporOgrenci
         Dim document As PdfDocument = New PdfDocument()
         document.Info.Title = "FormMatik Optik Form"
 
-        ' PDF points per millimetre: 72 points per inch / 25.4 mm per inch. Every "* Mycm" below
+        ' PDF points per millimetre: 72 points per inch / 25.4 mm per inch. Every "* Mm" below
         ' converts millimetres to points.
-        Dim Mycm As Double = 2.83465
+        Dim Mm As Double = 2.83465
 
         ' Each selected student row becomes one page.
         For Each satir As DataGridViewRow In dgvRapor.SelectedRows
@@ -56,8 +56,8 @@ Partial Public Class frmRaporOgrenci
             Else
                 ' Genislik and Yukseklik are millimetres. Assigning to Integer rounds to whole
                 ' points, so 297 mm becomes 842 rather than 841.89.
-                Dim GenX As Integer = Mycm * dsGenel.Tables(0).Rows(0).Item("Genislik")
-                Dim GenY As Integer = Mycm * dsGenel.Tables(0).Rows(0).Item("Yukseklik")
+                Dim GenX As Integer = Mm * dsGenel.Tables(0).Rows(0).Item("Genislik")
+                Dim GenY As Integer = Mm * dsGenel.Tables(0).Rows(0).Item("Yukseklik")
 
                 page.Width = GenX
                 page.Height = GenY
@@ -66,7 +66,7 @@ Partial Public Class frmRaporOgrenci
                 ' allowance, at the 4.233 mm mark pitch, one per row of the grid. Math.Round uses
                 ' banker's rounding. For a 297 mm height: GenY = 842, (842 - 48.19) / 12.0 ≈ 66.2,
                 ' which rounds to 66, minus 1 gives 65 marks, as on A4.
-                MyBarkodSayisi = (Math.Round(((GenY) - 17 * Mycm) / (4.233 * Mycm), 0)) - 1
+                MyBarkodSayisi = (Math.Round(((GenY) - 17 * Mm) / (4.233 * Mm), 0)) - 1
             End If
 
 
@@ -82,9 +82,9 @@ Partial Public Class frmRaporOgrenci
                 ' Tiles "DEMO" at one word-width spacing on both axes, starting 20 mm in, and only
                 ' every other tile because of Step 2. Both loop limits use the text width, so the
                 ' vertical spacing matches the horizontal one.
-                For MyGX As Integer = 1 To (page.Width.Point - 40 * Mycm) / gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width Step 2
-                    For MyGY As Integer = 1 To (page.Height.Point - 40 * Mycm) / gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width Step 2
-                        gfx.DrawString("DEMO", New XFont("Arial", 18, XFontStyle.Bold), XBrushes.Gray, (MyGX - 1) * gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width + 20 * Mycm, (MyGY - 1) * gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width + 20 * Mycm)
+                For MyGX As Integer = 1 To (page.Width.Point - 40 * Mm) / gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width Step 2
+                    For MyGY As Integer = 1 To (page.Height.Point - 40 * Mm) / gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width Step 2
+                        gfx.DrawString("DEMO", New XFont("Arial", 18, XFontStyle.Bold), XBrushes.Gray, (MyGX - 1) * gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width + 20 * Mm, (MyGY - 1) * gfx.MeasureString("DEMO", New XFont("Arial", 18, XFontStyle.Bold)).Width + 20 * Mm)
                     Next
                 Next
             End If
@@ -110,9 +110,9 @@ Partial Public Class frmRaporOgrenci
             Dim MySonY As Single
             Dim MyEnBuyuk As Single
 
-            Dim Myss As String
-            Dim Myst As Single
-            Dim MyXsel As XFontStyle
+            Dim MyFontName As String
+            Dim MyFontSize As Single
+            Dim MyFontStyle As XFontStyle
 
             If frmMain.mnuFormAdi.Checked = True Then
                 MyFont = New XFont("Arial", 12, XFontStyle.Bold)
@@ -120,7 +120,7 @@ Partial Public Class frmRaporOgrenci
                 ' on a 595 pt page with a 200 pt title, X = 197.5.
                 MyEnBuyuk = page.Width.Point - gfx.MeasureString(cmbFormAdi.Text, New XFont("Arial", 12, XFontStyle.Bold)).Width
                 MySonX = (MyEnBuyuk / 2)
-                MySonY = 6 * Mycm
+                MySonY = 6 * Mm
 
                 gfx.DrawString(cmbFormAdi.Text, MyFont, MyXFirca, MySonX, MySonY)
             End If
@@ -128,21 +128,21 @@ Partial Public Class frmRaporOgrenci
             ' The timing-mark strip is drawn only when it is not hidden.
             If frmMain.mnuBarkodGizle.Checked = True Then
             Else
-                MySonX = 5 * Mycm
-                MySonY = 12 * Mycm
+                MySonX = 5 * Mm
+                MySonY = 12 * Mm
 
                 ' Each mark is 3.5 × 1.3 mm, placed 5 mm from the left and starting 12 mm from the
                 ' top.
-                Dim X As Single = 3.5 * Mycm
-                Dim Y As Single = 1.3 * Mycm
+                Dim X As Single = 3.5 * Mm
+                Dim Y As Single = 1.3 * Mm
                 Dim rect As XRect = New XRect(MySonX, MySonY, X, Y)
                 gfx.SmoothingMode = XSmoothingMode.AntiAlias
                 gfx.DrawRectangle(XPens.Black, XBrushes.Black, rect)
                 ' Mark 0 is drawn above the loop, so this loop adds the remaining MyBarkodSayisi -
                 ' 1 marks, each 4.233 mm lower.
                 For Mysira As Integer = 1 To (MyBarkodSayisi - 1)
-                    MySonX = 5 * Mycm
-                    MySonY = 12 * Mycm + (Mysira * 4.233 * Mycm)
+                    MySonX = 5 * Mm
+                    MySonY = 12 * Mm + (Mysira * 4.233 * Mm)
 
                     rect = New XRect(MySonX, MySonY, X, Y)
                     gfx.SmoothingMode = XSmoothingMode.AntiAlias
@@ -155,14 +155,14 @@ Partial Public Class frmRaporOgrenci
 
             For MyAlanlar As Integer = 1 To dgvAlanlar.Rows.Count
 
-                Myss = dgvAlanlar.Item("BaslikFontName", MyAlanlar - 1).Value.ToString
-                Myst = dgvAlanlar.Item("BaslikFontSize", MyAlanlar - 1).Value
+                MyFontName = dgvAlanlar.Item("BaslikFontName", MyAlanlar - 1).Value.ToString
+                MyFontSize = dgvAlanlar.Item("BaslikFontSize", MyAlanlar - 1).Value
                 If dgvAlanlar.Item("BaslikFontBold", MyAlanlar - 1).Value = "Evet" Then
-                    MyXsel = XFontStyle.Bold
+                    MyFontStyle = XFontStyle.Bold
                 Else
-                    MyXsel = XFontStyle.Regular
+                    MyFontStyle = XFontStyle.Regular
                 End If
-                MyFont = New XFont(Myss, Myst, MyXsel)
+                MyFont = New XFont(MyFontName, MyFontSize, MyFontStyle)
                 sbKareBulPdf(dgvAlanlar.Item("IlkSatir", MyAlanlar - 1).Value, dgvAlanlar.Item("IlkSutun", MyAlanlar - 1).Value)
 
                 ' SonKareX and SonKareY are read right after sbKareBulPdf. That call must set them
@@ -179,10 +179,10 @@ Partial Public Class frmRaporOgrenci
                             ' tint reaches 5 mm higher and 4.4 mm longer, so it also covers the
                             ' heading strip.
                             If MySutun Mod 2 = 0 Then
-                                Dim MyXx As Single = MySonX - (0.5 * Mycm) + ((MySutun - 1) * 4.233 * Mycm)
-                                Dim MyXy As Single = IIf(Len(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value) > 0, MySonY - (5 * Mycm), MySonY - (0.5 * Mycm))
-                                Dim MyXw As Single = 4 * Mycm
-                                Dim MyXh As Single = IIf(Len(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value) > 0, (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) + (4.4 * Mycm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm))
+                                Dim MyXx As Single = MySonX - (0.5 * Mm) + ((MySutun - 1) * 4.233 * Mm)
+                                Dim MyXy As Single = IIf(Len(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value) > 0, MySonY - (5 * Mm), MySonY - (0.5 * Mm))
+                                Dim MyXw As Single = 4 * Mm
+                                Dim MyXh As Single = IIf(Len(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value) > 0, (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) + (4.4 * Mm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm))
                                 Dim rect As XRect = New XRect(MyXx, MyXy, MyXw, MyXh)
                                 gfx.DrawRectangle(New XSolidBrush(XColor.FromArgb(15, MyXRenk)), rect)
                             End If
@@ -199,31 +199,31 @@ Partial Public Class frmRaporOgrenci
                                 If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 4 Then
                                     If dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value = 0 Then
                                         If dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value < 0 Then
-                                            Dim MyXx As Single = MySonX - (0.5 * Mycm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mycm)
-                                            Dim MyXy As Single = MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm)
-                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 - (0.2 * Mycm)
-                                            Dim Y As Single = 4 * Mycm
+                                            Dim MyXx As Single = MySonX - (0.5 * Mm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mm)
+                                            Dim MyXy As Single = MySonY - (0.5 * Mm) + ((MySatir - 1) * 4.233 * Mm)
+                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mm * 4.233 - (0.2 * Mm)
+                                            Dim Y As Single = 4 * Mm
                                             rectS = New XRect(MyXx, MyXy, X, Y)
                                         Else
-                                            Dim MyXx As Single = MySonX - (0.5 * Mycm)
-                                            Dim MyXy As Single = MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm)
-                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value + dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 - (0.2 * Mycm)
-                                            Dim Y As Single = 4 * Mycm
+                                            Dim MyXx As Single = MySonX - (0.5 * Mm)
+                                            Dim MyXy As Single = MySonY - (0.5 * Mm) + ((MySatir - 1) * 4.233 * Mm)
+                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value + dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mm * 4.233 - (0.2 * Mm)
+                                            Dim Y As Single = 4 * Mm
                                             rectS = New XRect(MyXx, MyXy, X, Y)
                                         End If
                                     Else
                                         If dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value < 0 Then
-                                            Dim MyXx As Single = MySonX - (5 * Mycm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mycm)
-                                            Dim MyXy As Single = MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm)
-                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 + (4.4 * Mycm)
-                                            Dim Y As Single = 4 * Mycm
+                                            Dim MyXx As Single = MySonX - (5 * Mm) + (dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value * 4.233 * Mm)
+                                            Dim MyXy As Single = MySonY - (0.5 * Mm) + ((MySatir - 1) * 4.233 * Mm)
+                                            Dim X As Single = (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value - dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mm * 4.233 + (4.4 * Mm)
+                                            Dim Y As Single = 4 * Mm
                                             rectS = New XRect(MyXx, MyXy, X, Y)
                                         Else
-                                            rectS = New XRect(MySonX - (5 * Mycm), MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value + dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mycm * 4.233 + (4.4 * Mycm), 4 * Mycm)
+                                            rectS = New XRect(MySonX - (5 * Mm), MySonY - (0.5 * Mm) + ((MySatir - 1) * 4.233 * Mm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value + dgvAlanlar.Item("GolgeKaydir", MyAlanlar - 1).Value) * Mm * 4.233 + (4.4 * Mm), 4 * Mm)
                                         End If
                                     End If
                                 Else
-                                    rectS = New XRect(MySonX - (0.5 * Mycm), MySonY - (0.5 * Mycm) + ((MySatir - 1) * 4.233 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm), 4 * Mycm)
+                                    rectS = New XRect(MySonX - (0.5 * Mm), MySonY - (0.5 * Mm) + ((MySatir - 1) * 4.233 * Mm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) - (0.2 * Mm), 4 * Mm)
                                 End If
                                 gfx.DrawRectangle(New XSolidBrush(XColor.FromArgb(15, MyXRenk)), rectS)
                             End If
@@ -234,7 +234,7 @@ Partial Public Class frmRaporOgrenci
                     ' ones are always solid black, whatever colour scheme is chosen.
                     For MySatir As Integer = 1 To dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value
                         For MySutun As Integer = 1 To dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value
-                            Dim Rect As XRect = New XRect(MySonX + ((MySutun - 1) * 4.233 * Mycm), MySonY + ((MySatir - 1) * 4.233 * Mycm), 3 * Mycm, 3 * Mycm)
+                            Dim Rect As XRect = New XRect(MySonX + ((MySutun - 1) * 4.233 * Mm), MySonY + ((MySatir - 1) * 4.233 * Mm), 3 * Mm, 3 * Mm)
 
                             ' Field and student indices passed here are 1-based. MyYazilacakDeger
                             ' is read right after a filled bubble, so this call must leave that
@@ -244,7 +244,7 @@ Partial Public Class frmRaporOgrenci
                                 If dgvAlanlar.Item("SatirdanOku", MyAlanlar - 1).Value = "Hayir" Then
                                     ' The value is printed 1.8 mm above the grid in its column,
                                     ' only for column-read fields.
-                                    gfx.DrawString(MyYazilacakDeger, New XFont("Arial", 10, XFontStyle.Regular), XBrushes.Black, MySonX + ((MySutun - 1) * 4.233 * Mycm), MySonY - (1.8 * Mycm))
+                                    gfx.DrawString(MyYazilacakDeger, New XFont("Arial", 10, XFontStyle.Regular), XBrushes.Black, MySonX + ((MySutun - 1) * 4.233 * Mm), MySonY - (1.8 * Mm))
                                 End If
                             Else
                                 gfx.SmoothingMode = XSmoothingMode.AntiAlias
@@ -257,10 +257,10 @@ Partial Public Class frmRaporOgrenci
                                     ' character at its row. A row-read field uses the character at
                                     ' its column. Mid returns "" beyond the string's end, so a
                                     ' short Degerler leaves the remaining bubbles unlabelled.
-                                    gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MySatir, 1), New XFont("Arial", 7), New XSolidBrush(MyXRenk), ((0.6 * Mycm) + MySonX) + ((MySutun - 1) * 4.233 * Mycm), MySonY + ((MySatir - 1) * 4.233 * Mycm) + (2.4 * Mycm))
+                                    gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MySatir, 1), New XFont("Arial", 7), New XSolidBrush(MyXRenk), ((0.6 * Mm) + MySonX) + ((MySutun - 1) * 4.233 * Mm), MySonY + ((MySatir - 1) * 4.233 * Mm) + (2.4 * Mm))
                                 Else
                                     gfx.SmoothingMode = XSmoothingMode.AntiAlias
-                                    gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MySutun, 1), New XFont("Arial", 7), New XSolidBrush(MyXRenk), ((0.6 * Mycm) + MySonX) + ((MySutun - 1) * 4.233 * Mycm), MySonY + ((MySatir - 1) * 4.233 * Mycm) + (2.4 * Mycm))
+                                    gfx.DrawString(Mid(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MySutun, 1), New XFont("Arial", 7), New XSolidBrush(MyXRenk), ((0.6 * Mm) + MySonX) + ((MySutun - 1) * 4.233 * Mm), MySonY + ((MySatir - 1) * 4.233 * Mm) + (2.4 * Mm))
                                 End If
                             End If
                         Next
@@ -272,23 +272,23 @@ Partial Public Class frmRaporOgrenci
                     If dgvAlanlar.Item("SatirdanOku", MyAlanlar - 1).Value = "Hayir" Then
                         ' Outer frame spanning the heading strip and all bubble rows. Column
                         ' dividers follow, starting at the second column.
-                        Dim rect As XRect = New XRect(MySonX - (0.5 * Mycm), MySonY - (5 * Mycm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm) * 4.233 - (0.2 * Mycm)), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) + (4.5 * Mycm))
+                        Dim rect As XRect = New XRect(MySonX - (0.5 * Mm), MySonY - (5 * Mm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm) * 4.233 - (0.2 * Mm)), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) + (4.5 * Mm))
                         gfx.SmoothingMode = XSmoothingMode.AntiAlias
                         gfx.DrawRectangle(MyXKalem, rect)
 
                         For MySutun As Integer = 2 To dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value
                             gfx.SmoothingMode = XSmoothingMode.AntiAlias
-                            gfx.DrawLine(MyXKalem, (MySonX - (0.65 * Mycm)) + (4.233 * (MySutun - 1) * Mycm), MySonY - (4.8 * Mycm), (MySonX - (0.65 * Mycm)) + (4.233 * (MySutun - 1) * Mycm), MySonY - (0.5 * Mycm))
+                            gfx.DrawLine(MyXKalem, (MySonX - (0.65 * Mm)) + (4.233 * (MySutun - 1) * Mm), MySonY - (4.8 * Mm), (MySonX - (0.65 * Mm)) + (4.233 * (MySutun - 1) * Mm), MySonY - (0.5 * Mm))
                         Next
 
                         gfx.SmoothingMode = XSmoothingMode.AntiAlias
-                        gfx.DrawLine(MyXKalem, MySonX - (0.5 * Mycm), MySonY - (0.5 * Mycm), MySonX + (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.7 * Mycm), MySonY - (0.5 * Mycm))
+                        gfx.DrawLine(MyXKalem, MySonX - (0.5 * Mm), MySonY - (0.5 * Mm), MySonX + (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) - (0.7 * Mm), MySonY - (0.5 * Mm))
                     Else
                         Dim rect As XRect
                         If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 4 And (dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value > 0) Then
-                            rect = New XRect(MySonX - (5 * Mycm), MySonY - (0.5 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) + (4.4 * Mycm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (0.2 * Mycm))
+                            rect = New XRect(MySonX - (5 * Mm), MySonY - (0.5 * Mm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) + (4.4 * Mm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (0.2 * Mm))
                         Else
-                            rect = New XRect(MySonX - (0.5 * Mycm), MySonY - (0.5 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (0.01 * Mycm))
+                            rect = New XRect(MySonX - (0.5 * Mm), MySonY - (0.5 * Mm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) - (0.2 * Mm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (0.01 * Mm))
                         End If
                         gfx.SmoothingMode = XSmoothingMode.AntiAlias
                         gfx.DrawRectangle(MyXKalem, rect)
@@ -301,26 +301,26 @@ Partial Public Class frmRaporOgrenci
                     ' title band.
                     If Len(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value) > 0 And (dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value <> " ") Then
                         If dgvAlanlar.Item("SatirdanOku", MyAlanlar - 1).Value = "Hayir" Then
-                            Dim rect As XRect = New XRect(MySonX - (0.5 * Mycm), MySonY - (10 * Mycm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm) * 4.233 - (0.2 * Mycm)), 5 * Mycm)
+                            Dim rect As XRect = New XRect(MySonX - (0.5 * Mm), MySonY - (10 * Mm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm) * 4.233 - (0.2 * Mm)), 5 * Mm)
                             gfx.SmoothingMode = XSmoothingMode.AntiAlias
                             gfx.DrawRectangle(MyXKalem, MyXFirca, rect)
                             gfx.SmoothingMode = XSmoothingMode.AntiAlias
                             ' Centres the heading in its band: the band's left edge plus half of
                             ' (band width - text width).
-                            gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-0.5 * Mycm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (6.5 * Mycm)))
+                            gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-0.5 * Mm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) - (0.2 * Mm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (6.5 * Mm)))
                         Else
                             If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 4 And (dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value > 0) Then
-                                Dim rect As XRect = New XRect(MySonX - (5 * Mycm), MySonY - (5.5 * Mycm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm) * 4.233) + (4.4 * Mycm), 5 * Mycm)
+                                Dim rect As XRect = New XRect(MySonX - (5 * Mm), MySonY - (5.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm) * 4.233) + (4.4 * Mm), 5 * Mm)
                                 gfx.SmoothingMode = XSmoothingMode.AntiAlias
                                 gfx.DrawRectangle(MyXKalem, MyXFirca, rect)
                                 gfx.SmoothingMode = XSmoothingMode.AntiAlias
-                                gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-5 * Mycm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) + (4.4 * Mycm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (2 * Mycm)))
+                                gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-5 * Mm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) + (4.4 * Mm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (2 * Mm)))
                             Else
-                                Dim rect As XRect = New XRect(MySonX - (0.5 * Mycm), MySonY - (5.5 * Mycm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm) * 4.233 - (0.2 * Mycm)), 5 * Mycm)
+                                Dim rect As XRect = New XRect(MySonX - (0.5 * Mm), MySonY - (5.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm) * 4.233 - (0.2 * Mm)), 5 * Mm)
                                 gfx.SmoothingMode = XSmoothingMode.AntiAlias
                                 gfx.DrawRectangle(MyXKalem, MyXFirca, rect)
                                 gfx.SmoothingMode = XSmoothingMode.AntiAlias
-                                gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-0.5 * Mycm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (2 * Mycm)))
+                                gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-0.5 * Mm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) - (0.2 * Mm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (2 * Mm)))
                             End If
                         End If
                     End If
@@ -335,22 +335,22 @@ Partial Public Class frmRaporOgrenci
                     Dim MyBitis As Integer = dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value + Val(dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value) - 1
                     For MyNumaraYaz As Integer = MyBaslangic To MyBitis
                         gfx.SmoothingMode = XSmoothingMode.AntiAlias
-                        gfx.DrawString(MyNumaraYaz, New XFont("Arial", 9), MyXFirca, New XPoint(MySonX - (gfx.MeasureString(MyNumaraYaz, New XFont("Arial", 9)).Width) - (0.3 * Mycm), (MySonY + (4.233 * (MyNumaraYaz - (dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value)) * Mycm)) + (2.6 * Mycm)))
+                        gfx.DrawString(MyNumaraYaz, New XFont("Arial", 9), MyXFirca, New XPoint(MySonX - (gfx.MeasureString(MyNumaraYaz, New XFont("Arial", 9)).Width) - (0.3 * Mm), (MySonY + (4.233 * (MyNumaraYaz - (dgvAlanlar.Item("IlkNumara", MyAlanlar - 1).Value)) * Mm)) + (2.6 * Mm)))
                     Next
                 End If
 
                 If dgvAlanlar.Item("AlanTuru", MyAlanlar - 1).Value = 3 Then
-                    Dim Rect As XRect = New XRect(MySonX - (0.5 * Mycm), MySonY - (0.5 * Mycm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm) * 4.233 - (0.2 * Mycm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (0.1 * Mycm))
+                    Dim Rect As XRect = New XRect(MySonX - (0.5 * Mm), MySonY - (0.5 * Mm), (dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm) * 4.233 - (0.2 * Mm), (dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (0.1 * Mm))
 
                     gfx.DrawRectangle(MyXKalem, Rect)
 
                     If Len(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value) > 0 Then
-                        Rect = New XRect(MySonX - (0.5 * Mycm), MySonY - (5.5 * Mycm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm) * 4.233 - (0.2 * Mycm)), 5 * Mycm)
+                        Rect = New XRect(MySonX - (0.5 * Mm), MySonY - (5.5 * Mm), ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm) * 4.233 - (0.2 * Mm)), 5 * Mm)
                         gfx.SmoothingMode = XSmoothingMode.AntiAlias
                         gfx.DrawRectangle(MyXKalem, MyXFirca, Rect)
                         gfx.SmoothingMode = XSmoothingMode.AntiAlias
 
-                        gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-0.5 * Mycm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mycm * 4.233) - (0.2 * Mycm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (2 * Mycm)))
+                        gfx.DrawString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont, XBrushes.White, New XPoint(MySonX + (-0.5 * Mm) + ((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * Mm * 4.233) - (0.2 * Mm) - gfx.MeasureString(dgvAlanlar.Item("Baslik", MyAlanlar - 1).Value, MyFont).Width) / 2, MySonY - (2 * Mm)))
                     End If
 
 
@@ -377,8 +377,8 @@ Partial Public Class frmRaporOgrenci
                         ' each axis, keeping its aspect ratio. For a 4 x 4 field (15.7 mm each
                         ' way, about 44.5 pt) and a 100 x 50 image, the factor is min(0.445, 0.89)
                         ' = 0.445.
-                        Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / LogoResmi.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / LogoResmi.Height)
-                        gfx.DrawImage(LogoResmi, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * LogoResmi.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * LogoResmi.PixelHeight)) / 2, MyLogoOran * LogoResmi.Width, MyLogoOran * LogoResmi.Height)
+                        Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / LogoResmi.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / LogoResmi.Height)
+                        gfx.DrawImage(LogoResmi, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (MyLogoOran * LogoResmi.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (MyLogoOran * LogoResmi.PixelHeight)) / 2, MyLogoOran * LogoResmi.Width, MyLogoOran * LogoResmi.Height)
                         LogoResmi.Dispose()
                     End If
 
@@ -392,8 +392,8 @@ Partial Public Class frmRaporOgrenci
                         Dim ms As New System.IO.MemoryStream(barr)
                         Dim OgrenciResmi As XImage = XImage.FromStream(ms)
 
-                        Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / OgrenciResmi.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / OgrenciResmi.Height)
-                        gfx.DrawImage(OgrenciResmi, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * OgrenciResmi.Width)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * OgrenciResmi.Height)) / 2, MyLogoOran * OgrenciResmi.PixelWidth, MyLogoOran * OgrenciResmi.PixelHeight)
+                        Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / OgrenciResmi.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / OgrenciResmi.Height)
+                        gfx.DrawImage(OgrenciResmi, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (MyLogoOran * OgrenciResmi.Width)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (MyLogoOran * OgrenciResmi.Height)) / 2, MyLogoOran * OgrenciResmi.PixelWidth, MyLogoOran * OgrenciResmi.PixelHeight)
                     End If
                 End If
 
@@ -429,9 +429,9 @@ Partial Public Class frmRaporOgrenci
                         gfx.RotateTransform(90, XMatrixOrder.Append)
                     Else
                         If Not dgvAlanlar.Item("MetinAlan", MyAlanlar - 1).Value = "" Then
-                            gfx.DrawString(fncMetinBul(MyAlanlar, satir.Index + 1), MyFont, XBrushes.Black, MySonX, MySonY + (3 * Mycm))
+                            gfx.DrawString(fncMetinBul(MyAlanlar, satir.Index + 1), MyFont, XBrushes.Black, MySonX, MySonY + (3 * Mm))
                         Else
-                            gfx.DrawString(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MyFont, MyXFirca, MySonX, MySonY + (3 * Mycm))
+                            gfx.DrawString(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MyFont, MyXFirca, MySonX, MySonY + (3 * Mm))
                         End If
                     End If
                 End If
@@ -459,8 +459,8 @@ Partial Public Class frmRaporOgrenci
                     Dim c As New System.Drawing.ImageConverter()
 
                     Dim MyXImage As XImage = XImage.FromStream(ms)
-                    Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / MyXImage.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) / MyXImage.Height)
-                    gfx.DrawImage(MyXImage, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * MyXImage.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mycm) - (1.233 * Mycm)) - (MyLogoOran * MyXImage.PixelHeight)) / 2, MyLogoOran * MyXImage.Width, MyLogoOran * MyXImage.Height)
+                    Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / MyXImage.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / MyXImage.Height)
+                    gfx.DrawImage(MyXImage, MySonX + (((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (MyLogoOran * MyXImage.PixelWidth)) / 2, MySonY + (((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) - (MyLogoOran * MyXImage.PixelHeight)) / 2, MyLogoOran * MyXImage.Width, MyLogoOran * MyXImage.Height)
                 End If
 
             Next

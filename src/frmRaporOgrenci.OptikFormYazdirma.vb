@@ -22,9 +22,9 @@ Partial Public Class frmRaporOgrenci
         ' A statement that throws is skipped and drawing continues. A bad cell, font or image
         ' leaves that part blank instead of ending the job.
         On Error Resume Next
-        Dim alanAdi As String
-        Dim fontSize As Single
-        Dim fontsType As FontStyle
+        Dim MyFontName As String
+        Dim MyFontSize As Single
+        Dim MyFontStyle As FontStyle
 
         Dim MyFont As Font
 
@@ -117,14 +117,14 @@ Partial Public Class frmRaporOgrenci
 
                 ' Title bars use the Baslik font columns; text fields (type 5) use the FontName
                 ' columns instead.
-                alanAdi = dgvAlanlar.Item("BaslikFontName", k - 1).Value.ToString
-                fontSize = dgvAlanlar.Item("BaslikFontSize", k - 1).Value
+                MyFontName = dgvAlanlar.Item("BaslikFontName", k - 1).Value.ToString
+                MyFontSize = dgvAlanlar.Item("BaslikFontSize", k - 1).Value
                 If dgvAlanlar.Item("BaslikFontBold", k - 1).Value = "Evet" Then
-                    fontsType = FontStyle.Bold
+                    MyFontStyle = FontStyle.Bold
                 Else
-                    fontsType = FontStyle.Regular
+                    MyFontStyle = FontStyle.Regular
                 End If
-                MyFont = New Font(alanAdi, fontSize, fontsType)
+                MyFont = New Font(MyFontName, MyFontSize, MyFontStyle)
 
                 'Listedeki her kutu icin
                 MyX = 0.9483 * MyPixelPerCmX + (dgvAlanlar.Item("IlkSutun", k - 1).Value - 1) * 0.4233 * MyPixelPerCmX
@@ -363,14 +363,14 @@ Partial Public Class frmRaporOgrenci
                 If dgvAlanlar.Item("AlanTuru", k - 1).Value = 5 Then
 
                     Dim Sf As New StringFormat
-                    alanAdi = dgvAlanlar.Item("FontName", k - 1).Value.ToString
-                    fontSize = dgvAlanlar.Item("FontSize", k - 1).Value
+                    MyFontName = dgvAlanlar.Item("FontName", k - 1).Value.ToString
+                    MyFontSize = dgvAlanlar.Item("FontSize", k - 1).Value
                     If dgvAlanlar.Item("FontBold", k - 1).Value = "Evet" Then
-                        fontsType = FontStyle.Bold
+                        MyFontStyle = FontStyle.Bold
                     Else
-                        fontsType = FontStyle.Regular
+                        MyFontStyle = FontStyle.Regular
                     End If
-                    Dim nMyFont As Font = New Font(alanAdi, fontSize, fontsType)
+                    Dim nMyFont As Font = New Font(MyFontName, MyFontSize, MyFontStyle)
                     ' A title of "Dikey" on a text field means vertical text, reading bottom to
                     ' top.
                     If dgvAlanlar.Item("Baslik", k - 1).Value = "Dikey" Then

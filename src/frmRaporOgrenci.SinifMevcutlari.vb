@@ -114,11 +114,11 @@ Partial Public Class frmRaporOgrenci
 
         myCor = Nothing
 
-        Dim TextBox1Font As Font
+        Dim TextBox2Font As Font
         Dim X1 As Integer
         Dim Y1 As Integer
 
-        TextBox1Font = Me.TextBox2.Font
+        TextBox2Font = Me.TextBox2.Font
 
         e.Graphics.DrawString("SINIF MEVCUTLARI", New Font("Arial", 14, FontStyle.Bold), Brushes.Black, (myPrintableAreaWidth - e.Graphics.MeasureString("SINIF MEVCUTLARI", New Font("Arial", 14, FontStyle.Bold)).Width) / 2, 30)
         Y1 = CInt(30 + e.Graphics.MeasureString("SINIF MEVCTULARI", New Font("Arial", 14, FontStyle.Bold)).Height + 20)
@@ -126,14 +126,14 @@ Partial Public Class frmRaporOgrenci
         ' The header always shows the school of the page's first row. SonOkul stores it so the
         ' loop stops when the school changes.
         With MyMevcutTable.Rows(SonSatir - 1)
-            e.Graphics.DrawString("Okul Kodu:", TextBox1Font, Brushes.Black, New Point(50, Y1))
-            X1 = 50 + e.Graphics.MeasureString("Okul Kodu:", TextBox1Font).ToSize.Width
+            e.Graphics.DrawString("Okul Kodu:", TextBox2Font, Brushes.Black, New Point(50, Y1))
+            X1 = 50 + e.Graphics.MeasureString("Okul Kodu:", TextBox2Font).ToSize.Width
             e.Graphics.DrawString(.Item("okul_kodu").ToString, New Font("Arial", 12), Brushes.Black, New Point(X1, Y1))
-            Y1 = Y1 + e.Graphics.MeasureString("Okul Kodu:", TextBox1Font).ToSize.Height
+            Y1 = Y1 + e.Graphics.MeasureString("Okul Kodu:", TextBox2Font).ToSize.Height
 
             SonOkul = .Item("okul_kodu")
-            e.Graphics.DrawString("Okul Adı:", TextBox1Font, Brushes.Black, New Point(50, Y1))
-            X1 = 50 + e.Graphics.MeasureString("Okul Adı:", TextBox1Font).ToSize.Width
+            e.Graphics.DrawString("Okul Adı:", TextBox2Font, Brushes.Black, New Point(50, Y1))
+            X1 = 50 + e.Graphics.MeasureString("Okul Adı:", TextBox2Font).ToSize.Width
             e.Graphics.DrawString(.Item("okul_adi"), New Font("Arial", 12), Brushes.Black, New Point(X1, Y1))
 
             ' Toplam is right-aligned 50 units from the paper edge, with its label placed just to
@@ -141,7 +141,7 @@ Partial Public Class frmRaporOgrenci
             X1 = pdRapor.DefaultPageSettings.PaperSize.Width - 50 - e.Graphics.MeasureString(.Item("Toplam").ToString, New Font("Arial", 12)).ToSize.Width
             e.Graphics.DrawString(.Item("Toplam").ToString, New Font("Arial", 12), Brushes.Black, New Point(X1, Y1))
             X1 = X1 - (e.Graphics.MeasureString("Toplam:", New Font("Arial", 12)).ToSize.Width)
-            e.Graphics.DrawString("Toplam:", TextBox1Font, Brushes.Black, New Point(X1, Y1))
+            e.Graphics.DrawString("Toplam:", TextBox2Font, Brushes.Black, New Point(X1, Y1))
 
             Y1 = Y1 + e.Graphics.MeasureString("Okul Adı:", New Font("Arial", 12)).ToSize.Height
             e.Graphics.DrawLine(Pens.Black, New Point(50, Y1), New Point(pdRapor.DefaultPageSettings.PaperSize.Width - 50, Y1))

@@ -83,8 +83,8 @@ Partial Public Class frmRaporOgrenci
         If MySonRaporTuru = "Mevcut" Then pdiRapor.Document = pdMevcut
         Me.Cursor = Cursors.Default
         ' Only OK prints. Any other result leaves the page unprinted.
-        Dim DialogResult As DialogResult = pdiRapor.ShowDialog(Me)
-        If DialogResult = Windows.Forms.DialogResult.OK Then
+        Dim Sonuc As DialogResult = pdiRapor.ShowDialog(Me)
+        If Sonuc = Windows.Forms.DialogResult.OK Then
             ' The preview leaves its own controller on the document under Mono; printing needs the standard one, set up for Mono's printer.
             pdiRapor.Document.PrintController = New YaziciDenetcisi
             ' This mapping must stay the same as the one above, so the document printed is the one
