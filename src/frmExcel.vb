@@ -17,7 +17,7 @@ Public Class frmExcel
 
     Private Sub ofdExcel_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ofdExcel.FileOk
         If ExcelDosyaTuru = 0 Then
-            txtDosya.Text = ofdExcel.FileName.ToString
+            txtDosya.Text = ofdExcel.FileName
         End If
     End Sub
 
@@ -111,15 +111,11 @@ Public Class frmExcel
             'Satirdaki bilgiler alınıyor
 
             'Diğer alanlar alınıyor
-            MyKimlikNo = ""
-            MyTelNo = ""
             'Girilecetk kimlik no ile okula kayıtlı kimlik no tutmazsa hata veriyor ona dikkat et
             MyKimlikNo = Trim(xlApp.range("F" & (i + 1)).value)
             If MyKimlikNo.Length > 15 Then MyKimlikNo = MyKimlikNo.Substring(0, 15)
             MyTelNo = Trim(xlApp.range("G" & (i + 1)).value)
             If MyTelNo.Length > 15 Then MyTelNo = MyTelNo.Substring(0, 15)
-            MySinif = ""
-            MySube = ""
             MySinif = Trim(xlApp.range("B" & (i + 1)).value)
             If MySinif.Length > 20 Then MySinif = MySinif.Substring(0, 20)
             MySube = Trim(xlApp.range("C" & (i + 1)).value)
@@ -136,7 +132,6 @@ Public Class frmExcel
             End If
             'Öğrenci sıra numaraını kontrol et hücre değeri order yerine kullanılıyor
 
-            EkleSorgu = ""
             'Numara bilgisini kontrol et eşit olanları sil eklemeden önce
             If chkNumaraKontrol.Checked = False And MyOgrenciNo <> 0 Then
                 ' Duplicate numbers are not allowed here, so any student with the same school and
@@ -162,7 +157,7 @@ Public Class frmExcel
             EkleSorgu = "Insert into Ogrenciler (no, adisoyadi, sinif, sube,okul_kodu" & IIf(IsNumeric(MyKimlikNo), ",kimlik_no", "") & IIf(IsNumeric(MyTelNo), ",tel_no", "") & ") values" & "(@no,@adisoyadi,@sinif,@sube,@okul_kodu" & IIf(IsNumeric(MyKimlikNo), ",@kimlik_no", "") & IIf(IsNumeric(MyTelNo), ",@tel_no", "") & ")"
             Dim EkleKomutu As New SqlCommand(EkleSorgu, Baglanti)
 
-            EkleKomutu.Parameters.AddWithValue("@no", IIf(IsNumeric(MyOgrenciNo), MyOgrenciNo, 0))
+            EkleKomutu.Parameters.AddWithValue("@no", MyOgrenciNo)
             EkleKomutu.Parameters.AddWithValue("@adisoyadi", MyAd)
             EkleKomutu.Parameters.AddWithValue("@sinif", MySinif)
             EkleKomutu.Parameters.AddWithValue("@sube", MySube)

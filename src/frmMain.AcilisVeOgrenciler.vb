@@ -87,10 +87,10 @@ Partial Public Class frmMain
 
         MyColor = GetSetting("FormMatik", "Ayarlar", "Renk", "")
 
-        cmbFormRenk.Text = MyColor.ToString
+        cmbFormRenk.Text = MyColor
         ' The combo shows the saved text as is, but an empty setting is treated as Majenta. Any
         ' other unknown name leaves the colour fields unchanged.
-        If MyColor.ToString.Length = 0 Then MyColor = "Majenta"
+        If MyColor.Length = 0 Then MyColor = "Majenta"
 
         Call sbRenkAyarla(MyColor)
 

@@ -373,7 +373,7 @@ Partial Public Class frmMain
                 ' and is left blank when that file is absent.
                 fotoYol = Application.StartupPath & "\Data\Resimler\default_photo.bmp"
                 If System.IO.File.Exists(fotoYol) Then
-                    Dim Foto As PdfSharp.Drawing.XImage = PdfSharp.Drawing.XImage.FromFile(Application.StartupPath & "\Data\Resimler\default_photo.bmp")
+                    Dim Foto As PdfSharp.Drawing.XImage = PdfSharp.Drawing.XImage.FromFile(fotoYol)
 
                     Dim Oran As Single
                     Oran = Math.Min(((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Foto.Width, ((dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / Foto.Height)
@@ -405,9 +405,9 @@ Partial Public Class frmMain
                     ' drawn rotated.
                     gfx.RotateTransform(-90, PdfSharp.Drawing.XMatrixOrder.Append)
                     If dgvAlanlar.Item("MetinAlan", ForSayac - 1).Value <> "" Then
-                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.Black, -1 * SonKareY, (1) * SonKareX, strFormat)
+                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, PdfSharp.Drawing.XBrushes.Black, -SonKareY, SonKareX, strFormat)
                     Else
-                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, Firca, -1 * SonKareY, (1) * SonKareX, strFormat)
+                        gfx.DrawString(dgvAlanlar.Item("Degerler", ForSayac - 1).Value, BaslikFont, Firca, -SonKareY, SonKareX, strFormat)
                     End If
 
                     gfx.RotateTransform(+90, PdfSharp.Drawing.XMatrixOrder.Append)
@@ -443,7 +443,6 @@ Partial Public Class frmMain
                 QrResmi.Dispose()
                 strm.Position = 0
 
-                Dim Converter As New ImageConverter
 
 
                 Dim Logo As PdfSharp.Drawing.XImage = PdfSharp.Drawing.XImage.FromStream(strm)

@@ -386,9 +386,9 @@ Partial Public Class frmMain
                     ' bottom to top.
                     e.Graphics.RotateTransform(-90, Drawing2D.MatrixOrder.Append)
                     If Me.dgvAlanlar.Item("MetinAlan", aI - 1).Value <> "" Then
-                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Brushes.Black, kareY * -1, kareX * 1, sf)
+                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Brushes.Black, -kareY, kareX, sf)
                     Else
-                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, BackgroundBrush, kareY * -1, kareX * 1, sf)
+                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, BackgroundBrush, -kareY, kareX, sf)
 
                     End If
                     ' This undoes the rotation so later fields in the loop are drawn upright. Any

@@ -90,9 +90,7 @@ Partial Public Class frmRaporOgrenci
             Dim boFont As XFont
             Dim roX As Single
             Dim roY As Single
-            Dim ShX As Single
-            Dim ShY As Single
-            Dim sX, sY, sW, sH As Single
+            Dim sX, sY As Single
             Dim KutuCizgi As XRect
             ' Tanımlana alan varsa döngüye giriliyor.
             If dgvAlanlar.Rows.Count = 0 Then
@@ -182,7 +180,7 @@ Partial Public Class frmRaporOgrenci
                         MyXGraphics.RotateTransform(-90, XMatrixOrder.Append)
                         ' Alanı yazıyoruz.
                         If dgvAlanlar.Item("MetinAlan", k - 1).Value <> "" Then
-                            MyXGraphics.DrawString(fncMetinBul(k, drw.Index + 1), boFont, XBrushes.Black, -1 * roY, 1 * roX, sC)
+                            MyXGraphics.DrawString(fncMetinBul(k, drw.Index + 1), boFont, XBrushes.Black, -roY, roX, sC)
                         End If
                         MyXGraphics.RotateTransform(90, XMatrixOrder.Append)
                     Else
@@ -210,7 +208,6 @@ Partial Public Class frmRaporOgrenci
                     QrResmi.Save(QR, System.Drawing.Imaging.ImageFormat.Png)
                     QrResmi.Dispose()
                     QR.Position = 0
-                    Dim ind As New System.Drawing.ImageConverter
                     Dim imgG As XImage = XImage.FromStream(QR)
                     Dim z As Single
                     ' This uses the same fit-and-centre rule as the photo field, so the code stays

@@ -115,9 +115,6 @@ Partial Public Class frmRaporOgrenci
             ' This counts the forms printed so far. It ends the job once it equals the number of
             ' selected rows.
             MyFormSayisi = MyFormSayisi + 1
-            Dim yazılacakFormSirasi As Rectangle
-            yazılacakFormSirasi = New Rectangle(0.5 * MyPixelPerCmX, 1.2 * MyPixelPerCmY, _
-                                           0.35 * MyPixelPerCmX, 0.13 * MyPixelPerCmY)
             '------------ Kodlamalar
             For myalan = 1 To dgvAlanlar.Rows.Count  ' Alan tablo sayısı alana göre döngü
 
@@ -256,7 +253,7 @@ Partial Public Class frmRaporOgrenci
                         ' runs upward.
                         e.Graphics.RotateTransform(-90, MatrixOrder.Append)
                         e.Graphics.DrawString(fncMetinBul(myalan, myrow), _
-                                           MetinFont, Brushes.Black, -1 * MyY, 1 * MyX, myStringStyle)
+                                           MetinFont, Brushes.Black, -MyY, MyX, myStringStyle)
 
                         ' This undoes the rotation after the rotated draw, otherwise every later
                         ' field on the page would be drawn rotated.

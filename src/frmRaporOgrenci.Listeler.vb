@@ -143,7 +143,6 @@ Partial Public Class frmRaporOgrenci
         ' and Toplam is taken from that school's first row.
         SonOkul = MyMevcutTable.Rows(SonSatir - 1).Item("okul_kodu")
         Y = Y + gfx.MeasureString("Okul Kodu:", New XFont("Arial", 12, FontStyle.Bold)).Height
-        SonOkul = MyMevcutTable.Rows(SonSatir - 1).Item("okul_kodu")
         gfx.DrawString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold), XBrushes.Black, New XPoint(0.5 * Cm, Y))
         X = 0.5 * Cm + gfx.MeasureString("Okul Adı:", New XFont("Arial", 12, FontStyle.Bold)).Width
         gfx.DrawString(MyMevcutTable.Rows(SonSatir - 1).Item("okul_adi"), New XFont("Arial", 12), XBrushes.Black, New XPoint(X, Y))

@@ -422,9 +422,9 @@ Partial Public Class frmRaporOgrenci
                         If Not dgvAlanlar.Item("MetinAlan", MyAlanlar - 1).Value = "" Then
                             ' Text from fncMetinBul is always black. Fixed Degerler text follows
                             ' the chosen colour brush.
-                            gfx.DrawString(fncMetinBul(MyAlanlar, satir.Index + 1), MyFont, XBrushes.Black, -1 * MySonY, 1 * MySonX, MyStringForm)
+                            gfx.DrawString(fncMetinBul(MyAlanlar, satir.Index + 1), MyFont, XBrushes.Black, -MySonY, MySonX, MyStringForm)
                         Else
-                            gfx.DrawString(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MyFont, MyXFirca, -1 * MySonY, 1 * MySonX, MyStringForm)
+                            gfx.DrawString(dgvAlanlar.Item("Degerler", MyAlanlar - 1).Value, MyFont, MyXFirca, -MySonY, MySonX, MyStringForm)
                         End If
                         gfx.RotateTransform(90, XMatrixOrder.Append)
                     Else
@@ -456,7 +456,6 @@ Partial Public Class frmRaporOgrenci
                     QrResmi.Dispose()
                     ms.Position = 0
 
-                    Dim c As New System.Drawing.ImageConverter()
 
                     Dim MyXImage As XImage = XImage.FromStream(ms)
                     Dim MyLogoOran As Single = Math.Min(((dgvAlanlar.Item("SutunSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / MyXImage.Width, ((dgvAlanlar.Item("SatirSayisi", MyAlanlar - 1).Value * 4.233 * Mm) - (1.233 * Mm)) / MyXImage.Height)

@@ -384,9 +384,9 @@ Partial Public Class frmRaporOgrenci
                             ' With MetinAlan set, the text is looked up for this student and drawn
                             ' in black; otherwise the fixed Degerler text is drawn in the form
                             ' colour.
-                            e.Graphics.DrawString(fncMetinBul(k, q), nMyFont, Brushes.Black, -1 * MyY, 1 * MyX, Sf)
+                            e.Graphics.DrawString(fncMetinBul(k, q), nMyFont, Brushes.Black, -MyY, MyX, Sf)
                         Else
-                            e.Graphics.DrawString(dgvAlanlar.Item("Degerler", k - 1).Value, nMyFont, MyFirca, -1 * MyY, 1 * MyX, Sf)
+                            e.Graphics.DrawString(dgvAlanlar.Item("Degerler", k - 1).Value, nMyFont, MyFirca, -MyY, MyX, Sf)
                         End If
                         e.Graphics.RotateTransform(90, Drawing2D.MatrixOrder.Append)
                     Else

@@ -69,9 +69,7 @@ Partial Public Class frmRaporOgrenci
                 ppdRapor.Document = pdMevcut
                 ppdRapor.SetDesktopLocation(0, 0)
 
-                With ppdRapor
-                    .WindowState = FormWindowState.Maximized
-                End With
+                ppdRapor.WindowState = FormWindowState.Maximized
 
                 MySonRaporTuru = "Mevcut"
                 ppdRapor.ShowDialog(Me)
@@ -121,7 +119,7 @@ Partial Public Class frmRaporOgrenci
         TextBox2Font = Me.TextBox2.Font
 
         e.Graphics.DrawString("SINIF MEVCUTLARI", New Font("Arial", 14, FontStyle.Bold), Brushes.Black, (myPrintableAreaWidth - e.Graphics.MeasureString("SINIF MEVCUTLARI", New Font("Arial", 14, FontStyle.Bold)).Width) / 2, 30)
-        Y1 = CInt(30 + e.Graphics.MeasureString("SINIF MEVCTULARI", New Font("Arial", 14, FontStyle.Bold)).Height + 20)
+        Y1 = CInt(30 + e.Graphics.MeasureString("SINIF MEVCUTLARI", New Font("Arial", 14, FontStyle.Bold)).Height + 20)
 
         ' The header always shows the school of the page's first row. SonOkul stores it so the
         ' loop stops when the school changes.
