@@ -21,8 +21,8 @@ Partial Public Class frmMain
         ' assigned before the dialog is shown.
         Dim sonuc As DialogResult = pdiRapor.ShowDialog(Me)
 
-        ' A value of 1 is DialogResult.OK, so Cancel closes the dialog without printing.
-        If sonuc = 1 Then
+        ' Cancel closes the dialog without printing.
+        If sonuc = DialogResult.OK Then
             ' The preview leaves its own controller on the document under Mono; printing needs the standard one, set up for Mono's printer.
             pdRapor.PrintController = New YaziciDenetcisi
             sbYazdir(pdRapor)
