@@ -377,15 +377,15 @@ Partial Public Class frmMain
 
         Call sbSinifYenile(True)
         ' The preview window's ToolStrip: Controls(1) on Windows, added where there is none.
-        fncOnizlemeAraclari(ppdRapor).Items.Add(PDB)
-        fncOnizlemeAraclari(ppdRapor).Items.Add(PDC)
+        fncOnizlemeAraclari(ppdRapor).Items.Add(cmdOnizlemeYazdir)
+        fncOnizlemeAraclari(ppdRapor).Items.Add(cmbOnizlemeRenk)
 
 
-        PDC.Items.Add("Renkli")
-        PDC.Items.Add("Gri Tonlamalı")
+        cmbOnizlemeRenk.Items.Add("Renkli")
+        cmbOnizlemeRenk.Items.Add("Gri Tonlamalı")
 
-        PDC.SelectedIndex = 0
-        PDC.DropDownStyle = ComboBoxStyle.DropDownList
+        cmbOnizlemeRenk.SelectedIndex = 0
+        cmbOnizlemeRenk.DropDownStyle = ComboBoxStyle.DropDownList
         GetResolution()
 
         mnuFormAdi.Checked = My.Settings.FormBasligiYaz

@@ -89,7 +89,7 @@ Partial Public Class frmMain
         Dim KalemD As PdfSharp.Drawing.XPen
         ' Index 0 uses the chosen colour set, and any other index prints in black. Shading and
         ' bubble letters are derived from RenkD, so they follow this choice.
-        If PDC.SelectedIndex = 0 Then
+        If cmbOnizlemeRenk.SelectedIndex = 0 Then
             Firca = MyXFirca
             RenkD = MyXRenk
             KalemD = MyXKalem
@@ -100,7 +100,7 @@ Partial Public Class frmMain
         End If
         'Siyah kareler ve FormAdı Ekleme
         Dim BaslikFont As PdfSharp.Drawing.XFont
-        Dim ForX, ForY, YKalX, YKalY As Single
+        Dim ForX, ForY, ForW, ForH As Single
         Dim ForRect As PdfSharp.Drawing.XRect
         Dim ForSayac As Integer
         Dim ForSayac2 As Integer
@@ -122,9 +122,9 @@ Partial Public Class frmMain
             ' Alignment marks are 3.5 × 1.3 mm, 5 mm from the left edge, starting 12 mm down. They
             ' are drawn only when barcode hiding is off.
             ForY = 12 * Mm
-            YKalX = 3.5 * Mm
-            YKalY = 1.3 * Mm
-            ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
+            ForW = 3.5 * Mm
+            ForH = 1.3 * Mm
+            ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, ForW, ForH)
             gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
             gfx.DrawRectangle(PdfSharp.Drawing.XPens.Black, PdfSharp.Drawing.XBrushes.Black, ForRect)
             ' The first mark is drawn above the loop, so the loop adds the rest and
@@ -136,7 +136,7 @@ Partial Public Class frmMain
                 ' and image boxes all use the same pitch, so changing it here alone would put the
                 ' marks out of line with the grid.
                 ForY = (12 * Mm) + (ForSayac * 4.233 * Mm)
-                ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
+                ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, ForW, ForH)
                 gfx.SmoothingMode = PdfSharp.Drawing.XSmoothingMode.HighQuality
                 gfx.DrawRectangle(PdfSharp.Drawing.XPens.Black, PdfSharp.Drawing.XBrushes.Black, ForRect)
             Next
@@ -170,9 +170,9 @@ Partial Public Class frmMain
                         If ForSayac2 Mod 2 = 0 Then
                             ForX = SonKareX - (0.5 * Mm) + (ForSayac2 - 1) * 4.233 * Mm
                             ForY = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, SonKareY - 5 * Mm, SonKareY - (0.5 * Mm))
-                            YKalX = 4 * Mm
-                            YKalY = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm + (4.4 * Mm), dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm)
-                            ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
+                            ForW = 4 * Mm
+                            ForH = IIf(Len(dgvAlanlar.Item("Baslik", ForSayac - 1).Value) > 0, dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm + (4.4 * Mm), dgvAlanlar.Item("SatirSayisi", ForSayac - 1).Value * 4.233 * Mm)
+                            ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, ForW, ForH)
                             gfx.DrawRectangle(New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(15, RenkD)), ForRect)
                         End If
                     Next
@@ -190,25 +190,25 @@ Partial Public Class frmMain
                                     If dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value < 0 Then
                                         ForX = SonKareX - (0.5 * Mm) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Mm)
                                         ForY = SonKareY - (0.5 * Mm) + (ForSayac2 - 1) * (4.233 * Mm)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) - (0.2 * Mm)
-                                        YKalY = 4 * Mm
-                                        ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
+                                        ForW = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) - (0.2 * Mm)
+                                        ForH = 4 * Mm
+                                        ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, ForW, ForH)
                                     Else
                                         'Sağ ve Sol Kaydırma Oluyor.
                                         'Sağ
                                         ForX = SonKareX - (0.5 * Mm)
                                         ForY = SonKareY - (0.5 * Mm) + (ForSayac2 - 1) * (4.233 * Mm)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) - (0.2 * Mm)
-                                        YKalY = (4 * Mm)
-                                        ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
+                                        ForW = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value + dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) - (0.2 * Mm)
+                                        ForH = (4 * Mm)
+                                        ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, ForW, ForH)
                                     End If
                                 Else
                                     If dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value < 0 Then
                                         ForX = SonKareX - (5 * Mm) + (dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value * 4.233 * Mm)
                                         ForY = SonKareY - (0.5 * Mm) + (ForSayac2 - 1) * (4.233 * Mm)
-                                        YKalX = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) + (4.4 * Mm)
-                                        YKalY = (4 * Mm)
-                                        ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, YKalX, YKalY)
+                                        ForW = ((dgvAlanlar.Item("SutunSayisi", ForSayac - 1).Value - dgvAlanlar.Item("GolgeKaydir", ForSayac - 1).Value) * Mm * 4.233) + (4.4 * Mm)
+                                        ForH = (4 * Mm)
+                                        ForRect = New PdfSharp.Drawing.XRect(ForX, ForY, ForW, ForH)
                                     Else
                                         'Sağ ve Sol Kaydırma Oluyor.
 

@@ -46,24 +46,24 @@ Partial Public Class frmMain
         ' This is the first alignment mark: 0.35 x 0.13 cm, placed 0.5 cm from the left and 1.2 cm
         ' from the top. Rectangle takes whole numbers, so the computed positions are rounded.
         Dim myRectangle As Rectangle = New Rectangle(0.5 * MyPixelPerCmX, 1.2 * MyPixelPerCmY, 0.35 * MyPixelPerCmX, 0.13 * MyPixelPerCmY)
-        Dim BackgroundColor As System.Drawing.Color
-        Dim BackgroundBrush As Brush
-        Dim BackgroundPen As Pen
+        Dim Renk As System.Drawing.Color
+        Dim Firca As Brush
+        Dim Kalem As Pen
 
         ' Index 0 prints in the configured colour. Any other choice prints everything in black.
-        If PDC.SelectedIndex = 0 Then
-            BackgroundBrush = MyFirca
-            BackgroundColor = MyRenk
-            BackgroundPen = MyKalem
+        If cmbOnizlemeRenk.SelectedIndex = 0 Then
+            Firca = MyFirca
+            Renk = MyRenk
+            Kalem = MyKalem
 
         Else
-            BackgroundBrush = Brushes.Black
-            BackgroundColor = Color.Black
-            BackgroundPen = Pens.Black
+            Firca = Brushes.Black
+            Renk = Color.Black
+            Kalem = Pens.Black
         End If
 
         If mnuFormAdi.Checked = True Then 'Form adı basılsın, gizlenmesi istenmemiş ise
-            e.Graphics.DrawString(cmbFormAdi.Text, New Font("Arial", 12, FontStyle.Bold), BackgroundBrush, (myPrintableAreaWidth - e.Graphics.MeasureString(cmbFormAdi.Text, New Font("Arial", 12, FontStyle.Bold)).Width) / 2, 15)
+            e.Graphics.DrawString(cmbFormAdi.Text, New Font("Arial", 12, FontStyle.Bold), Firca, (myPrintableAreaWidth - e.Graphics.MeasureString(cmbFormAdi.Text, New Font("Arial", 12, FontStyle.Bold)).Width) / 2, 15)
 
         End If
 
@@ -133,7 +133,7 @@ Partial Public Class frmMain
                     For aT = 1 To Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value
                         If aT Mod 2 = 0 Then
                             br = New Rectangle(kareX - 0.05 * MyPixelPerCmX + (aT - 1) * 0.4233 * MyPixelPerCmX, IIf(Len(Me.dgvAlanlar.Item("Baslik", aI - 1).Value) > 0, kareY - 0.5 * MyPixelPerCmY, kareY - 0.05 * MyPixelPerCmY), 0.4 * MyPixelPerCmX, IIf(Len(Me.dgvAlanlar.Item("Baslik", aI - 1).Value) > 0, Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY + 0.44 * MyPixelPerCmY, Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY))
-                            e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(15, BackgroundColor)), br)
+                            e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(15, Renk)), br)
                         End If
                     Next
                 End If
@@ -173,7 +173,7 @@ Partial Public Class frmMain
                                 br = New Rectangle(kareX - 0.05 * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY + (aJ - 1) * 0.4233 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX, 0.4 * MyPixelPerCmY)
                             End If
 
-                            e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(15, BackgroundColor)), br)
+                            e.Graphics.FillRectangle(New SolidBrush(System.Drawing.Color.FromArgb(15, Renk)), br)
                         End If
                     Next
                 End If
@@ -185,13 +185,13 @@ Partial Public Class frmMain
                         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                         ' The white fill comes after the shading, so bubble interiors stay white
                         ' inside the tinted bands.
-                        e.Graphics.DrawEllipse(BackgroundPen, br)
+                        e.Graphics.DrawEllipse(Kalem, br)
                         e.Graphics.FillEllipse(Brushes.White, br)
                         ' FromArgb(alpha, color) replaces the alpha rather than multiplying it, so
                         ' repeating this for every bubble keeps it at 100. The shading fills set
                         ' their own alpha of 15, so the change carried into later fields does not
                         ' affect them.
-                        BackgroundColor = Color.FromArgb(100, BackgroundColor)
+                        Renk = Color.FromArgb(100, Renk)
 
                         ' For "Hayir" the label comes from the row index, so every bubble in row 2
                         ' shows the second character of Degerler. Otherwise it comes from the
@@ -202,10 +202,10 @@ Partial Public Class frmMain
                             e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                             ' The small offsets place the 7-point character inside the 0.3 cm
                             ' bubble.
-                            e.Graphics.DrawString(Mid(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, aJ, 1), New Font("Arial", 7), New SolidBrush(BackgroundColor), 0.025 * MyPixelPerCmX + kareX + (aT - 1) * 0.4233 * MyPixelPerCmX, kareY + (aJ - 1) * 0.4233 * MyPixelPerCmY + 0.01 * MyPixelPerCmY)
+                            e.Graphics.DrawString(Mid(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, aJ, 1), New Font("Arial", 7), New SolidBrush(Renk), 0.025 * MyPixelPerCmX + kareX + (aT - 1) * 0.4233 * MyPixelPerCmX, kareY + (aJ - 1) * 0.4233 * MyPixelPerCmY + 0.01 * MyPixelPerCmY)
                         Else
                             e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                            e.Graphics.DrawString(Mid(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, aT, 1), New Font("Arial", 7), New SolidBrush(BackgroundColor), 0.025 * MyPixelPerCmX + kareX + (aT - 1) * 0.4233 * MyPixelPerCmX, kareY + (aJ - 1) * 0.4233 * MyPixelPerCmY + 0.01 * MyPixelPerCmY)
+                            e.Graphics.DrawString(Mid(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, aT, 1), New Font("Arial", 7), New SolidBrush(Renk), 0.025 * MyPixelPerCmX + kareX + (aT - 1) * 0.4233 * MyPixelPerCmX, kareY + (aJ - 1) * 0.4233 * MyPixelPerCmY + 0.01 * MyPixelPerCmY)
 
                         End If
 
@@ -222,16 +222,16 @@ Partial Public Class frmMain
                     ' to the last row.
                     br = New Rectangle(kareX - 0.05 * MyPixelPerCmX, kareY - 0.5 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX, Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY + 0.45 * MyPixelPerCmY)
                     e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                    e.Graphics.DrawRectangle(BackgroundPen, br)
+                    e.Graphics.DrawRectangle(Kalem, br)
                     'çizgiler
                     For aT = 2 To Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value
                         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                         ' Divider lines in the header strip sit 0.065 cm left of each column's
                         ' start, from the second column on.
-                        e.Graphics.DrawLine(BackgroundPen, New Point(kareX - 0.065 * MyPixelPerCmX + 0.4233 * (aT - 1) * MyPixelPerCmX, kareY - 0.48 * MyPixelPerCmY), New Point(kareX - 0.065 * MyPixelPerCmX + 0.4233 * (aT - 1) * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY))
+                        e.Graphics.DrawLine(Kalem, New Point(kareX - 0.065 * MyPixelPerCmX + 0.4233 * (aT - 1) * MyPixelPerCmX, kareY - 0.48 * MyPixelPerCmY), New Point(kareX - 0.065 * MyPixelPerCmX + 0.4233 * (aT - 1) * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY))
                     Next
                     e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                    e.Graphics.DrawLine(BackgroundPen, New Point(kareX - 0.05 * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY), New Point(kareX + Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.07 * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY))
+                    e.Graphics.DrawLine(Kalem, New Point(kareX - 0.05 * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY), New Point(kareX + Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.07 * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY))
 
                 Else 'satırdan okunan alan
                     If Me.dgvAlanlar.Item("AlanTuru", aI - 1).Value = 4 And Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value > 0 Then
@@ -241,7 +241,7 @@ Partial Public Class frmMain
 
                     End If
                     e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                    e.Graphics.DrawRectangle(BackgroundPen, br)
+                    e.Graphics.DrawRectangle(Kalem, br)
 
                 End If
 
@@ -257,8 +257,8 @@ Partial Public Class frmMain
                         ' strip. Example: 6 columns give a width of 6 x 0.4233 - 0.02 = 2.52 cm.
                         br = New Rectangle(kareX - 0.05 * MyPixelPerCmX, kareY - 1.0 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX, 0.5 * MyPixelPerCmY)
                         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                        e.Graphics.DrawRectangle(BackgroundPen, br)
-                        e.Graphics.FillRectangle(BackgroundBrush, br)
+                        e.Graphics.DrawRectangle(Kalem, br)
+                        e.Graphics.FillRectangle(Firca, br)
                         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                         ' The title is centred as left + (bar width - text width) / 2 and drawn in
                         ' white over the filled bar.
@@ -268,8 +268,8 @@ Partial Public Class frmMain
                             br = New Rectangle(kareX - 0.5 * MyPixelPerCmX, kareY - 0.55 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 + 0.44 * MyPixelPerCmX, 0.5 * MyPixelPerCmY)
 
                             e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                            e.Graphics.DrawRectangle(BackgroundPen, br)
-                            e.Graphics.FillRectangle(BackgroundBrush, br)
+                            e.Graphics.DrawRectangle(Kalem, br)
+                            e.Graphics.FillRectangle(Firca, br)
 
                             e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                             e.Graphics.DrawString(Me.dgvAlanlar.Item("Baslik", aI - 1).Value, myfont, Brushes.White, New Point(kareX - 0.5 * MyPixelPerCmX + ((Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 + 0.44 * MyPixelPerCmX) - e.Graphics.MeasureString(Me.dgvAlanlar.Item("Baslik", aI - 1).Value, myfont).Width) / 2, kareY - 0.5 * MyPixelPerCmY))
@@ -277,8 +277,8 @@ Partial Public Class frmMain
                         Else
                             br = New Rectangle(kareX - 0.05 * MyPixelPerCmX, kareY - 0.55 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX, 0.5 * MyPixelPerCmY)
                             e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                            e.Graphics.DrawRectangle(BackgroundPen, br)
-                            e.Graphics.FillRectangle(BackgroundBrush, br)
+                            e.Graphics.DrawRectangle(Kalem, br)
+                            e.Graphics.FillRectangle(Firca, br)
                             e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                             e.Graphics.DrawString(Me.dgvAlanlar.Item("Baslik", aI - 1).Value, myfont, Brushes.White, New Point(kareX - 0.05 * MyPixelPerCmX + ((Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX) - e.Graphics.MeasureString(Me.dgvAlanlar.Item("Baslik", aI - 1).Value, myfont).Width) / 2, kareY - 0.5 * MyPixelPerCmY))
 
@@ -294,7 +294,7 @@ Partial Public Class frmMain
                 ' down.
                 For aT = Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value To Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value + Val(Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value) - 1
                     e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                    e.Graphics.DrawString(aT, New Font("Arial", 9), BackgroundBrush, New Point(kareX - e.Graphics.MeasureString(aT, New Font("Arial", 9)).Width - 0.01 * MyPixelPerCmX, kareY + (0.4233 * (aT - Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value)) * MyPixelPerCmY))
+                    e.Graphics.DrawString(aT, New Font("Arial", 9), Firca, New Point(kareX - e.Graphics.MeasureString(aT, New Font("Arial", 9)).Width - 0.01 * MyPixelPerCmX, kareY + (0.4233 * (aT - Me.dgvAlanlar.Item("IlkNumara", aI - 1).Value)) * MyPixelPerCmY))
                 Next
 
             End If
@@ -303,13 +303,13 @@ Partial Public Class frmMain
             'Görev Takibi alanları ise
             If Me.dgvAlanlar.Item("AlanTuru", aI - 1).Value = 3 Then
                 br = New Rectangle(kareX - 0.05 * MyPixelPerCmX, kareY - 0.05 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX, Me.dgvAlanlar.Item("SatirSayisi", aI - 1).Value * 0.4233 * MyPixelPerCmY - 0.01 * MyPixelPerCmY)
-                e.Graphics.DrawRectangle(BackgroundPen, br)
+                e.Graphics.DrawRectangle(Kalem, br)
 
                 If Len(Me.dgvAlanlar.Item("Baslik", aI - 1).Value) > 0 Then
                     br = New Rectangle(kareX - 0.05 * MyPixelPerCmX, kareY - 0.55 * MyPixelPerCmY, Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX, 0.5 * MyPixelPerCmY)
                     e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                    e.Graphics.DrawRectangle(BackgroundPen, br)
-                    e.Graphics.FillRectangle(BackgroundBrush, br)
+                    e.Graphics.DrawRectangle(Kalem, br)
+                    e.Graphics.FillRectangle(Firca, br)
                     e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
                     e.Graphics.DrawString(Me.dgvAlanlar.Item("Baslik", aI - 1).Value, myfont, Brushes.White, New Point(kareX - 0.05 * MyPixelPerCmX + ((Me.dgvAlanlar.Item("SutunSayisi", aI - 1).Value * MyPixelPerCmX * 0.4233 - 0.02 * MyPixelPerCmX) - e.Graphics.MeasureString(Me.dgvAlanlar.Item("Baslik", aI - 1).Value, myfont).Width) / 2, kareY - 0.5 * MyPixelPerCmY))
 
@@ -388,7 +388,7 @@ Partial Public Class frmMain
                     If Me.dgvAlanlar.Item("MetinAlan", aI - 1).Value <> "" Then
                         e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Brushes.Black, -kareY, kareX, sf)
                     Else
-                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, BackgroundBrush, -kareY, kareX, sf)
+                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Firca, -kareY, kareX, sf)
 
                     End If
                     ' This undoes the rotation so later fields in the loop are drawn upright. Any
@@ -398,7 +398,7 @@ Partial Public Class frmMain
                     If Me.dgvAlanlar.Item("MetinAlan", aI - 1).Value <> "" Then
                         e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Brushes.Black, kareX, kareY)
                     Else
-                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, BackgroundBrush, kareX, kareY)
+                        e.Graphics.DrawString(Me.dgvAlanlar.Item("Degerler", aI - 1).Value, myfont, Firca, kareX, kareY)
 
                     End If
 

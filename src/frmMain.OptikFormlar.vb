@@ -477,7 +477,7 @@ Partial Public Class frmMain
         pdRapor.DefaultPageSettings.Landscape = False
         myPrintableAreaHeight = pdRapor.DefaultPageSettings.Bounds.Height
         myPrintableAreaWidth = pdRapor.DefaultPageSettings.Bounds.Width
-        PDC.Visible = True
+        cmbOnizlemeRenk.Visible = True
         ppdRapor.Document = pdRapor
         ppdRapor.WindowState = FormWindowState.Maximized
         ppdRapor.ShowDialog(Me)

@@ -17,8 +17,8 @@ Partial Public Class frmMain
         ToolStripTextBox1.TextBox.MinimumSize = New Size(148, 0)
         dsOgrenci = New DataSet
         'Önizleme penceresine eklenen yazdır düğmesi ve renk seçimi
-        PDB = New ToolStripButton("Yazdır")
-        PDC = New ToolStripComboBox
+        cmdOnizlemeYazdir = New ToolStripButton("Yazdır")
+        cmbOnizlemeRenk = New ToolStripComboBox
     End Sub
 
 #End Region

@@ -8,9 +8,9 @@ Imports System.Drawing.Imaging
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents PDB As System.Windows.Forms.ToolStripButton
+    Private WithEvents cmdOnizlemeYazdir As System.Windows.Forms.ToolStripButton
 
-    Private Sub PDB_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PDB.Click
+    Private Sub cmdOnizlemeYazdir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOnizlemeYazdir.Click
 
         ' An error on any line below skips that line and runs the next; a failed print is reported.
         On Error Resume Next

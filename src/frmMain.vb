@@ -136,7 +136,7 @@ Partial Public Class frmMain
     ''' is given a new instance. Because it is declared with Dim at class level, it is private to
     ''' this class.
     ''' </summary>
-    Dim PDC As System.Windows.Forms.ToolStripComboBox
+    Dim cmbOnizlemeRenk As System.Windows.Forms.ToolStripComboBox
     ''' <summary>
     ''' A public array of 64-bit ids that stays Nothing until it is dimensioned. Code reading it
     ''' before that point, or from outside this form, must check for Nothing first. Because it is a

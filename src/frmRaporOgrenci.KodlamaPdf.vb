@@ -8,7 +8,7 @@ Imports MessagingToolkit.QRCode.Codec
 Partial Public Class frmRaporOgrenci
     Inherits System.Windows.Forms.Form
 
-    Dim PDC As ToolStripComboBox
+    Dim cmbOnizlemeRenk As ToolStripComboBox
 
     Private Sub sbKodlamaPdf()
         Cursor = Cursors.WaitCursor
@@ -75,7 +75,7 @@ Partial Public Class frmRaporOgrenci
             Dim Kalem As XPen
             ' Index 0 prints with the configured brush, colour and pen. Any other choice prints
             ' everything in black.
-            If PDC.SelectedIndex = 0 Then
+            If cmbOnizlemeRenk.SelectedIndex = 0 Then
                 Firca = MyXFirca
                 Renk = MyXRenk
                 Kalem = MyXKalem

@@ -92,7 +92,7 @@ Partial Public Class frmRaporOgrenci
             End If
 
 
-            Dim myalan, iSutunuzak, iSatiruzak As Integer
+            Dim myalan, iSutun, iSatir As Integer
             Dim Daire As Rectangle
 
             Dim MyX As Double
@@ -101,7 +101,7 @@ Partial Public Class frmRaporOgrenci
             Dim Firca As Brush
             Dim Renk As Color
             Dim Kalem As Pen
-            If PDC.SelectedIndex = 0 Then
+            If cmbOnizlemeRenk.SelectedIndex = 0 Then
                 Firca = MyFirca
                 Renk = MyRenk
                 Kalem = MyKalem
@@ -140,14 +140,14 @@ Partial Public Class frmRaporOgrenci
                 ' Field types 0 and 4 are bubble grids.
                 If dgvAlanlar("AlanTuru", myalan - 1).Value = 0 Or dgvAlanlar("AlanTuru", myalan - 1).Value = 4 Then
 
-                    For iSatiruzak = 1 To (dgvAlanlar("SatirSayisi", (myalan - 1)).Value)
+                    For iSatir = 1 To (dgvAlanlar("SatirSayisi", (myalan - 1)).Value)
 
-                        For iSutunuzak = 1 To (dgvAlanlar("SutunSayisi", (myalan - 1)).Value)
+                        For iSutun = 1 To (dgvAlanlar("SutunSayisi", (myalan - 1)).Value)
 
                             ' Each bubble is 0.3 cm across on a pitch of txtAralik/10 cm. The
                             ' Double coordinates are rounded to whole units here.
-                            Daire = New Rectangle(MyX + Convert.ToDouble((iSutunuzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
-                                                   MyY + Convert.ToDouble((iSatiruzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmY, _
+                            Daire = New Rectangle(MyX + Convert.ToDouble((iSutun - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
+                                                   MyY + Convert.ToDouble((iSatir - 1) * (txtAralik.Value / 10)) * MyPixelPerCmY, _
                                                    0.3 * MyPixelPerCmX, 0.3 * MyPixelPerCmY)
 
 
@@ -155,14 +155,14 @@ Partial Public Class frmRaporOgrenci
                             e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
 
 
-                            If fncKodlamaVar(myalan, myrow, iSatiruzak, iSutunuzak) Then
+                            If fncKodlamaVar(myalan, myrow, iSatir, iSutun) Then
                                 e.Graphics.FillEllipse(Brushes.Black, Daire)
 
                                 ' Only for fields not read by row and that have a heading: the
                                 ' value is written 0.48 cm above the top row, in the filled
                                 ' bubble's column.
                                 If dgvAlanlar("SatirdanOku", myalan - 1).Value = "Hayir" And dgvAlanlar("Baslik", myalan - 1).Value IsNot Nothing Then
-                                    e.Graphics.DrawString(MyYazilacakDeger, New Font("Arial", 10, FontStyle.Regular), Brushes.Black, MyX + Convert.ToDouble((iSutunuzak - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
+                                    e.Graphics.DrawString(MyYazilacakDeger, New Font("Arial", 10, FontStyle.Regular), Brushes.Black, MyX + Convert.ToDouble((iSutun - 1) * (txtAralik.Value / 10)) * MyPixelPerCmX, _
                                                        MyY - 0.48 * MyPixelPerCmY)
                                 End If
                             End If

@@ -255,7 +255,7 @@ Partial Public Class frmRaporOgrenci
         'Yazıcı Önizlemesi denetimine yenilenmiş belgeyi ata 
         ppdRapor.Document = Nothing
         ppdRapor.Refresh()
-        PDC.Visible = False
+        cmbOnizlemeRenk.Visible = False
         ppdRapor.Document = pdRapor
         ppdRapor.SetDesktopLocation(0, 0)
         ppdRapor.WindowState = FormWindowState.Maximized

@@ -95,7 +95,7 @@ Partial Public Class frmRaporOgrenci
             Dim MyXKalem As XPen
 
             ' Index 0 uses the shared colour scheme; any other choice prints everything in black.
-            If PDC.SelectedIndex = 0 Then
+            If cmbOnizlemeRenk.SelectedIndex = 0 Then
                 MyXFirca = Module1.MyXFirca
                 MyXRenk = Module1.MyXRenk
                 MyXKalem = Module1.MyXKalem

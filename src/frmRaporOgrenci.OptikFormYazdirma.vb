@@ -79,7 +79,7 @@ Partial Public Class frmRaporOgrenci
             Dim MyKalem As Pen
             ' Choice 0 prints in the form colour from Module1; any other choice prints everything
             ' in plain black.
-            If PDC.SelectedIndex = 0 Then
+            If cmbOnizlemeRenk.SelectedIndex = 0 Then
                 MyFirca = Module1.MyFirca
                 MyRenk = Module1.MyRenk
                 MyKalem = Module1.MyKalem

@@ -64,7 +64,7 @@ Partial Public Class frmRaporOgrenci
                 ppdRapor.Document = Nothing
 
                 ppdRapor.Refresh()
-                PDC.Visible = False
+                cmbOnizlemeRenk.Visible = False
 
                 ppdRapor.Document = pdMevcut
                 ppdRapor.SetDesktopLocation(0, 0)

@@ -62,9 +62,9 @@ Partial Public Class frmRaporOgrenci
     Friend WithEvents cmdSinifMevcutlari As Button
     Friend WithEvents pdMevcut As Printing.PrintDocument
     Friend WithEvents TextBox2 As TextBox
-    Private WithEvents PDB As System.Windows.Forms.ToolStripButton
+    Private WithEvents cmdOnizlemeYazdir As System.Windows.Forms.ToolStripButton
 
-    Private Sub PDB_Click1(sender As Object, e As EventArgs) Handles PDB.Click
+    Private Sub cmdOnizlemeYazdir_Click(sender As Object, e As EventArgs) Handles cmdOnizlemeYazdir.Click
         ' Any error in this handler is skipped, so a failing assignment goes unnoticed; a failed
         ' Print call is reported.
         On Error Resume Next
@@ -127,14 +127,14 @@ Partial Public Class frmRaporOgrenci
         trbYatay_Scroll(trbYatay, EventArgs.Empty)
         trbDusey_Scroll(trbDusey, EventArgs.Empty)
 
-        PDB = New ToolStripButton("Yazdır")
-        PDC = New ToolStripComboBox
-        PDC.Items.Add("Renkli")
-        PDC.Items.Add("Gri Tonlamalı")
-        PDC.SelectedIndex = 0
-        PDC.DropDownStyle = ComboBoxStyle.DropDownList
-        fncOnizlemeAraclari(ppdRapor).Items.Add(PDB)
-        fncOnizlemeAraclari(ppdRapor).Items.Add(PDC)
+        cmdOnizlemeYazdir = New ToolStripButton("Yazdır")
+        cmbOnizlemeRenk = New ToolStripComboBox
+        cmbOnizlemeRenk.Items.Add("Renkli")
+        cmbOnizlemeRenk.Items.Add("Gri Tonlamalı")
+        cmbOnizlemeRenk.SelectedIndex = 0
+        cmbOnizlemeRenk.DropDownStyle = ComboBoxStyle.DropDownList
+        fncOnizlemeAraclari(ppdRapor).Items.Add(cmdOnizlemeYazdir)
+        fncOnizlemeAraclari(ppdRapor).Items.Add(cmbOnizlemeRenk)
     End Sub
 
     Private Sub lstSiniflar_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstSiniflar.SelectedIndexChanged
@@ -192,7 +192,7 @@ Partial Public Class frmRaporOgrenci
         MyFormSayisi = 0
         MySonRaporTuru = If(chkKodlama.Checked, "Kodlama", "Optik")
         ppdRapor.Document = Nothing
-        PDC.Visible = True
+        cmbOnizlemeRenk.Visible = True
         ppdRapor.Document = Belge
         ppdRapor.WindowState = FormWindowState.Maximized
         ppdRapor.ShowDialog(Me)
